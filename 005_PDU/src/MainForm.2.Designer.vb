@@ -1,0 +1,61 @@
+Partial Public Class MainForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents RefreshTimer As System.Windows.Forms.Timer
+    Friend WithEvents IconList As System.Windows.Forms.ImageList
+    Friend WithEvents MainTabs As System.Windows.Forms.TabControl
+    Friend WithEvents OverviewTab As System.Windows.Forms.TabPage
+    Friend WithEvents TitleLabel As System.Windows.Forms.Label
+    Friend WithEvents StatusLabel As System.Windows.Forms.Label
+    Friend WithEvents PageCountLabel As System.Windows.Forms.Label
+    Friend WithEvents DateLabel As System.Windows.Forms.Label
+    Friend WithEvents TotalLabel As System.Windows.Forms.Label
+    Friend WithEvents DetailsTab As System.Windows.Forms.TabPage
+    Friend WithEvents ListSplitter As System.Windows.Forms.SplitContainer
+    Friend WithEvents HeaderLabel As System.Windows.Forms.Label
+    Friend WithEvents PagesGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents SettingsTab As System.Windows.Forms.TabPage
+    Friend WithEvents DetailSplitter As System.Windows.Forms.SplitContainer
+    Friend WithEvents FooterLabel As System.Windows.Forms.Label
+    Friend WithEvents SaveButton As System.Windows.Forms.Button
+    Friend WithEvents EntriesGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents LogTab As System.Windows.Forms.TabPage
+    Friend WithEvents LogSplitter As System.Windows.Forms.SplitContainer
+    Friend WithEvents LogLabel As System.Windows.Forms.Label
+    Friend WithEvents ClearButton As System.Windows.Forms.Button
+    Friend WithEvents ErrorGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents MainSplitter As System.Windows.Forms.SplitContainer
+    Friend WithEvents FileMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SaveMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExitMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AboutMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExportMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImportMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PrintMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DataManagementMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RefreshMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SortMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FilterMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CopyMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PasteMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UndoMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RedoMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SettingsMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MainMenu As System.Windows.Forms.MenuStrip
+    Friend WithEvents NavigationTree As System.Windows.Forms.TreeView
+    Friend WithEvents DetailsGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents NameLabel As System.Windows.Forms.Label
+    Friend WithEvents SizeLabel As System.Windows.Forms.Label
+    Friend WithEvents Thumbnail As System.Windows.Forms.PictureBox
+    Friend WithEvents TypeLabel As System.Windows.Forms.Label
+    Friend WithEvents PathLabel As System.Windows.Forms.Label
+    Friend WithEvents PreviewBox As System.Windows.Forms.PictureBox
+    Friend WithEvents ModifiedLabel As System.Windows.Forms.Label
+    Friend WithEvents OwnerLabel As System.Windows.Forms.Label
+    Friend WithEvents IconBox As System.Windows.Forms.PictureBox
+    Friend WithEvents CommentLabel As System.Windows.Forms.Label
+    Friend WithEvents NoteLabel As System.Windows.Forms.Label
+
+End Class

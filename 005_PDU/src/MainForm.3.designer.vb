@@ -1,0 +1,67 @@
+Partial Class MainForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents label14 As System.Windows.Forms.Label
+    Friend WithEvents pictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents splitContainer6 As System.Windows.Forms.SplitContainer
+    Friend WithEvents lblGroupName As System.Windows.Forms.Label
+    Friend WithEvents userListMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents linkIp As System.Windows.Forms.LinkLabel
+    Friend WithEvents dataDateTimePickerMonth As System.Windows.Forms.DateTimePicker
+    Friend WithEvents label15 As System.Windows.Forms.Label
+    Friend WithEvents rdxDataRangeCustom As System.Windows.Forms.RadioButton
+    Friend WithEvents rdxDataRangeMonth As System.Windows.Forms.RadioButton
+    Friend WithEvents dataDateTimePickerTo As System.Windows.Forms.DateTimePicker
+    Friend WithEvents dataDateTimePickerFrom As System.Windows.Forms.DateTimePicker
+    Friend WithEvents lblStopTime As System.Windows.Forms.Label
+    Friend WithEvents lblStartTime As System.Windows.Forms.Label
+    Friend WithEvents label19 As System.Windows.Forms.Label
+    Friend WithEvents label17 As System.Windows.Forms.Label
+    Friend WithEvents lblName As System.Windows.Forms.Label
+    Friend WithEvents lblIp As System.Windows.Forms.Label
+    Friend WithEvents lblMac As System.Windows.Forms.Label
+    Friend WithEvents lblVerFw As System.Windows.Forms.Label
+    Friend WithEvents lblSyslogIp As System.Windows.Forms.Label
+    Friend WithEvents lblTrapIp As System.Windows.Forms.Label
+    Friend WithEvents lblLocation As System.Windows.Forms.Label
+    Friend WithEvents lblDataLogName As System.Windows.Forms.Label
+    Friend WithEvents lblDeviceHostname As System.Windows.Forms.Label
+    Friend WithEvents removePowerRecordsMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents removeEventRecordsMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents removeDataLogRecordsMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblContact As System.Windows.Forms.Label
+    Friend WithEvents label25 As System.Windows.Forms.Label
+    Friend WithEvents deviceInfoMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents pduInfoTab As System.Windows.Forms.TabPage
+    Friend WithEvents lblPipduName As System.Windows.Forms.Label
+    Friend WithEvents lblVoltage As System.Windows.Forms.Label
+    Friend WithEvents label29 As System.Windows.Forms.Label
+    Friend WithEvents lblMaxCurrent As System.Windows.Forms.Label
+    Friend WithEvents lblModelNo As System.Windows.Forms.Label
+    Friend WithEvents label27 As System.Windows.Forms.Label
+    Friend WithEvents label28 As System.Windows.Forms.Label
+    Friend WithEvents lblCLimit As System.Windows.Forms.Label
+    Friend WithEvents lblWLimit As System.Windows.Forms.Label
+    Friend WithEvents lblCurrentTime As System.Windows.Forms.Label
+    Friend WithEvents lblCCurrent As System.Windows.Forms.Label
+    Friend WithEvents lblInputStatus1 As System.Windows.Forms.Label
+    Friend WithEvents label8 As System.Windows.Forms.Label
+    Friend WithEvents label7 As System.Windows.Forms.Label
+    Friend WithEvents label6 As System.Windows.Forms.Label
+    Friend WithEvents label4 As System.Windows.Forms.Label
+    Friend WithEvents lblInputStatusLabel As System.Windows.Forms.Label
+    Friend WithEvents lblModelName As System.Windows.Forms.Label
+    Friend WithEvents label30 As System.Windows.Forms.Label
+    Friend WithEvents lblIdentify As System.Windows.Forms.Label
+    Friend WithEvents lblPduNameLabel As System.Windows.Forms.Label
+    Friend WithEvents btnUpdatePduInfo As System.Windows.Forms.Button
+    Friend WithEvents splitContainer5 As System.Windows.Forms.SplitContainer
+    Friend WithEvents label26 As System.Windows.Forms.Label
+    Friend WithEvents deventDateTimePickerMonth As System.Windows.Forms.DateTimePicker
+    Friend WithEvents label32 As System.Windows.Forms.Label
+    Friend WithEvents rdxDEventRangeCustom As System.Windows.Forms.RadioButton
+    Friend WithEvents rdxDEventRangeMonth As System.Windows.Forms.RadioButton
+    Friend WithEvents deventDateTimePickerTo As System.Windows.Forms.DateTimePicker
+    Friend WithEvents deventDateTimePickerFrom As System.Windows.Forms.DateTimePicker
+
+End Class

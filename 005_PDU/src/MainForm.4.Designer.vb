@@ -1,0 +1,63 @@
+Partial Class MainForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents label33 As System.Windows.Forms.Label
+    Friend WithEvents label34 As System.Windows.Forms.Label
+    Friend WithEvents lblDataLogRecordNum As System.Windows.Forms.Label
+    Friend WithEvents numDataLogPageRec As System.Windows.Forms.NumericUpDown
+    Friend WithEvents btnDataLogPrevPage As System.Windows.Forms.Button
+    Friend WithEvents btnDataLogFirstPage As System.Windows.Forms.Button
+    Friend WithEvents lblDataLogPages As System.Windows.Forms.Label
+    Friend WithEvents btnDataLogLastPage As System.Windows.Forms.Button
+    Friend WithEvents btnDataLogNextPage As System.Windows.Forms.Button
+    Friend WithEvents toolTipAp As System.Windows.Forms.ToolTip
+    Friend WithEvents databaseSettingMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnUpdateGroupInfo As System.Windows.Forms.Button
+    Friend WithEvents pictureBox5 As System.Windows.Forms.PictureBox
+    Friend WithEvents pictureBox6 As System.Windows.Forms.PictureBox
+    Friend WithEvents exportDataLogToCsvMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblHumidity As System.Windows.Forms.Label
+    Friend WithEvents lblTemperature As System.Windows.Forms.Label
+    Friend WithEvents label38 As System.Windows.Forms.Label
+    Friend WithEvents label37 As System.Windows.Forms.Label
+    Friend WithEvents btnUpdateDeviceInfo As System.Windows.Forms.Button
+    Friend WithEvents splitContainer7 As System.Windows.Forms.SplitContainer
+    Friend WithEvents dgvOutletInfo As System.Windows.Forms.DataGridView
+    Friend WithEvents plotDateTimePickerMonth As System.Windows.Forms.DateTimePicker
+    Friend WithEvents label21 As System.Windows.Forms.Label
+    Friend WithEvents rdxPlotRangeCustom As System.Windows.Forms.RadioButton
+    Friend WithEvents rdxPlotRangeMonth As System.Windows.Forms.RadioButton
+    Friend WithEvents plotDateTimePickerTo As System.Windows.Forms.DateTimePicker
+    Friend WithEvents plotDateTimePickerFrom As System.Windows.Forms.DateTimePicker
+    Friend WithEvents label23 As System.Windows.Forms.Label
+    Friend WithEvents label24 As System.Windows.Forms.Label
+    Friend WithEvents plotDateTimePickerDay As System.Windows.Forms.DateTimePicker
+    Friend WithEvents label22 As System.Windows.Forms.Label
+    Friend WithEvents rdxPlotRangeDay As System.Windows.Forms.RadioButton
+    Friend WithEvents lblPduCtrlOnOff As System.Windows.Forms.Label
+    Friend WithEvents lblPduCtrl As System.Windows.Forms.Label
+    Friend WithEvents linkPduCtrl As System.Windows.Forms.LinkLabel
+    Friend WithEvents serviceCtrlMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents gboxGeneralInfo As System.Windows.Forms.GroupBox
+    Friend WithEvents gboxNetworkInfo As System.Windows.Forms.GroupBox
+    Friend WithEvents gboxPduSysInfo As System.Windows.Forms.GroupBox
+    Friend WithEvents groupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents splitContainer8 As System.Windows.Forms.SplitContainer
+    Friend WithEvents pictureBox7 As System.Windows.Forms.PictureBox
+    Friend WithEvents dgvPduSummary As System.Windows.Forms.DataGridView
+    Friend WithEvents pictureBox8 As System.Windows.Forms.PictureBox
+    Friend WithEvents pictureBox9 As System.Windows.Forms.PictureBox
+    Friend WithEvents pictureBox10 As System.Windows.Forms.PictureBox
+    Friend WithEvents gboxDataLogType As System.Windows.Forms.GroupBox
+    Friend WithEvents rdxDataLogTypePower As System.Windows.Forms.RadioButton
+    Friend WithEvents rdxDataLogTypeCurrent As System.Windows.Forms.RadioButton
+    Friend WithEvents deventHostname As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents deventIp As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents deventDate As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents deventPdu As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents deventDesc As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents deventCurrent As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents pduIcon As System.Windows.Forms.DataGridViewImageColumn
+    Friend WithEvents pduId As System.Windows.Forms.DataGridViewTextBoxColumn
+
+End Class
