@@ -135,7 +135,7 @@ Public Class CurrentAccount
                                            curBankcah.getKwhEnergy(), curBankcah.getKwhEce(),
                                            curBankcah.getKwhVoltage())
 
-            hisRows = daoBankCaHis.getItemsByMacBank(mac.TrimEnd("_"c), bank)
+            hisRows = daoBankCaHis.getItemsByMacBank(mac.Remove(mac.Length - "_kwh".Length), bank)
             For Each bankcah As BankCAHistory In hisRows
                 daoBankCaHis.updateBankKwhById(bankcah.getId(), bankcah.getTimeStamp(),
                                                curBankcah.getKwhEnergy(), curBankcah.getKwhEce(),
@@ -163,7 +163,7 @@ Public Class CurrentAccount
                 deltaEce = curBankcah.getKwhEce() - prevBankcah.getKwhEce()
             End If
 
-            daoBankCaRes.addKwh2Host(deltaKwh, deltaEce, mac.TrimEnd("_"c), ip, bank, d.Year, d.Month, d.Day)
+            daoBankCaRes.addKwh2Host(deltaKwh, deltaEce, mac.Remove(mac.Length - "_kwh".Length), ip, bank, d.Year, d.Month, d.Day)
         Catch ex As Exception
 
         End Try

@@ -40,8 +40,9 @@ Public Class Form1
                 "", "", ""}
 
     ''' <summary>
-    ''' Paired index by index with gszAdmSQL_MySQL: 1 leading empty entry, 9 statements and 9
-    ''' trailing empty entries make 19. Adding a statement here means adding an entry there too, or
+    ''' Paired index by index with gszAdmSQL_MySQL: 1 leading empty entry, 10 statements and 8
+    ''' trailing empty entries make 19. Dropping the current database leaves none selected, hence
+    ''' the USE. Adding a statement here means adding an entry there too, or
     ''' _setMySQL stops with MSG_DB_INVALID_1.
     ''' </summary>
     Private gszDbSQL_MySQL() As String = _
@@ -49,20 +50,90 @@ Public Class Form1
             "SET SQL_MODE='NO_AUTO_VALUE_ON_ZERO';", _
             "DROP DATABASE IF EXISTS `$database$`; ", _
             "CREATE DATABASE `$database$` character set utf8; ", _
+            "USE `$database$`;", _
             "DROP TABLE IF EXISTS tbsysid;", _
             "CREATE TABLE `tbsysid` (`id` int(11) NOT NULL default '0') engine=InnoDB DEFAULT CHARSET=utf8;", _
             "DROP TABLE IF EXISTS tbversion;", _
             "CREATE TABLE `tbversion` (`version` varchar(10) default NULL) engine=InnoDB DEFAULT CHARSET=utf8;", _
             "INSERT INTO tbsysid (`id`) VALUES (0);", _
             "INSERT INTO tbversion (`version`) VALUES ('1.0.0.0');", _
-            "", "", "", "", "", "", "", "", ""}
+            "", "", "", "", "", "", "", ""}
 
     ''' <summary>
     ''' Runs after the paired loop in _setMySQL, one entry per command. A failure is reported by its
     ''' 1-based position.
     ''' </summary>
     Private gszInitSQL_MySQL() As String = _
-            {"", "", ""}
+            {"CREATE TABLE `DatabaseInfo` (id int NOT NULL auto_increment, " & _
+                "dbVersion varchar(20) NOT NULL, PRIMARY KEY (id)) engine=InnoDB DEFAULT CHARSET=utf8;", _
+            "INSERT INTO `DatabaseInfo` (dbVersion) VALUES ('1.5.65');", _
+            "CREATE TABLE `devices` (ID int NOT NULL auto_increment, MAC varchar(32), " & _
+                "IP varchar(64), GROUPNAME varchar(255), STATUS varchar(32), FORCE_UPDATE int, " & _
+                "HOSTNAME varchar(255), VER_FW varchar(64), MODEL varchar(64), MAX_CURRENT int, " & _
+                "VOLTAGE int, DEV_WARNING int, DEV_CRITICAL int, COMMUNITY varchar(64), " & _
+                "LOCATION varchar(255), CONTACT varchar(255), PREV_STATUS varchar(32), " & _
+                "TRAP_DEST varchar(255), SYSLOG_DEST varchar(255), TEMPERATURE int, HUMIDITY int, " & _
+                "TEMP_LOW int, TEMP_HIGH int, HUMI_LOW int, HUMI_HIGH int, CURRENT int, KWH_VOLTAGE int, " & _
+                "KWH_FREQUENCY int, KWH_POWERFACTOR int, KWH_ACTIVEPOWER int, KWH_APPARENTPOWER int, " & _
+                "KWH_ENERGY int, KWH_CURRENT int, KWH_SUBTOTAL int, KWH_ECER int, KWH_ENERGY_INIT int, " & _
+                "PRIMARY KEY (ID)) engine=InnoDB DEFAULT CHARSET=utf8;", _
+            "CREATE TABLE `Groups` (id int NOT NULL auto_increment, groupname varchar(255) NOT NULL, " & _
+                "PRIMARY KEY (id), UNIQUE KEY (groupname)) engine=InnoDB DEFAULT CHARSET=utf8;", _
+            "CREATE TABLE `BankCurrents` (id int NOT NULL auto_increment, mac varchar(32), bank int, " & _
+                "stamp datetime, bankcurrent int, bankwarning int, bankcritical int, bankvoltage int, " & _
+                "bankmodelname varchar(64), bankmodelno varchar(64), bankidentify varchar(64), " & _
+                "banknumber int, bankstatus varchar(32), PRIMARY KEY (id), " & _
+                "UNIQUE KEY (mac, bank)) engine=InnoDB DEFAULT CHARSET=utf8;", _
+            "CREATE TABLE `h1_plug_current` (Id int NOT NULL auto_increment, Mac varchar(32), " & _
+                "Bank int, PlugOffset int, TimeStamp datetime, Plug1Current int, " & _
+                "Plug1Status varchar(32), Plug1Config varchar(64), Plug2Current int, " & _
+                "Plug2Status varchar(32), Plug2Config varchar(64), Plug3Current int, " & _
+                "Plug3Status varchar(32), Plug3Config varchar(64), Plug4Current int, " & _
+                "Plug4Status varchar(32), Plug4Config varchar(64), Plug5Current int, " & _
+                "Plug5Status varchar(32), Plug5Config varchar(64), Plug6Current int, " & _
+                "Plug6Status varchar(32), Plug6Config varchar(64), Plug7Current int, " & _
+                "Plug7Status varchar(32), Plug7Config varchar(64), Plug8Current int, " & _
+                "Plug8Status varchar(32), Plug8Config varchar(64), " & _
+                "PRIMARY KEY (Id)) engine=InnoDB DEFAULT CHARSET=utf8;", _
+            "CREATE TABLE `bank_ca_history` (id int NOT NULL auto_increment, mac varchar(32), " & _
+                "bank int, timestamp datetime(3), bank_current int, temperature int, humidity int, " & _
+                "kwh_energy int, kwh_ece int, kwh_voltage int, " & _
+                "PRIMARY KEY (id)) engine=InnoDB DEFAULT CHARSET=utf8;", _
+            "CREATE TABLE `plugs_history` (id int NOT NULL auto_increment, mac varchar(32), " & _
+                "bank int, plug_offset int, time_stamp datetime(3), plug_1_ca int, plug_2_ca int, " & _
+                "plug_3_ca int, plug_4_ca int, plug_5_ca int, plug_6_ca int, plug_7_ca int, " & _
+                "plug_8_ca int, PRIMARY KEY (id)) engine=InnoDB DEFAULT CHARSET=utf8;", _
+            "CREATE TABLE `plugs_history_log` (id int NOT NULL auto_increment, mac varchar(32), " & _
+                "bank int, plug_offset int, time_stamp datetime(3), plug_1_ca int, plug_2_ca int, " & _
+                "plug_3_ca int, plug_4_ca int, plug_5_ca int, plug_6_ca int, plug_7_ca int, " & _
+                "plug_8_ca int, PRIMARY KEY (id)) engine=InnoDB DEFAULT CHARSET=utf8;", _
+            "CREATE TABLE `tPlugCaResults` (plugcx_id int NOT NULL auto_increment, mac varchar(32), " & _
+                "ip varchar(64), bank int, plug_offset int, year int, month int, day int, " & _
+                "plug1_cxdegree bigint, plug2_cxdegree bigint, plug3_cxdegree bigint, " & _
+                "plug4_cxdegree bigint, plug5_cxdegree bigint, plug6_cxdegree bigint, " & _
+                "plug7_cxdegree bigint, plug8_cxdegree bigint, " & _
+                "PRIMARY KEY (plugcx_id)) engine=InnoDB DEFAULT CHARSET=utf8;", _
+            "CREATE TABLE `group_ca_result` (id int NOT NULL auto_increment, gid int, year int, " & _
+                "month int, day int, group_cxdegree bigint, " & _
+                "PRIMARY KEY (id)) engine=InnoDB DEFAULT CHARSET=utf8;", _
+            "CREATE TABLE `eventlog` (id int NOT NULL auto_increment, mac varchar(32), " & _
+                "ip varchar(64), hostname varchar(255), bank int, plug int, timestamp datetime, " & _
+                "description varchar(1024), current int, event int, " & _
+                "PRIMARY KEY (id)) engine=InnoDB DEFAULT CHARSET=utf8;", _
+            "CREATE TABLE `eventmailqueue` (id int NOT NULL auto_increment, eid int, " & _
+                "recipient varchar(255), subject varchar(255), content text, " & _
+                "PRIMARY KEY (id)) engine=InnoDB DEFAULT CHARSET=utf8;", _
+            "CREATE TABLE `atsinfo` (id int NOT NULL auto_increment, mac varchar(32), " & _
+                "status varchar(32), primary_input int, input_a_id varchar(32), input_b_id varchar(32), " & _
+                "threshold_1 int, threshold_2 int, model_name varchar(64), model_number varchar(64), " & _
+                "PRIMARY KEY (id)) engine=InnoDB DEFAULT CHARSET=utf8;", _
+            "CREATE TABLE `users` (id int NOT NULL auto_increment, username varchar(64) NOT NULL, " & _
+                "password varchar(64), enable tinyint(1), " & _
+                "PRIMARY KEY (id)) engine=InnoDB DEFAULT CHARSET=utf8;", _
+            "INSERT INTO `users` (username, password, enable) VALUES ('admin', 'f6fdffe48c908deb0f4c3bd36c032e72', 1);", _
+            "CREATE TABLE `userperms` (id int NOT NULL auto_increment, " & _
+                "username varchar(64) NOT NULL, groupname varchar(255) NOT NULL, permission int, " & _
+                "PRIMARY KEY (id)) engine=InnoDB DEFAULT CHARSET=utf8;"}
 
     ''' <summary>
     ''' Paired index by index with gszDbSQL_DropMSSQL: 3 + 9 + 7 statements make 19, matching the 2
@@ -424,7 +495,7 @@ Public Class Form1
     End Sub
 
     Private Sub rdxModeDbTable_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdxModeDbTable.CheckedChanged
-        If (rdxModeDbTable.Enabled) Then
+        If (rdxModeDbTable.Checked) Then
             txtGeneralRetype.Enabled = False
             gboxAdmAcct.Enabled = False
         End If
@@ -432,12 +503,14 @@ Public Class Form1
 
     ''' <summary>
     ''' Returns Nothing on success or the exception message on failure; every caller tests IsNot
-    ''' Nothing. Both the SQL Server and MySQL paths use it.
+    ''' Nothing. Both the SQL Server and MySQL paths use it. The empty entries that keep the arrays
+    ''' paired are not sent.
     ''' </summary>
     Private Function _setupSingleMySQLCmd(ByRef con As OdbcConnection, ByVal cmdString As String) As String
         Dim cmd As OdbcCommand
         Dim errmsg As String
 
+        If (cmdString.Length = 0) Then Return Nothing
         Try
             cmd = con.CreateCommand()
             cmd.CommandText = cmdString
@@ -451,6 +524,17 @@ Public Class Form1
 
 ErrOut:
         Return errmsg
+    End Function
+
+    ''' <summary>
+    ''' Puts the values typed in into the placeholders of the MySQL arrays. The program's account
+    ''' is the '%' one that _setupMySQL grants the database to; _prefix_ gives the tb of tbsysid.
+    ''' </summary>
+    Private Function _fillMySQLCmd(ByVal sz As String) As String
+        Return sz.Replace("$database$", _quoteMySQLName(txtDatabaseName.Text)) _
+                 .Replace("$username$", _quoteMySQLString(txtGeneralAcct.Text)) _
+                 .Replace("$account$_host$", "%") _
+                 .Replace("_prefix_", "tb")
     End Function
 
     ''' <summary>
@@ -783,6 +867,7 @@ ErrOut:
         Dim errmsg As String
         Dim i As Integer
         Dim j As Integer
+        Dim admConnection As OdbcConnection = Nothing
 
         strConnectString = _
             String.Format("DRIVER={0};" + _
@@ -820,10 +905,24 @@ ErrOut:
             drop_table_cmd = chkDropTable.Checked
         End If
 
+        ' The GRANTs need the administrator: they go over its connection in the mode that has one,
+        ' and are left out in the tables-only mode.
+        If (rdxModeAcctDb.Checked) Then
+            admConnection = New OdbcConnection(String.Format("DRIVER={0};SERVER={1};UID={2};PWD={3}", _
+                getMySQLOdbcDriverName(), txtServerName.Text, txtAdminName.Text, txtAdminPass.Text))
+            Try
+                admConnection.Open()
+            Catch ex As Exception
+                MsgBox(m_translator.LoadResourceString("MSG_DB_CONNECT") + vbCrLf + ex.Message, MsgBoxStyle.Critical)
+                sqlConnection1.Close()
+                Return -1
+            End Try
+        End If
+
         ' For each i the gszDbSQL_MySQL entry runs first, then the matching gszAdmSQL_MySQL entry.
         For i = 0 To gszAdmSQL_MySQL.Length - 1
             If (drop_table_cmd) Then
-                sz = gszDbSQL_MySQL(i)
+                sz = _fillMySQLCmd(gszDbSQL_MySQL(i))
                 errmsg = _setupSingleMySQLCmd(sqlConnection1, sz)
                 If (errmsg IsNot Nothing) Then
                     MsgBox(m_translator.LoadResourceString("MSG_SQL_MSSQL") + vbCrLf + errmsg, MsgBoxStyle.Critical)
@@ -832,17 +931,21 @@ ErrOut:
                 End If
             End If
 
-            sz = gszAdmSQL_MySQL(i)
-            errmsg = _setupSingleMySQLCmd(sqlConnection1, sz)
-            If (errmsg IsNot Nothing) Then
-                MsgBox(m_translator.LoadResourceString("MSG_SQL_MSSQL") + vbCrLf + errmsg, MsgBoxStyle.Critical)
-                sqlConnection1.Close()
-                Return -1
+            If (admConnection IsNot Nothing) Then
+                sz = _fillMySQLCmd(gszAdmSQL_MySQL(i))
+                errmsg = _setupSingleMySQLCmd(admConnection, sz)
+                If (errmsg IsNot Nothing) Then
+                    MsgBox(m_translator.LoadResourceString("MSG_SQL_MSSQL") + vbCrLf + errmsg, MsgBoxStyle.Critical)
+                    admConnection.Close()
+                    sqlConnection1.Close()
+                    Return -1
+                End If
             End If
         Next
+        If (admConnection IsNot Nothing) Then admConnection.Close()
 
         For j = 0 To gszInitSQL_MySQL.Length - 1
-            sz = gszInitSQL_MySQL(j)
+            sz = _fillMySQLCmd(gszInitSQL_MySQL(j))
             errmsg = _setupSingleMySQLCmd(sqlConnection1, sz)
             If (errmsg IsNot Nothing) Then
                 MsgBox(m_translator.LoadResourceString("MSG_SQL_STEP").Replace("%index%", (j + 1).ToString()) + vbCrLf + errmsg, MsgBoxStyle.Critical)

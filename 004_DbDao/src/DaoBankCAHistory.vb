@@ -1528,7 +1528,7 @@ Public Class DaoBankCAHistory
             ' example, three macs with readings in range give three ReportValue entries.
             cmd.CommandText = "SELECT mac, " + statSel + "FROM " + tablename + " WHERE timestamp BETWEEN ? AND ? AND " + statField + " IS NOT NULL GROUP BY mac ORDER BY " + statSel
             If descend = True Then
-                cmd.CommandText = cmd.CommandText + " ORDER BY timestamp DESC"
+                cmd.CommandText = cmd.CommandText + " DESC"
             End If
             cmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = after
             cmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = before
@@ -1536,14 +1536,14 @@ Public Class DaoBankCAHistory
         ElseIf System.DateTime.Compare(before, defaultDate) > 0 And System.DateTime.Compare(after, defaultDate) = 0 Then
             cmd.CommandText = "SELECT mac, " + statSel + "FROM " + tablename + " WHERE timestamp <= ? AND " + statField + " IS NOT NULL GROUP BY mac ORDER BY " + statSel
             If descend = True Then
-                cmd.CommandText = cmd.CommandText + " ORDER BY timestamp DESC"
+                cmd.CommandText = cmd.CommandText + " DESC"
             End If
             cmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = before
             ' if after date is given but before date is default (not given)
         ElseIf System.DateTime.Compare(after, defaultDate) > 0 And System.DateTime.Compare(before, defaultDate) = 0 Then
             cmd.CommandText = "SELECT mac, " + statSel + "FROM " + tablename + " WHERE timestamp >= ? AND " + statField + " IS NOT NULL GROUP BY mac ORDER BY " + statSel
             If descend = True Then
-                cmd.CommandText = cmd.CommandText + " ORDER BY timestamp DESC"
+                cmd.CommandText = cmd.CommandText + " DESC"
             End If
             cmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = after
         Else

@@ -137,7 +137,7 @@ Public Class DaoBankCurrent
         Dim cmd As OdbcCommand = db.CreateCommand()
         ' The parameters are positional, so fillPersistStatementFields must add them in exactly
         ' the order of the ? marks in PERSIST_FIELDS.
-        cmd.CommandText = "UPDATE " + TABLE_NAME + " SET " + PERSIST_FIELDS
+        cmd.CommandText = "REPLACE INTO " + TABLE_NAME + " SET " + PERSIST_FIELDS
         fillPersistStatementFields(item, cmd.Parameters)
 
         ' do the insert or update
@@ -146,7 +146,7 @@ Public Class DaoBankCurrent
             cmd.ExecuteNonQuery()
             ' baseMacBank takes db.lock itself, so this call nests a second lock inside the one
             ' persist already holds. The result is the id of the row matching the item's mac and
-            ' bank, or -1 if the UPDATE throws or no such row exists.
+            ' bank, or -1 if the REPLACE throws or no such row exists.
             retval = baseMacBank(item.getMac, item.getBank)
         Catch Exc As Exception
         End Try

@@ -18,12 +18,12 @@ Public Class DaoEventLog
   ''' This text is placed where the column list goes in every SELECT. populateItem reads by
   ''' position, so it must yield the ten columns in FID to FEVENT order.
   ''' </summary>
-  Private eventlogView As String = "v_eventlog"
+  Private eventlogView As String = "id, mac, ip, hostname, bank, plug, timestamp, description, current, event"
   ''' <summary>
   ''' Appended right after the table name in INSERT. Its placeholders must match, in number and
   ''' order, the nine parameters populateItemParams adds.
   ''' </summary>
-  Private eventlogInsertView As String = "v_eventlog"
+  Private eventlogInsertView As String = "(mac, ip, hostname, bank, plug, timestamp, description, current, event) VALUES (?,?,?,?,?,?,?,?,?)"
 
   ' -- field positions
   Private FID As Integer = 0
@@ -137,7 +137,7 @@ Public Class DaoEventLog
     cDBP.lock(600)
     Dim dc As System.Data.Odbc.OdbcCommand = cDBP.CreateCommand
 
-    dc.CommandText = "SELECT id FROM " & eventlogTable & " WHERE [mac]=?"
+    dc.CommandText = "SELECT id FROM " & eventlogTable & " WHERE mac=?"
     dc.Parameters.Add(String.Empty, stringType).Value = mac
 
     Dim rs As OdbcDataReader
@@ -188,7 +188,7 @@ Public Class DaoEventLog
   Public Sub removeAt(ByVal id As Integer)
     cDBP.lock(600)
     Dim dc As System.Data.Odbc.OdbcCommand = cDBP.CreateCommand
-    dc.CommandText = "DELETE FROM " & eventlogTable & " WHERE [id]=?"
+    dc.CommandText = "DELETE FROM " & eventlogTable & " WHERE id=?"
     dc.Parameters.Add(String.Empty, System.Data.Odbc.OdbcType.Int).Value = id
     Try
       dc.ExecuteNonQuery()
@@ -203,7 +203,7 @@ Public Class DaoEventLog
   Public Sub removeItemByMac(ByVal mac As String)
     cDBP.lock(600)
     Dim dc As System.Data.Odbc.OdbcCommand = cDBP.CreateCommand
-    dc.CommandText = "DELETE FROM " & eventlogTable & " WHERE [mac]=?"
+    dc.CommandText = "DELETE FROM " & eventlogTable & " WHERE mac=?"
     dc.Parameters.Add(String.Empty, stringType).Value = mac
     Try
       dc.ExecuteNonQuery()
@@ -222,7 +222,7 @@ Public Class DaoEventLog
     Dim dc As System.Data.Odbc.OdbcCommand = cDBP.CreateCommand
     dc.CommandText = "SELECT " & eventlogView & _
                       " FROM " & eventlogTable & _
-                      " WHERE [id]=?"
+                      " WHERE id=?"
     dc.Parameters.Add(String.Empty, System.Data.Odbc.OdbcType.Int).Value = id
     Dim dr As OdbcDataReader
     Try
@@ -245,7 +245,7 @@ Public Class DaoEventLog
     Dim dc As System.Data.Odbc.OdbcCommand = cDBP.CreateCommand()
     dc.CommandText = "SELECT " & eventlogView & _
                       " FROM " & eventlogTable & _
-                      " WHERE [mac]=?"
+                      " WHERE mac=?"
     dc.Parameters.Add(String.Empty, stringType).Value = mac
 
     Dim dr As OdbcDataReader
@@ -271,7 +271,7 @@ Public Class DaoEventLog
     Dim dc As System.Data.Odbc.OdbcCommand = cDBP.CreateCommand()
     dc.CommandText = "SELECT " & eventlogView & _
                       " FROM " & eventlogTable & _
-                      " WHERE [mac]=? AND [bank]=?"
+                      " WHERE mac=? AND bank=?"
     dc.Parameters.Add(String.Empty, stringType).Value = mac
     dc.Parameters.Add(String.Empty, System.Data.Odbc.OdbcType.Int).Value = bank
 
@@ -294,7 +294,7 @@ Public Class DaoEventLog
   Public Sub DeleteAllForMac(ByVal mac As String)
     cDBP.lock(600)
     Dim dc As System.Data.Odbc.OdbcCommand = cDBP.CreateCommand
-    dc.CommandText = "DELETE FROM " & eventlogTable & " WHERE [mac]=?"
+    dc.CommandText = "DELETE FROM " & eventlogTable & " WHERE mac=?"
     dc.Parameters.Add(String.Empty, stringType).Value = mac
     Try
       dc.ExecuteNonQuery()
@@ -306,7 +306,7 @@ Public Class DaoEventLog
   Public Sub DeleteAllForMacBank(ByVal mac As String, ByVal bank As Integer)
     cDBP.lock(600)
     Dim dc As System.Data.Odbc.OdbcCommand = cDBP.CreateCommand
-    dc.CommandText = "DELETE FROM " & eventlogTable & " WHERE [mac]=? AND [bank]=?"
+    dc.CommandText = "DELETE FROM " & eventlogTable & " WHERE mac=? AND bank=?"
     dc.Parameters.Add(String.Empty, stringType).Value = mac
     dc.Parameters.Add(String.Empty, System.Data.Odbc.OdbcType.Int).Value = bank
     Try
@@ -322,7 +322,7 @@ Public Class DaoEventLog
   Public Sub DeleteBeforeDateForMac(ByVal mac As String, ByVal before As Date)
     cDBP.lock(600)
     Dim dc As System.Data.Odbc.OdbcCommand = cDBP.CreateCommand
-    dc.CommandText = "DELETE FROM " & eventlogTable & " WHERE [mac]=? AND [timestamp]<?"
+    dc.CommandText = "DELETE FROM " & eventlogTable & " WHERE mac=? AND timestamp<?"
     dc.Parameters.Add(String.Empty, stringType).Value = mac
     dc.Parameters.Add(String.Empty, System.Data.Odbc.OdbcType.DateTime).Value = before
     Try
@@ -338,7 +338,7 @@ Public Class DaoEventLog
   Public Sub DeleteAfterDateForMac(ByVal mac As String, ByVal after As Date)
     cDBP.lock(600)
     Dim dc As System.Data.Odbc.OdbcCommand = cDBP.CreateCommand
-    dc.CommandText = "DELETE FROM " & eventlogTable & " WHERE [mac]=? AND [timestamp]>?"
+    dc.CommandText = "DELETE FROM " & eventlogTable & " WHERE mac=? AND timestamp>?"
     dc.Parameters.Add(String.Empty, stringType).Value = mac
     dc.Parameters.Add(String.Empty, System.Data.Odbc.OdbcType.DateTime).Value = after
     Try
@@ -354,7 +354,7 @@ Public Class DaoEventLog
   Public Sub DeleteFromToDateForMac(ByVal mac As String, ByVal d_from As Date, ByVal d_to As Date)
     cDBP.lock(600)
     Dim dc As System.Data.Odbc.OdbcCommand = cDBP.CreateCommand
-    dc.CommandText = "DELETE FROM " & eventlogTable & " WHERE [mac]=? AND [timestamp] BETWEEN ? AND ?"
+    dc.CommandText = "DELETE FROM " & eventlogTable & " WHERE mac=? AND timestamp BETWEEN ? AND ?"
     dc.Parameters.Add(String.Empty, stringType).Value = mac
     dc.Parameters.Add(String.Empty, System.Data.Odbc.OdbcType.DateTime).Value = d_from
     dc.Parameters.Add(String.Empty, System.Data.Odbc.OdbcType.DateTime).Value = d_to
@@ -382,7 +382,7 @@ Public Class DaoEventLog
       Dim strSQL As String
       strSQL = "SELECT " & eventlogView & _
                       " FROM " & eventlogTable & _
-                      " WHERE [mac]=? AND [timestamp] BETWEEN ? AND ?"
+                      " WHERE mac=? AND timestamp BETWEEN ? AND ?"
       dc.CommandText = strSQL
       dc.Parameters.Add(String.Empty, stringType).Value = mac
       ' after is bound first because it fills the lower end of BETWEEN.
@@ -392,7 +392,7 @@ Public Class DaoEventLog
       Dim strSQL As String
       strSQL = "SELECT " & eventlogView & _
                       " FROM " & eventlogTable & _
-                      " WHERE [mac]=? AND [timestamp] <= ?"
+                      " WHERE mac=? AND timestamp <= ?"
       dc.CommandText = strSQL
       dc.Parameters.Add(String.Empty, stringType).Value = mac
       dc.Parameters.Add(String.Empty, System.Data.Odbc.OdbcType.DateTime).Value = before
@@ -400,7 +400,7 @@ Public Class DaoEventLog
       Dim strSQL As String
       strSQL = "SELECT " & eventlogView & _
                       " FROM " & eventlogTable & _
-                      " WHERE [mac]=? AND [timestamp] >= ?"
+                      " WHERE mac=? AND timestamp >= ?"
       dc.CommandText = strSQL
       dc.Parameters.Add(String.Empty, stringType).Value = mac
       dc.Parameters.Add(String.Empty, System.Data.Odbc.OdbcType.DateTime).Value = after
@@ -440,7 +440,7 @@ Public Class DaoEventLog
       Dim strSQL As String
       strSQL = "SELECT " & eventlogView & _
                       " FROM " & eventlogTable & _
-                      " WHERE [mac]=? AND [bank]=? AND [timestamp] BETWEEN ? AND ?"
+                      " WHERE mac=? AND bank=? AND timestamp BETWEEN ? AND ?"
       dc.CommandText = strSQL
       dc.Parameters.Add(String.Empty, stringType).Value = mac
       ' bank is bound second, matching its placeholder between mac and the dates.
@@ -451,7 +451,7 @@ Public Class DaoEventLog
       Dim strSQL As String
       strSQL = "SELECT " & eventlogView & _
                       " FROM " & eventlogTable & _
-                      " WHERE [mac]=? AND [bank]=? AND [timestamp] <= ?"
+                      " WHERE mac=? AND bank=? AND timestamp <= ?"
       dc.CommandText = strSQL
       dc.Parameters.Add(String.Empty, stringType).Value = mac
       dc.Parameters.Add(String.Empty, System.Data.Odbc.OdbcType.Int).Value = bank
@@ -460,7 +460,7 @@ Public Class DaoEventLog
       Dim strSQL As String
       strSQL = "SELECT " & eventlogView & _
                       " FROM " & eventlogTable & _
-                      " WHERE [mac]=? AND [bank]=? AND [timestamp] >= ?"
+                      " WHERE mac=? AND bank=? AND timestamp >= ?"
       dc.CommandText = strSQL
       dc.Parameters.Add(String.Empty, stringType).Value = mac
       dc.Parameters.Add(String.Empty, System.Data.Odbc.OdbcType.Int).Value = bank

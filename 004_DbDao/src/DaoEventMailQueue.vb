@@ -16,12 +16,12 @@ Public Class DaoEventMailQueue
   ''' <summary>
   ''' Used as the column list in SELECT. It must yield the five columns in FID to FCONTENT order.
   ''' </summary>
-  Private eventmenqueueView As String = "v_eventmailqueue"
+  Private eventmenqueueView As String = "id, eid, recipient, subject, content"
   ''' <summary>
   ''' Appended after the table name in INSERT. Its placeholders must take eid, recipient, subject
   ''' and content in that order.
   ''' </summary>
-  Private eventmailqueueView As String = "eventmailqueue"
+  Private eventmailqueueView As String = "(eid, recipient, subject, content) VALUES (?,?,?,?)"
 
   ' -- field positions
   Private FID As Integer = 0
@@ -105,7 +105,7 @@ Public Class DaoEventMailQueue
     cDBP.lock(600)
     Dim dc As System.Data.Odbc.OdbcCommand = cDBP.CreateCommand
 
-    dc.CommandText = "SELECT [id] FROM " & eventmailqueueTable & " WHERE [eid]=? AND [recipient]=?"
+    dc.CommandText = "SELECT id FROM " & eventmailqueueTable & " WHERE eid=? AND recipient=?"
     dc.Parameters.Add(String.Empty, System.Data.Odbc.OdbcType.Int).Value = eid
     dc.Parameters.Add(String.Empty, Me.stringType).Value = recipient
 
@@ -150,7 +150,7 @@ Public Class DaoEventMailQueue
   Public Sub removeAt(ByVal id As Integer)
     cDBP.lock(600)
     Dim dc As System.Data.Odbc.OdbcCommand = cDBP.CreateCommand
-    dc.CommandText = "DELETE FROM " & eventmailqueueTable & " WHERE [id]=?"
+    dc.CommandText = "DELETE FROM " & eventmailqueueTable & " WHERE id=?"
     dc.Parameters.Add(String.Empty, System.Data.Odbc.OdbcType.Int).Value = id
     Try
       dc.ExecuteNonQuery()
@@ -166,7 +166,7 @@ Public Class DaoEventMailQueue
   Public Sub removeItemByEid(ByVal eid As String)
     cDBP.lock(600)
     Dim dc As System.Data.Odbc.OdbcCommand = cDBP.CreateCommand
-    dc.CommandText = "DELETE FROM " & eventmailqueueTable & " WHERE [eid]=?"
+    dc.CommandText = "DELETE FROM " & eventmailqueueTable & " WHERE eid=?"
     dc.Parameters.Add(String.Empty, System.Data.Odbc.OdbcType.Int).Value = eid
     Try
       dc.ExecuteNonQuery()
@@ -186,7 +186,7 @@ Public Class DaoEventMailQueue
     Dim dr As OdbcDataReader
     dc.CommandText = "SELECT " & eventmenqueueView & _
                       " FROM " & eventmailqueueTable & _
-                      " WHERE [id]=?"
+                      " WHERE id=?"
     dc.Parameters.Add(String.Empty, System.Data.Odbc.OdbcType.Int).Value = id
 
     Try

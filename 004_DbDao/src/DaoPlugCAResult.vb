@@ -6,7 +6,12 @@ Public Class DaoPlugCAResult
 
     Private dbp As OdbcConnectionWrapper
     Private TableName As String = "tPlugCaResults"
-    Private bd As String = "db"
+    ' The current database: the statements below name the table as bd.TableName.
+    Private ReadOnly Property bd As String
+        Get
+            Return dbp.Connection.Database
+        End Get
+    End Property
 
     Private Const dbInsert As String = "insert into "
     Private Const dbSelect As String = "select *  from "

@@ -16,7 +16,7 @@ Public Class DaoPlugCurrent
     ''' The order of this list fixes the I_ ordinals and what fillFromReader reads. Id comes back at
     ''' position 0 but is never written by persist.
     ''' </summary>
-    Private FLDS As String = "p.Id, m.Mac, p.Bank, p.PlugOffset, p.TimeStamp, p.Plug1Current, p.Plug1Status, p.Plug1Config, p.Plug2Current, p.Plug2Status, p.Plug2Config, p.Plug3Current, p.Plug3Status, p.Plug3Config, p.Plug4Current, p.Plug4Status, p.Plug4Config, p.Plug5Current, p.Plug5Status, p.Plug5Config, p.Plug6Current, p.Plug6Status, p.Plug6Config, p.Plug7Current, p.Plug7Status, p.Plug7Config, p.Plug8Current, p.Plug8Status, p.Plug8Config"
+    Private FLDS As String = "Id, Mac, Bank, PlugOffset, TimeStamp, Plug1Current, Plug1Status, Plug1Config, Plug2Current, Plug2Status, Plug2Config, Plug3Current, Plug3Status, Plug3Config, Plug4Current, Plug4Status, Plug4Config, Plug5Current, Plug5Status, Plug5Config, Plug6Current, Plug6Status, Plug6Config, Plug7Current, Plug7Status, Plug7Config, Plug8Current, Plug8Status, Plug8Config"
 
     ''' <summary>
     ''' Exactly 28 placeholders, one per column in the INSERT list of persist, and the trailing ")"
@@ -249,7 +249,7 @@ Public Class DaoPlugCurrent
         db.lock(600)
 
         Dim cmd As OdbcCommand = db.CreateCommand()
-        cmd.CommandText = "SELECT " + FLDS + " FROM " + TABLE_NAME + " p, unit m, h1_bankproperties b WHERE p.MacID = m.MacID AND p.BankID = b.BankID"
+        cmd.CommandText = "SELECT " + FLDS + " FROM " + TABLE_NAME
         Try
             Dim reader As OdbcDataReader = cmd.ExecuteReader()
             ' An exception on any row ends the loop, and the rows already added are still
