@@ -17,3 +17,40 @@ Enum RmRangeSelType As Integer
     DEVICE
     UNKNOWN
 End Enum
+
+Enum AccessType As Integer
+    DEACTIVATED = 0
+    READ = 1
+    READWRITE = 2
+End Enum
+
+' EasyModeForm.3.vb and EasyModeForm.4/.5.vb name the same display modes differently; each
+' alias is one mode: both dispatches (EasyModeForm.3.vb, updateGauges) call the same handler.
+Enum DisplayMode As Integer
+    NORMAL
+    CHARTS
+    ATS_INFO
+    ENERGY_CHART
+    CURRENT_CHART
+    COMBO_REQUEST = NORMAL
+    GT_TEMP = CHARTS
+    GT_HUMI = ATS_INFO
+    GT_KWH = ENERGY_CHART
+    ENERGY_GAUGE = CURRENT_CHART
+    GAUGE_STATUS_NORMAL = CURRENT_CHART
+    currency = NORMAL
+End Enum
+
+' In the order of the chart combo's items.
+Enum ChartMode As Integer
+    Current
+    Voltage
+    Energy
+End Enum
+
+' In the order of the graph combo's items (MainForm.5.vb).
+Enum GraphType As Integer
+    BankCurrent
+    Temperature
+    Humidity
+End Enum

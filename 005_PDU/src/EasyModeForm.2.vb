@@ -23,11 +23,11 @@ Partial Public Class EasyModeForm
         _translation = trans
         ' With Nothing, the chart list is left as it was rather than cleared.
         If _translation Is Nothing = False Then
-            Me.cbxChartName.Items.Clear()
+            Me.LanguageComboBox.Items.Clear()
             ' The item order fixes the SelectedIndex each chart name gets, 0 to 2.
-            Me.cbxChartName.Items.Add(_translation.LoadResourceString("MSG00920"))
-            Me.cbxChartName.Items.Add(_translation.LoadResourceString("MSG00925"))
-            Me.cbxChartName.Items.Add(_translation.LoadResourceString("MSG00930"))
+            Me.LanguageComboBox.Items.Add(_translation.LoadResourceString("MSG00920"))
+            Me.LanguageComboBox.Items.Add(_translation.LoadResourceString("MSG00925"))
+            Me.LanguageComboBox.Items.Add(_translation.LoadResourceString("MSG00930"))
 
         End If
     End Sub
@@ -40,7 +40,7 @@ Partial Public Class EasyModeForm
 
     Public Sub DrawCurrentLoadGauge(ByVal caption As String, ByVal max As Single, ByVal warning As Single, ByVal critical As Single, ByVal curval As Single, ByVal force As Boolean)
 
-        lblGaugeValue.Visible = True
+        LoadGaugeLabel.Visible = True
 
         Dim x0 As Point
         ' Create a new SMSoftCharts.Gauge object and update its properties:
@@ -48,8 +48,8 @@ Partial Public Class EasyModeForm
 
         With g
 
-            g.ImageWidth = pnlLoad.Width
-            g.ImageHeight = pnlLoad.Height
+            g.ImageWidth = PictureBox1.Width
+            g.ImageHeight = PictureBox1.Height
             ' "/" is floating division, and CInt rounds halves to even. A width of 401 gives
             ' 160.5, which becomes 160.
             Dim X As Integer = CInt(g.ImageWidth / 2 - 40)
@@ -77,11 +77,11 @@ Partial Public Class EasyModeForm
             g.CaptionText = caption
             g.CaptionPosition = New Point(x0.X - 45, x0.Y + 25)
             ' -----------------------------------------------------------------------------------
-            Me.lblGaugeValue.ForeColor = System.Drawing.Color.Brown
-            lblGaugeValue.Text = curval.ToString("n1") + "W"
+            Me.LoadGaugeLabel.ForeColor = System.Drawing.Color.Brown
+            LoadGaugeLabel.Text = curval.ToString("n1") + "W"
             ' Since radius <= height-120, x0.Y - radius - 60 is never negative here. A
             ' 300-pixel-high panel gives 240 - 160 - 60 = 20.
-            Me.lblGaugeValue.Location = New Point(Me.lblGaugeValue.Location.X, x0.Y - radius - 60)
+            Me.LoadGaugeLabel.Location = New Point(Me.LoadGaugeLabel.Location.X, x0.Y - radius - 60)
 
 
             '''' Base Arc
@@ -179,7 +179,7 @@ Partial Public Class EasyModeForm
         Dim canvas As Bitmap
         canvas = CType(g.DrawGauge, Bitmap)
         ' The copy belongs to the panel and outlives the disposal of canvas below.
-        pnlLoad.Image = New System.Drawing.Bitmap(CType(canvas, System.Drawing.Image))
+        PictureBox1.Image = New System.Drawing.Bitmap(CType(canvas, System.Drawing.Image))
         ' Dispose
         canvas.Dispose()
         canvas = Nothing
@@ -215,14 +215,14 @@ Partial Public Class EasyModeForm
         End If
 
 
-        lblGaugeValue.Visible = True
+        LoadGaugeLabel.Visible = True
 
         ' Create a new SMSoftCharts.Gauge object and update its properties:
         Dim g As New Gauge
 
 
-        g.ImageWidth = pnlLoad.Width
-        g.ImageHeight = pnlLoad.Height
+        g.ImageWidth = PictureBox1.Width
+        g.ImageHeight = PictureBox1.Height
 
         Dim X As Integer = CInt(g.ImageWidth / 2 - 40)
 
@@ -254,17 +254,17 @@ Partial Public Class EasyModeForm
         End If
 
         ' -----------------------------------------------------------------------------------
-        Me.lblGaugeValue.ForeColor = System.Drawing.Color.Brown
+        Me.LoadGaugeLabel.ForeColor = System.Drawing.Color.Brown
         If dtype = 0 Then
-            lblGaugeValue.Text = curval.ToString("n1") + "ÅF"
+            LoadGaugeLabel.Text = curval.ToString("n1") + "ÅF"
         Else
-            lblGaugeValue.Text = UtilClass.getUserTemperature(curval, TemperatureTransform).ToString("n1") + "MSG03161" + UtilClass.getUserTemperatureUnit(TemperatureTransform)
+            LoadGaugeLabel.Text = UtilClass.getUserTemperature(curval, TemperatureTransform).ToString("n1") + "MSG03161" + UtilClass.getUserTemperatureUnit(TemperatureTransform)
         End If
 
 
         ' With the smaller radius cap, a 300-pixel-high panel gives 240 - 140 - 60 = 40. Heights
         ' below about 220 put the label above the top edge.
-        Me.lblGaugeValue.Location = New Point(Me.lblGaugeValue.Location.X, x0.Y - radius - 60)
+        Me.LoadGaugeLabel.Location = New Point(Me.LoadGaugeLabel.Location.X, x0.Y - radius - 60)
 
 
         '''' Base Arc
@@ -396,7 +396,7 @@ Partial Public Class EasyModeForm
         ' Draw the gauge and copy the Bitmap to the Picture control.
         Dim canvas As Bitmap
         canvas = CType(g.DrawGauge, Bitmap)
-        pnlLoad.Image = New System.Drawing.Bitmap(CType(canvas, System.Drawing.Image))
+        PictureBox1.Image = New System.Drawing.Bitmap(CType(canvas, System.Drawing.Image))
         ' Dispose
         canvas.Dispose()
         canvas = Nothing
@@ -422,7 +422,7 @@ Partial Public Class EasyModeForm
             If grp Is Nothing Then Continue For
             ' Groups the user has no permission for are skipped along with all their devices. The
             ' device list only ever holds IPs from permitted groups.
-            If _mainForm.checkPerm(grp.getGroupname()) = False Then Continue For
+            If _mainForm.checkPerm(grp.getGroupname()) <= 0 Then Continue For
             ' now check if have permission
 
 

@@ -161,7 +161,7 @@ Partial Public Class EasyModeForm
 
             ' Results fill nine labels: today, month and all records, each as energy, carbon and
             ' cost.
-            lblTodayECERkWh.Text = FormatReading(kwh)
+            Label16.Text = FormatReading(kwh)
 
             UnitLabel.Text = FormatReading(gwh)
 
@@ -169,7 +169,7 @@ Partial Public Class EasyModeForm
 
             RangeLabel.Text = FormatReading(kwh_m)
 
-            lblMonthlyECERgkg.Text = FormatReading(gwh_m)
+            Label17.Text = FormatReading(gwh_m)
 
             SummaryLabel.Text = FormatReading(cost_m)
 
@@ -177,21 +177,21 @@ Partial Public Class EasyModeForm
 
             ErrorLabel.Text = FormatReading(gwh_1y)
 
-            lblYearlyECERCost.Text = FormatReading(cost_1y)
+            Label14.Text = FormatReading(cost_1y)
 
 
         Else
-            lblTodayECERkWh.Text = StringResolver.ResolveString(253123368)
+            Label16.Text = StringResolver.ResolveString(253123368)
             UnitLabel.Text = StringResolver.ResolveString(253123368)
             ValueLabel.Text = StringResolver.ResolveString(253123368)
 
             RangeLabel.Text = StringResolver.ResolveString(253123368)
-            lblMonthlyECERgkg.Text = StringResolver.ResolveString(253123368)
+            Label17.Text = StringResolver.ResolveString(253123368)
             SummaryLabel.Text = StringResolver.ResolveString(253123368)
 
             HintLabel.Text = StringResolver.ResolveString(253123368)
             ErrorLabel.Text = StringResolver.ResolveString(253123368)
-            lblYearlyECERCost.Text = StringResolver.ResolveString(253123368)
+            Label14.Text = StringResolver.ResolveString(253123368)
 
         End If
 
@@ -204,13 +204,13 @@ Partial Public Class EasyModeForm
         End If
 
         Dim dt1 As Date = DateTimePicker2.Value
-        Dim tm1 As Date = dtp_start_time.Value
+        Dim tm1 As Date = DateTimePicker1.Value
         ' The date comes from one picker and the time of day from another. Each picker contributes
         ' only its own part.
         Dim start_time As New Date(dt1.Year, dt1.Month, dt1.Day, tm1.Hour, tm1.Minute, tm1.Second)
 
         Dim dt2 As Date = DateTimePicker4.Value
-        Dim tm2 As Date = dtp_end_time.Value
+        Dim tm2 As Date = DateTimePicker3.Value
         Dim end_time As New Date(dt2.Year, dt2.Month, dt2.Day, tm2.Hour, tm2.Minute, tm2.Second)
 
         DrawBankChart(_mainForm.cur_mac, _mainForm.cur_pdu_bank, _selectedPeriod, start_time, end_time, True)
@@ -289,24 +289,24 @@ Partial Public Class EasyModeForm
         Dim pd_dt As Date = Date.Now()
         ' The default range is today from 00:00:00 to 23:59:59.
         Me.DateTimePicker2.Value = New Date(pd_dt.Year, pd_dt.Month, pd_dt.Day, 0, 0, 0)
-        Me.dtp_start_time.Value = New Date(pd_dt.Year, pd_dt.Month, pd_dt.Day, 0, 0, 0)
+        Me.DateTimePicker1.Value = New Date(pd_dt.Year, pd_dt.Month, pd_dt.Day, 0, 0, 0)
 
         Me.DateTimePicker4.Value = New Date(pd_dt.Year, pd_dt.Month, pd_dt.Day, 0, 0, 0)
-        Me.dtp_end_time.Value = New Date(pd_dt.Year, pd_dt.Month, pd_dt.Day, 23, 59, 59)
+        Me.DateTimePicker3.Value = New Date(pd_dt.Year, pd_dt.Month, pd_dt.Day, 23, 59, 59)
 
         RefreshDeviceCounts()
 
-        Me.lblTodayECERkWh.Text = StringResolver.ResolveString(253123368)
+        Me.Label16.Text = StringResolver.ResolveString(253123368)
         Me.UnitLabel.Text = StringResolver.ResolveString(253123368)
         Me.ValueLabel.Text = StringResolver.ResolveString(253123368)
         Me.RangeLabel.Text = StringResolver.ResolveString(253123368)
-        Me.lblMonthlyECERgkg.Text = StringResolver.ResolveString(253123368)
+        Me.Label17.Text = StringResolver.ResolveString(253123368)
         Me.SummaryLabel.Text = StringResolver.ResolveString(253123368)
         Me.HintLabel.Text = StringResolver.ResolveString(253123368)
         Me.ErrorLabel.Text = StringResolver.ResolveString(253123368)
-        Me.lblYearlyECERCost.Text = StringResolver.ResolveString(253123368)
+        Me.Label14.Text = StringResolver.ResolveString(253123368)
 
-        Me.lblCurrency.Text = _mainForm._sysConfig.getCurrency
+        Me.GaugeCaptionLabel.Text = _mainForm._sysConfig.getCurrency
 
         ' The refresh timer starts last, after all controls and labels are set.
         Me.RefreshTimer.Enabled = True
@@ -798,11 +798,11 @@ Partial Public Class EasyModeForm
         Next
 
         Dim dt1 As Date = DateTimePicker2.Value
-        Dim tm1 As Date = dtp_start_time.Value
+        Dim tm1 As Date = DateTimePicker1.Value
         Dim start_time As New Date(dt1.Year, dt1.Month, dt1.Day, tm1.Hour, tm1.Minute, tm1.Second)
 
         Dim dt2 As Date = DateTimePicker4.Value
-        Dim tm2 As Date = dtp_end_time.Value
+        Dim tm2 As Date = DateTimePicker3.Value
         Dim end_time As New Date(dt2.Year, dt2.Month, dt2.Day, tm2.Hour, tm2.Minute, tm2.Second)
 
         ' The chart uses the bank passed in, not cur_pdu_bank, so it follows whichever row is

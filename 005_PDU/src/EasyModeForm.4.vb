@@ -36,9 +36,9 @@ Partial Public Class EasyModeForm
         If b.Name = GetButton12.Name Then
             _displayMode = DisplayMode.GT_TEMP
             If _translation Is Nothing Then
-                _configKey = "Temperature(" & getUserTemperatureUnit(_mainForm.dc.getTemperatureTransform()) & ")"
+                _configKey = "Temperature(" & getUserTemperatureUnit(_mainForm._sysConfig.getTemperatureTransform()) & ")"
             Else
-                _configKey = _translation.LoadResourceString("str741") & "(" & getUserTemperatureUnit(_mainForm.dc.getTemperatureTransform()) & ")"
+                _configKey = _translation.LoadResourceString("str741") & "(" & getUserTemperatureUnit(_mainForm._sysConfig.getTemperatureTransform()) & ")"
             End If
             ' Temperature passes 125, the device's low and high limits, and the reading, with
             ' negative readings clamped to 0.

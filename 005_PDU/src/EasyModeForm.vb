@@ -47,6 +47,74 @@ Partial Public Class EasyModeForm
     Friend WithEvents lblEnergyMonthKwh As System.Windows.Forms.Label
     Friend WithEvents lblEnergyMonthKgs As System.Windows.Forms.Label
     Friend WithEvents lblEnergyMonthMoney As System.Windows.Forms.Label
+    Friend WithEvents TableLayoutPanel4 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents ContentLayoutPanel As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents HintLabel As System.Windows.Forms.Label
+    Friend WithEvents NoteLabel As System.Windows.Forms.Label
+    Friend WithEvents ErrorLabel As System.Windows.Forms.Label
+    Friend WithEvents GaugeCaptionLabel As System.Windows.Forms.Label
+    Friend WithEvents MinLabel As System.Windows.Forms.Label
+    Friend WithEvents MaxLabel As System.Windows.Forms.Label
+    Friend WithEvents TitleLabel As System.Windows.Forms.Label
+    Friend WithEvents InfoLabel As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents UnitLabel As System.Windows.Forms.Label
+    Friend WithEvents ValueLabel As System.Windows.Forms.Label
+    Friend WithEvents RangeLabel As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents SummaryLabel As System.Windows.Forms.Label
+    Friend WithEvents TableLayoutPanel2 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Panel10 As System.Windows.Forms.Panel
+    Friend WithEvents LoadGaugeLabel As System.Windows.Forms.Label
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents Panel9 As System.Windows.Forms.Panel
+    Friend WithEvents Button9 As System.Windows.Forms.Button
+    Friend WithEvents Button10 As System.Windows.Forms.Button
+    Friend WithEvents Button11 As System.Windows.Forms.Button
+    Friend WithEvents Button12 As System.Windows.Forms.Button
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents Button4 As System.Windows.Forms.Button
+    Friend WithEvents Button5 As System.Windows.Forms.Button
+    Friend WithEvents Button6 As System.Windows.Forms.Button
+    Friend WithEvents Button7 As System.Windows.Forms.Button
+    Friend WithEvents Button8 As System.Windows.Forms.Button
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents GaugeLayoutPanel As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents ListLayoutPanel As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents FlowGaugePanel As System.Windows.Forms.Panel
+    Friend WithEvents HeaderPanel As System.Windows.Forms.Panel
+    Friend WithEvents UnitComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents FooterPanel As System.Windows.Forms.Panel
+    Friend WithEvents ProfileComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents TempGaugePanel As System.Windows.Forms.Panel
+    Friend WithEvents ModeComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents PressureGaugePanel As System.Windows.Forms.Panel
+    Friend WithEvents ThemeComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents LinkLabel1 As System.Windows.Forms.LinkLabel
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox2 As System.Windows.Forms.ComboBox
+    Friend WithEvents Panel12 As System.Windows.Forms.Panel
+    Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
+    Friend WithEvents DataGridViewTextBoxColumn1 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents TableLayoutPanel5 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Panel5 As System.Windows.Forms.Panel
+    Friend WithEvents TableLayoutPanel3 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Panel11 As System.Windows.Forms.Panel
+    Friend WithEvents ZedGraphControl1 As ZedGraph.ZedGraphControl
+    Friend WithEvents Panel6 As System.Windows.Forms.Panel
+    Friend WithEvents LanguageComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents DateTimePicker3 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DateTimePicker4 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DateTimePicker1 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DateTimePicker2 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents RefreshTimer As System.Windows.Forms.Timer
 
     ' form components
     Private _mainForm As MainForm
@@ -126,5 +194,83 @@ Partial Public Class EasyModeForm
             MyBase.Dispose(disposing)
         End Try
     End Sub
+
+    ' The designer's controls under the names the code reads them by. The time pickers pair
+    ' with the date pickers beside them: DateTimePicker1 with 2 (start), 3 with 4 (stop).
+    Friend Function GetComboBox1() As System.Windows.Forms.ComboBox
+        Return ComboBox1
+    End Function
+
+    Friend Function GetComboBox2() As System.Windows.Forms.ComboBox
+        Return ComboBox2
+    End Function
+
+    Friend Function GetButton9() As System.Windows.Forms.Button
+        Return Button9
+    End Function
+
+    Friend Function GetButton10() As System.Windows.Forms.Button
+        Return Button10
+    End Function
+
+    Friend Function GetButton11() As System.Windows.Forms.Button
+        Return Button11
+    End Function
+
+    Friend Function GetButton12() As System.Windows.Forms.Button
+        Return Button12
+    End Function
+
+    Friend Function GetZedGraphControl1() As ZedGraph.ZedGraphControl
+        Return ZedGraphControl1
+    End Function
+
+    Friend Function GetRefreshTimer() As System.Windows.Forms.Timer
+        Return RefreshTimer
+    End Function
+
+    Friend Function GetThemeComboBox() As System.Windows.Forms.ComboBox
+        Return ThemeComboBox
+    End Function
+
+    Friend Function GetModeComboBox() As System.Windows.Forms.ComboBox
+        Return ModeComboBox
+    End Function
+
+    Friend Function GetUnitComboBox() As System.Windows.Forms.ComboBox
+        Return UnitComboBox
+    End Function
+
+    Friend Function GetProfileComboBox() As System.Windows.Forms.ComboBox
+        Return ProfileComboBox
+    End Function
+
+    Friend Function GetGaugePictureBox() As System.Windows.Forms.PictureBox
+        Return PictureBox1
+    End Function
+
+    Friend Function GetLoadGaugeLabel() As System.Windows.Forms.Label
+        Return LoadGaugeLabel
+    End Function
+
+    Friend Function GetDateTimePicker2() As System.Windows.Forms.DateTimePicker
+        Return DateTimePicker2
+    End Function
+
+    Friend Function GetDateTimePicker4() As System.Windows.Forms.DateTimePicker
+        Return DateTimePicker4
+    End Function
+
+    Friend Function GetStartTimePicker() As System.Windows.Forms.DateTimePicker
+        Return DateTimePicker1
+    End Function
+
+    Friend Function GetStopTimePicker() As System.Windows.Forms.DateTimePicker
+        Return DateTimePicker3
+    End Function
+
+    Friend Function GetLanguageComboBox() As System.Windows.Forms.ComboBox
+        Return LanguageComboBox
+    End Function
 
 End Class

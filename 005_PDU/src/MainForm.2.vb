@@ -26,7 +26,7 @@ Partial Public Class MainForm
         Me.Label30.Text = "-"
         Me.GetLabelSlot35().Text = "-"
 
-        Me.LabelWarning.Text = "-"
+        Me.InfoLabel7.Text = "-"
         Me.Label26.Text = "-"
 
         Me.Label232.Text = "-"
@@ -35,9 +35,9 @@ Partial Public Class MainForm
         Me.Label22.Text = "-"
         Me.GetLabel18().Text = "-"
         Me.GetLabel17().Text = "-"
-        Me.LabelVoltage.Text = "-"
+        Me.InfoLabel6.Text = "-"
 
-        Me.LabelBankIp.Visible = True
+        Me.InfoLabel8.Visible = True
         Me.GetLinkLabel37().Visible = False
 
         Me.GetRadioButton34().Checked = True
@@ -47,7 +47,7 @@ Partial Public Class MainForm
         Me.GetSplitContainer22().Panel1MinSize = 0
         Me.GetSplitContainer22().SplitterDistance = 0
 
-        Me.PanelOptions.Visible = False
+        Me.GetSplitContainer22.Panel1.Visible = False
         Me.GetComboBoxSlot41().SelectedIndex = 0
         Me.GetComboBoxSlot41().Enabled = False
 
@@ -81,15 +81,15 @@ Partial Public Class MainForm
         mac = dev.getMac()
 
         SetTextOrDefault(Me.Label8.Text, dev.getHostname(), "-")
-        SetTextOrDefault(Me.LabelDeviceIp.Text, ip, "-")
+        SetTextOrDefault(Me.InfoLabel3.Text, ip, "-")
         SetTextOrDefault(Me.LinkLabel1.Text, ip, "-")
-        If Me.LabelDeviceIp.Text = "-" Then
+        If Me.InfoLabel3.Text = "-" Then
             Me.LinkLabel1.Visible = False
-            Me.LabelDeviceIp.Visible = True
+            Me.InfoLabel3.Visible = True
         Else
             Me.LinkLabel1.Visible = True
-            Me.LabelDeviceIp.Visible = False
-            Me.LinkLabel1.Links.Item(0).LinkData = "http://" + Me.LabelDeviceIp.Text + "/"
+            Me.InfoLabel3.Visible = False
+            Me.LinkLabel1.Links.Item(0).LinkData = "http://" + Me.InfoLabel3.Text + "/"
         End If
 
         total_current = CInt(daoBankCurr.getTotalCurrentByMac(mac))
@@ -219,7 +219,7 @@ Partial Public Class MainForm
             Me.GetLabelSlot35().ForeColor = Color.Black
             Me.GetLabelSlot35().Text = "-"
 
-            SetTextOrDefault(Me.LabelWarning.Text, (bc.getBankWarning() / 10).ToString() + "A", "-")
+            SetTextOrDefault(Me.InfoLabel7.Text, (bc.getBankWarning() / 10).ToString() + "A", "-")
             SetTextOrDefault(Me.Label26.Text, (bc.getBankCritical() / 10).ToString() + "A", "-")
         Else    ' level is bank
             ' atis info
@@ -235,14 +235,14 @@ Partial Public Class MainForm
                 ' status
                 UpdateAtsInputs(ats.getInputAId(), ats.getInputBId(), ats.getStatus(), bc.getBankCurrent(), ats.getThreshold1(), ats.getThreshold2())
                 ' warning and critical
-                SetTextOrDefault(Me.LabelWarning.Text, (ats.getThreshold1() / 10).ToString() + "A", "-")
+                SetTextOrDefault(Me.InfoLabel7.Text, (ats.getThreshold1() / 10).ToString() + "A", "-")
                 SetTextOrDefault(Me.Label26.Text, (ats.getThreshold2() / 10).ToString() + "A", "-")
             Else
                 ' status
                 UpdateAtsInputs(ats.getInputAId(), ats.getInputBId(), ats.getStatus(), bc.getBankCurrent(), bc.getBankWarning(), bc.getBankCritical())
 
                 ' warning and critical
-                SetTextOrDefault(Me.LabelWarning.Text, (bc.getBankWarning() / 10).ToString() + "A", "-")
+                SetTextOrDefault(Me.InfoLabel7.Text, (bc.getBankWarning() / 10).ToString() + "A", "-")
                 SetTextOrDefault(Me.Label26.Text, (bc.getBankCritical() / 10).ToString() + "A", "-")
             End If
         End If
@@ -268,19 +268,19 @@ Partial Public Class MainForm
         If Me.Label19.Text = "-" Then
             Me.GetLabel35().Visible = True
             Me.GetLinkLabel37().Visible = False
-            Me.LabelBankIp.Visible = True
+            Me.InfoLabel8.Visible = True
         Else
             Me.GetLinkLabel37().Text = cur_ip
-            Me.LabelBankIp.Visible = False
+            Me.InfoLabel8.Visible = False
             Me.GetLinkLabel37().Links.Item(0).LinkData = "http://" + cur_ip + "/"
         End If
 
         bus = False
         If (Not (dev Is Nothing)) AndAlso dev.getKwhVoltage > 0 Then
-            SetTextOrDefault(Me.LabelVoltage.Text, (dev.getKwhVoltage / 100).ToString("f1") + "V", "-")
+            SetTextOrDefault(Me.InfoLabel6.Text, (dev.getKwhVoltage / 100).ToString("f1") + "V", "-")
             bus = True
         End If
-        If Not bus Then SetTextOrDefault(Me.LabelVoltage.Text, bc.getBankVoltage().ToString() + "V", "-")
+        If Not bus Then SetTextOrDefault(Me.InfoLabel6.Text, bc.getBankVoltage().ToString() + "V", "-")
 
         If dev Is Nothing OrElse dev.getHumidity() <= 0 Then
             GetComboBoxSlot41().SelectedIndex = 0
@@ -405,5 +405,15 @@ Partial Public Class MainForm
 
         Me._isReconnecting = True
     End Sub
+
+    ''' <summary>
+    ''' The voltage of one bank of the PDU with this mac, as its bank row holds it; 0 when the
+    ''' bank has no row.
+    ''' </summary>
+    Public Function getPduAtsVoltage(ByVal mac As String, ByVal bank As Integer) As Integer
+        Dim bc As BankCurrent = daoBankCurr.getItemByMacBank(mac, bank)
+        If bc Is Nothing Then Return 0
+        Return bc.getBankVoltage()
+    End Function
 
 End Class

@@ -30,7 +30,7 @@ Partial Public Class MainForm
         grpAllDevices = _translation.LoadResourceString("0")
 
         _snmpClient.init()
-        ControlStatusView.Rows.Clear()
+        GetDataGridView23.Rows.Clear()
         _sysConfig.loadAppSettings()
 
         Dim key As RegistryKey = Nothing
@@ -355,6 +355,100 @@ Partial Public Class MainForm
         DataGridViewTextBoxColumn57.HeaderText = _translation.LoadResourceString(StringResolver.ResolveString(253111778))
     End Sub
 
+    ''' <summary>
+    ''' Brings the device tree's status icons up to date from the database: each device node by its
+    ''' device's status, each bank node by its bank's status, with new banks added and renamed
+    ''' ones retitled.
+    ''' </summary>
+    Private Sub MainForm_UpdateEvent()
+        Dim grpNode As TreeNode
+        Dim devNode As TreeNode
+        Dim bankNode As TreeNode
+        Dim dev As BaseClasses.Device
+        Dim bc As BaseClasses.BankCurrent
+        Dim banks As ArrayList
+        Dim idx As Integer
+
+        For Each grpNode In NavigationTree.Nodes
+            For Each devNode In grpNode.Nodes
+                dev = daoDev.getItemByIp(devNode.Text)
+                If dev Is Nothing Then Continue For
+                idx = getImageToDevStatusMapping(dev.getStatus())
+                devNode.ImageIndex = idx
+                devNode.SelectedImageIndex = idx
+
+                AddBankNodes(dev, devNode)
+                banks = daoBankCurr.getItemsByMac(dev.getMac())
+                If banks Is Nothing Then Continue For
+                For Each bc In banks
+                    bankNode = GetTreeNodeByText(devNode.Nodes, "Bank" & bc.getBank().ToString("F0") & ":", True)
+                    If bankNode Is Nothing Then Continue For
+                    idx = getImageToDevStatusMapping(bc.getBankStatus())
+                    bankNode.ImageIndex = idx
+                    bankNode.SelectedImageIndex = idx
+                Next
+            Next
+        Next
+    End Sub
+
+    ' Raised by each call of MainForm_RegMsgThread; a message thread ends once it is outdated.
+    Private _msgThreadId As Integer
+
+    ''' <summary>
+    ''' Starts the message thread, which every 10 seconds, while refresh is not paused and the main
+    ''' window is in use, has the window's own thread run MainForm_UpdateEvent. A thread started by
+    ''' an earlier call ends at its next wake-up.
+    ''' </summary>
+    Private Sub MainForm_RegMsgThread()
+        _msgThreadId += 1
+        Dim thr As New System.Threading.Thread(AddressOf RunMsgThread)
+        thr.IsBackground = True
+        thr.Start(_msgThreadId)
+    End Sub
+
+    Private Sub RunMsgThread(ByVal id As Object)
+        While CInt(id) = _msgThreadId And Not IsDisposed
+            System.Threading.Thread.Sleep(10000)
+            Try
+                If CInt(id) = _msgThreadId And ModeUI = 2 And IsHandleCreated AndAlso isTickEnabled() Then
+                    BeginInvoke(New MethodInvoker(AddressOf MainForm_UpdateEvent))
+                End If
+            Catch ex As Exception
+            End Try
+        End While
+    End Sub
+
+    ''' <summary>
+    ''' Starts the thread that every minute, while refresh is not paused and the main window is in
+    ''' use, redraws the open current-accumulation chart (a group's or a bank's), so that readings
+    ''' the service has logged since appear.
+    ''' </summary>
+    Private Sub MainForm_RegCAThread()
+        Dim thr As New System.Threading.Thread(AddressOf RunCAThread)
+        thr.IsBackground = True
+        thr.Start()
+    End Sub
+
+    Private Sub RunCAThread()
+        While Not IsDisposed
+            System.Threading.Thread.Sleep(60000)
+            Try
+                If ModeUI = 2 And IsHandleCreated AndAlso isTickEnabled() Then
+                    BeginInvoke(New MethodInvoker(AddressOf RedrawCAChart))
+                End If
+            Catch ex As Exception
+            End Try
+        End While
+    End Sub
+
+    Private Sub RedrawCAChart()
+        If MainTabs.SelectedTab Is DetailsTab And Not cur_groupname Is Nothing Then
+            ApplyCheckedRange()
+        ElseIf MainTabs.SelectedTab Is TabPage12 And Not cur_mac Is Nothing And cur_pdu_bank >= 0 Then
+            ApplySelectedDateRange()
+        End If
+    End Sub
+
 
     Private Sub OnPlaceholderClick(ByVal sender As Object,
                                                 ByVal e As System.EventArgs)
@@ -531,6 +625,30 @@ Partial Public Class MainForm
 
         ResetDashboardLayout()
 
+    End Sub
+
+    ''' <summary>
+    ''' The first node of nodes (not their children) whose text is text, or with prefix True whose
+    ''' text starts with it; Nothing when none matches.
+    ''' </summary>
+    Private Function GetTreeNodeByText(ByVal nodes As TreeNodeCollection, ByVal text As String, ByVal prefix As Boolean) As TreeNode
+        Dim n As TreeNode
+        For Each n In nodes
+            If n.Text = text Or (prefix AndAlso n.Text.StartsWith(text, StringComparison.Ordinal)) Then
+                Return n
+            End If
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' Removes the first node of nodes whose text is text, if there is one.
+    ''' </summary>
+    Private Sub tnTextRemove(ByVal nodes As TreeNodeCollection, ByVal text As String)
+        Dim n As TreeNode = GetTreeNodeByText(nodes, text, False)
+        If n IsNot Nothing Then
+            nodes.Remove(n)
+        End If
     End Sub
 
     Private Sub OnDeleteGroupClick(sender As Object, e As EventArgs)

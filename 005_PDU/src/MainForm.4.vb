@@ -17,6 +17,9 @@ Partial Public Class MainForm
 
     Private Shared _fileEncoding As System.Text.Encoding
     Private Shared _cultureInfo As System.Globalization.CultureInfo
+    ' Time stamps written to exported files, and the resource key of message box captions.
+    Private Const ST_DT_FMT As String = "yyyy/MM/dd HH:mm:ss"
+    Private Const ST_MSG_TIP As String = "ST_MSG_TIP"
 
     ''' <summary>
     ''' Edits one bank of a PDU. The bank comes from cur_mac and cur_pdu_bank, not from d, so the
@@ -82,7 +85,7 @@ Partial Public Class MainForm
             ' Limits are kept as integers in tenths, so "12.5" becomes 125. Single.Parse uses the
             ' current culture and throws on empty or non-numeric text.
             limitA = CInt(Single.Parse(dg.txtDWlimit.Text) * 10)
-            limitV = CInt(Single.Parse(dg.txt_pdu_alv.Text) * 10)
+            limitV = CInt(Single.Parse(dg.txtDClimit.Text) * 10)
 
             ' set the lcd display and current bank current warning/critical limit
             If (CheckBankThresholds(d, bank, limitA, limitV)) Then
@@ -122,7 +125,7 @@ Partial Public Class MainForm
                     slipt = s.Split(New Char() {","c})
                     If (slipt.Length >= 5) Then
                         If slipt(0) = dg.getOutletName(i) Then
-                            daoPlugCurr.setConfigForMacBankOffsetPlug(cur_mac, cur_pdu_bank, CInt(i / 8), i Mod 8, s)
+                            daoPlugCurr.setConfigForMacBankOffsetPlug(cur_mac, cur_pdu_bank, (i - 1) \ 8, (i - 1) Mod 8 + 1, s)
                             modify = True
                             Exit For
                         End If
@@ -194,8 +197,8 @@ Partial Public Class MainForm
             Me.Update()
 
             Me.Cursor = Cursors.WaitCursor
-            Dim limitA As Integer = CInt(Single.Parse(dg.GetDWLimitTextBox.Text) * 10)
-            Dim limitV As Integer = CInt(Single.Parse(dg.GetDCLimitTextBox.Text) * 10)
+            Dim limitA As Integer = CInt(Single.Parse(dg.txtDWlimit.Text) * 10)
+            Dim limitV As Integer = CInt(Single.Parse(dg.txtDClimit.Text) * 10)
 
             ' issingle is True only when the device has more than one bank. Then the limits go to
             ' the selected bank row only; otherwise they go to both the bank row and the ATS
@@ -215,13 +218,13 @@ Partial Public Class MainForm
 
             Dim idmodify As Boolean = False
 
-            If dg.txt_inputaid.Text <> b.getInputAId() Then
+            If dg.txtInputAId.Text <> b.getInputAId() Then
                 ' Same three-try set-and-read-back as for the bank name; input B below follows the
                 ' same rule.
                 For i = 0 To 2
-                    _snmpClient.setAtsInputAIdentification(ip, cm, dg.txt_inputaid.Text)
+                    _snmpClient.setAtsInputAIdentification(ip, cm, dg.txtInputAId.Text)
                     t = _snmpClient.getAtsInputAIdentification(ip, cm)
-                    If t = dg.txt_inputaid.Text Then
+                    If t = dg.txtInputAId.Text Then
                         modify = True
                         idmodify = True
                         Exit For
@@ -229,11 +232,11 @@ Partial Public Class MainForm
                 Next
             End If
 
-            If dg.txt_inputbid.Text <> b.getInputBId() Then
+            If dg.txtInputBId.Text <> b.getInputBId() Then
                 For i = 0 To 2
-                    _snmpClient.setAtsInputBIdentification(ip, cm, dg.txt_inputbid.Text)
+                    _snmpClient.setAtsInputBIdentification(ip, cm, dg.txtInputBId.Text)
                     t = _snmpClient.getAtsInputBIdentification(ip, cm)
-                    If t = dg.txt_inputbid.Text Then
+                    If t = dg.txtInputBId.Text Then
                         modify = True
                         idmodify = True
                         Exit For
@@ -243,7 +246,7 @@ Partial Public Class MainForm
 
             ' Primary input 1 is A and 2 is B. It is sent once with no read-back, and only the
             ' in-memory AtsInfo is updated here.
-            If dg.GetPrimaryInputARadio.Checked Then
+            If dg.rdxPrimaryInputA.Checked Then
                 If b.getPrimaryInput <> 1 Then
                     _snmpClient.setAtsPrimaryInput(ip, cm, 1)
                     b.setPrimaryInput(1)
@@ -260,7 +263,7 @@ Partial Public Class MainForm
             If idmodify Then
                 ' Both id boxes are written together, so an unchanged id is rewritten with its
                 ' current text.
-                _atsInfoDao.updateInputIdsForMac(d.getMac, dg.txt_inputaid.Text, dg.txt_inputbid.Text)
+                _atsInfoDao.updateInputIdsForMac(d.getMac, dg.txtInputAId.Text, dg.txtInputBId.Text)
                 UpdateAtsInputs(b.getInputAId, b.getInputBId, b.getStatus, daoBankCurr.getItemByMacBank(cur_mac, cur_pdu_bank).getBankCurrent, b.getThreshold1, b.getThreshold2)
             End If
 
@@ -418,7 +421,7 @@ Partial Public Class MainForm
                 End If
 
                 'And the AllDevices group
-                t = getGroupNode(NavigationTree.Nodes, grpAllDevices, False)
+                t = GetTreeNodeByText(NavigationTree.Nodes, grpAllDevices, False)
                 If Not (t Is Nothing) Then
                     t.ImageIndex = 0
                     t.SelectedImageIndex = 0
@@ -447,7 +450,7 @@ Partial Public Class MainForm
         txt1 = "Bank" & bankid.ToString("F0") & ":"
         txt2 = txt1 & IIf(String.IsNullOrEmpty(subname), "error", subname) & "/"
 
-        n = getGroupNode(parent.Nodes, txt1, True)
+        n = GetTreeNodeByText(parent.Nodes, txt1, True)
 
         ' An existing node only has its text replaced. Its image index keeps the status from when
         ' it was added.
@@ -482,15 +485,50 @@ Partial Public Class MainForm
         Next
     End Sub
 
+    ''' <summary>
+    ''' The index in groups (a list of Group) of the group named groupname, or -1.
+    ''' </summary>
+    Private Function getGroupIdxInArray(ByVal groups As ArrayList, ByVal groupname As String) As Integer
+        Dim i As Integer
+        Dim g As Group
+
+        For i = 0 To groups.Count - 1
+            g = groups(i)
+            If (g.getGroupname = groupname) Then
+                Return i
+            End If
+        Next
+
+        Return -1
+    End Function
+
+    ''' <summary>
+    ''' The IconList image of a device or bank status letter, in DEVICE_STATUS order: N normal;
+    ''' W, T and H (current, temperature, humidity warning) warning; O overload critical; any
+    ''' other (L lost, Q querying, P power off, none) unreachable.
+    ''' </summary>
+    Private Function getImageToDevStatusMapping(ByVal status As String) As Integer
+        Select Case status
+            Case "N"
+                Return DEVICE_STATUS.NORMAL
+            Case "W", "T", "H"
+                Return DEVICE_STATUS.WARNING
+            Case "O"
+                Return DEVICE_STATUS.CRITICAL
+            Case Else
+                Return DEVICE_STATUS.UNREACHABLE
+        End Select
+    End Function
+
     Private Sub RefreshDetailView(ByVal d As Object, ByVal e As System.EventArgs)
         ' Level 0 is a group node. Level 2 is a bank node, shown as ip or mac plus ":" and the
         ' bank name. Only the data for the open tab is refreshed.
         If (cur_nodelevel = 0) Then
             If (Not cur_groupname Is Nothing) Then
-                lbl_currentselection.Text = cur_groupname
+                SettingLabel3.Text = cur_groupname
 
                 If MainTabs.SelectedTab.Name = SettingsTab.Name Then
-                    refreshGroupSettings(cur_groupname, True)
+                    update_group_log(cur_groupname, True)
                 End If
             End If
         Else
@@ -509,14 +547,14 @@ Partial Public Class MainForm
                     End If
                 End If
 
-                lbl_currentselection.Text = Label16.Text
+                SettingLabel3.Text = Label16.Text
 
                 If MainTabs.SelectedTab.Name = SettingsTab.Name Then
-                    refreshRealTimeData(cur_mac, True)
+                    update_dev_log(cur_mac, True)
                 End If
 
                 If MainTabs.SelectedTab.Name = LogTab.Name Then
-                    refreshHealthAnls(cur_mac, True)
+                    plot_log(cur_mac, True)
                 End If
             End If
         End If
@@ -676,8 +714,8 @@ Partial Public Class MainForm
 
         Dim grpdlg As EditGroupDlg = New EditGroupDlg
 
-        grpdlg.txt_groupname_orig.Text = oldname
-        grpdlg.GetNewTextBox.Text = oldname
+        grpdlg.txtOriginal.Text = oldname
+        grpdlg.txtNew.Text = oldname
 
         grpdlg.SetTrans(_translation)
         disableTick()
@@ -688,18 +726,18 @@ Partial Public Class MainForm
             Exit Sub
         End If
 
-        If (grpdlg.GetNewTextBox.Text = grpdlg.txt_groupname_orig.Text) Then
+        If (grpdlg.txtNew.Text = grpdlg.txtOriginal.Text) Then
             Exit Sub
         End If
 
         ' The new name is checked against nodes in the tree, not against the database.
-        n = getGroupNode(NavigationTree.Nodes, grpdlg.GetNewTextBox.Text, False)
+        n = GetTreeNodeByText(NavigationTree.Nodes, grpdlg.txtNew.Text, False)
         If (Not n Is Nothing) Then
             MsgBox(_translation.LoadResourceString("_GROUP_NAME_ALREADY_EXIST_"))
             Exit Sub
         End If
 
-        newname = grpdlg.GetNewTextBox.Text
+        newname = grpdlg.txtNew.Text
 
         ' Devices are moved first, then user permissions if confirmed, then the group row.
         grps = daoDev.getItemsForGroup(oldname)
@@ -733,7 +771,7 @@ Partial Public Class MainForm
 
     Private Sub ReloadGroupView(ByVal d As Object, ByVal e As System.EventArgs)
         If (Not cur_groupname Is Nothing) Then
-            refreshSpecificGroupStats(cur_groupname, True)
+            plot_group_device_current_log(cur_groupname, True)
         End If
     End Sub
 
@@ -745,17 +783,17 @@ Partial Public Class MainForm
         ' Non-root users can open the dialog, but these fields are read-only and nothing is saved
         ' for them below.
         If (myname <> "root") Then
-            dlg.GetUnitPriceBox.Enabled = False
-            dlg.GetCelsiusRadio.Enabled = False
-            dlg.GetFahrenheitRadio.Enabled = False
-            dlg.GetMailEnableCheck.Enabled = False
-            dlg.GetSmtpAcctBox.Enabled = False
-            dlg.GetSmtpPassBox.Enabled = False
-            dlg.GetSmtpServerBox.Enabled = False
-            dlg.GetSmtpTo1Box.Enabled = False
-            dlg.GetSmtpTo2Box.Enabled = False
-            dlg.GetSmtpTo3Box.Enabled = False
-            dlg.GetSmtpSenderBox.Enabled = False
+            dlg.txtUnitPrice.Enabled = False
+            dlg.rdxTempCelsius.Enabled = False
+            dlg.rdxTempFahrenheit.Enabled = False
+            dlg.chkMailEnable.Enabled = False
+            dlg.SMTPAcct.Enabled = False
+            dlg.SMTPPass.Enabled = False
+            dlg.SMTPSvr.Enabled = False
+            dlg.SMTPTo_1.Enabled = False
+            dlg.SMTPTo_2.Enabled = False
+            dlg.SMTPTo_3.Enabled = False
+            dlg.SMTPSender.Enabled = False
         End If
 
         disableTick()
@@ -773,7 +811,7 @@ Partial Public Class MainForm
                 Me.Cursor = Cursors.Default
             End If
 
-            _easyModeForm.txt_currency.Text = _sysConfig.getCurrency()
+            _easyModeForm.GaugeCaptionLabel.Text = _sysConfig.getCurrency()
         End If
     End Sub
 

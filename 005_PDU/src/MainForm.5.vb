@@ -33,7 +33,7 @@ Partial Public Class MainForm
             Dim msg As String
             Dim ips As ArrayList = scd.getIpsAdded()
             Dim macs As ArrayList = scd.getMacsAdded()
-            Dim group As String = scd.ComboBoxGroups.SelectedItem.ToString()
+            Dim group As String = scd.lstDeviceGroups.SelectedItem.ToString()
             Dim idx As Integer = 0
             For idx = 0 To ips.Count - 1
 
@@ -134,7 +134,7 @@ Partial Public Class MainForm
 
         End If
         'add to tree view for the selected group
-        Dim nd As TreeNode = findGroupIdx(NavigationTree.Nodes, group, False)
+        Dim nd As TreeNode = GetTreeNodeByText(NavigationTree.Nodes, group, False)
         If nd Is Nothing = False Then
             nd.Nodes.Add(ip)
         Else
@@ -144,7 +144,7 @@ Partial Public Class MainForm
         End If
 
         'add to the node for all devices even if the node is a duplicate
-        nd = findGroupIdx(NavigationTree.Nodes, grpAllDevices, False)
+        nd = GetTreeNodeByText(NavigationTree.Nodes, grpAllDevices, False)
         If nd Is Nothing = False Then
             nd.Nodes.Add(ip)
         Else
@@ -193,9 +193,61 @@ Partial Public Class MainForm
         daoDev.persist(dev)
 
     End Sub
+
+    ''' <summary>
+    ''' A known device (mac) answered at a new address: the stored IP and the device's nodes in
+    ''' the tree (under every group node) change from old_ip to new_ip.
+    ''' </summary>
+    Private Sub update_device_with_ip(ByVal mac As String, ByVal old_ip As String, ByVal new_ip As String)
+        Dim grp As TreeNode
+        Dim nd As TreeNode
+
+        daoDev.updateIpForMac(new_ip, mac)
+
+        For Each grp In NavigationTree.Nodes
+            nd = GetTreeNodeByText(grp.Nodes, old_ip, False)
+            If nd IsNot Nothing Then
+                nd.Text = new_ip
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Moves the device at ip from old_group to new_group: the stored group, and its node (with its
+    ''' banks) from the old group's node to the new group's node when the tree shows that group. A
+    ''' group node left without devices gets image 3, as on delete.
+    ''' </summary>
+    Private Sub update_device_with_group(ByVal ip As String, ByVal old_group As String, ByVal new_group As String)
+        Dim dev As Device = daoDev.getItemByIp(ip)
+        If dev Is Nothing Then
+            Return
+        End If
+        daoDev.setGroupForMac(dev.getMac(), new_group)
+
+        Dim oldNode As TreeNode = GetTreeNodeByText(NavigationTree.Nodes, old_group, False)
+        Dim newNode As TreeNode = GetTreeNodeByText(NavigationTree.Nodes, new_group, False)
+        Dim nd As TreeNode = Nothing
+
+        If oldNode IsNot Nothing Then
+            nd = GetTreeNodeByText(oldNode.Nodes, ip, False)
+            If nd IsNot Nothing Then
+                oldNode.Nodes.Remove(nd)
+            End If
+            If oldNode.Nodes.Count = 0 Then
+                oldNode.ImageIndex = 3
+                oldNode.SelectedImageIndex = 3
+            End If
+        End If
+
+        If newNode IsNot Nothing And nd IsNot Nothing Then
+            newNode.Nodes.Add(nd)
+            newNode.ImageIndex = 0
+            newNode.SelectedImageIndex = 0
+        End If
+    End Sub
     Private Sub OnUserManageClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        Dim f As New UserManageDlg(daoUser, daoUserPerm, daoGroup)
+        Dim f As New UserListDlg(daoUser, daoUserPerm, daoGroup)
         f.setTrans(_translation)
         disableTick()
         f.ShowDialog()
@@ -525,6 +577,358 @@ Partial Public Class MainForm
         ElseIf tname = TabPage1.Name Then
             plot_group_log(cur_groupname, False)
         End If
+    End Sub
+
+    ''' <summary>
+    ''' The IconList image for a status letter, Nothing while the list lacks it.
+    ''' </summary>
+    Private Function GetStatusImage(ByVal status As String) As Image
+        Dim idx As Integer = getImageToDevStatusMapping(status)
+        If idx < IconList.Images.Count Then
+            Return IconList.Images(idx)
+        End If
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' The translated text of a status letter, or the letter itself when it has no text.
+    ''' </summary>
+    Private Function GetStatusText(ByVal status As String) As String
+        Dim key As String = UtilClass.getFullStatus(status)
+        If key.Length = 0 Then
+            Return status
+        End If
+        Return _translation.LoadResourceString(key)
+    End Function
+
+    ''' <summary>
+    ''' The range a tab's pickers give: the whole month of monthPicker when month is True (a
+    ''' 30-day month ends on the 30th at 23:59:59), otherwise fromPicker to toPicker as picked.
+    ''' </summary>
+    Private Sub GetPickedRange(ByVal month As Boolean, ByVal monthPicker As DateTimePicker, ByVal fromPicker As DateTimePicker, ByVal toPicker As DateTimePicker, ByRef ds As Date, ByRef de As Date)
+        If month Then
+            Dim q As Date = monthPicker.Value
+            ds = New Date(q.Year, q.Month, 1, 0, 0, 0)
+            de = New Date(q.Year, q.Month, Date.DaysInMonth(q.Year, q.Month), 23, 59, 59)
+        Else
+            ds = fromPicker.Value
+            de = toPicker.Value
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Group info tab: the devices of the group (every device the user may see for the
+    ''' all-devices group) with their status and last reading, then the group's current chart over
+    ''' the range its radio buttons pick. Without force, the group already shown is not loaded
+    ''' again.
+    ''' </summary>
+    Private Sub plot_group_device_current_log(ByVal group As String, ByVal force As Boolean)
+        Static shown As String = Nothing
+        If String.IsNullOrEmpty(group) Then Return
+        If Not force And group = shown Then Return
+        shown = group
+
+        Dim devs As ArrayList
+        If group = grpAllDevices Then
+            devs = daoDev.items()
+        Else
+            devs = daoDev.getItemsForGroup(group)
+        End If
+
+        Label27.Text = group
+        PagesGrid.Rows.Clear()
+        If devs IsNot Nothing Then
+            Dim dev As Device
+            For Each dev In devs
+                If checkPerm(dev.getGroupname()) <= 0 Then Continue For
+                PagesGrid.Rows.Add(GetStatusImage(dev.getStatus()), dev.getHostname(), dev.getIp(), dev.getGroupname(), _
+                                   GetStatusText(dev.getStatus()), daoBankCurr.getMaxTimeStampByMac(dev.getMac()).ToString(ST_DT_FMT))
+            Next
+        End If
+
+        ApplyCheckedRange()
+    End Sub
+
+    ''' <summary>
+    ''' Device info tab: the device's details and one row per bank (status, current, time of the
+    ''' reading, warning and critical limits). Without force, the device already shown is not
+    ''' loaded again.
+    ''' </summary>
+    Private Sub plot_bank_current_log(ByVal mac As String, ByVal force As Boolean)
+        Static shown As String = Nothing
+        If String.IsNullOrEmpty(mac) Then Return
+        If Not force And mac = shown Then Return
+
+        Dim dev As Device = daoDev.getItemByMac(mac)
+        If dev Is Nothing Then Return
+        shown = mac
+        UpdateDeviceInfo(dev)
+
+        GetDataGridView45.Rows.Clear()
+        Dim banks As ArrayList = daoBankCurr.getItemsByMac(mac)
+        If banks Is Nothing Then Return
+        Dim bc As BankCurrent
+        Dim cur As String
+        For Each bc In banks
+            ' A bank that lost contact holds -1.
+            If bc.getBankCurrent() < 0 Then
+                cur = "-"
+            Else
+                cur = (bc.getBankCurrent() / 10).ToString("f1") + "A"
+            End If
+            GetDataGridView45.Rows.Add(GetStatusImage(bc.getBankStatus()), bc.getBank(), bc.getBankIdentify(), GetStatusText(bc.getBankStatus()), cur, _
+                                       bc.getTimeStamp().ToString(ST_DT_FMT), (bc.getBankWarning() / 10).ToString("f1") + "A", (bc.getBankCritical() / 10).ToString("f1") + "A")
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Bank info tab: the bank's details (an ATS's inputs when is_ats), its outlets (number, name,
+    ''' status, current and the further fields of the outlet's configuration), and its chart.
+    ''' Without force, the bank already shown is not loaded again.
+    ''' </summary>
+    Private Sub update_bank_data(ByVal mac As String, ByVal bank As Integer, ByVal force As Boolean, ByVal is_ats As Boolean)
+        Static shown As String = Nothing
+        If String.IsNullOrEmpty(mac) Or bank < 0 Then Return
+        If Not force And mac & ":" & bank = shown Then Return
+        shown = mac & ":" & bank
+
+        UpdateBankDisplay(mac, bank, is_ats)
+
+        GetDataGridView23.Rows.Clear()
+        Dim plugs As ArrayList = daoPlugCurr.getItemByMacBank(mac, bank)
+        If plugs IsNot Nothing Then
+            Dim pc As PlugCurrent
+            Dim j As Integer
+            Dim cfg() As String
+            ' Outlets are numbered across the plug records, eight per offset (offset 1, plug 3 is
+            ' outlet 11); the configuration is "name,..." as the device gives it.
+            For Each pc In plugs
+                For j = 1 To 8
+                    If String.IsNullOrEmpty(pc.getPlugXConfig(j)) Then Continue For
+                    cfg = (pc.getPlugXConfig(j) & ",,,").Split(New Char() {","c})
+                    GetDataGridView23.Rows.Add(pc.getPlugOffset() * 8 + j, cfg(0), pc.getPlugXStatus(j), (pc.getPlugXCurrent(j) / 10).ToString("f1") + "A", cfg(1), cfg(2), cfg(3))
+                Next
+            Next
+        End If
+
+        populateBankCALog(mac, bank, True, is_ats)
+    End Sub
+
+    ''' <summary>
+    ''' Data log tab for one device over the month or range its pickers give. The current log
+    ''' (GetRadioButton51) lists the newest readings, one page of GetNumericUpDown5 rows, with the
+    ''' averages and the accumulated current of the range; the power log lists each day's energy
+    ''' per bank. Without force, the same log is not loaded again.
+    ''' </summary>
+    Private Sub update_dev_log(ByVal mac As String, ByVal force As Boolean)
+        Static shown As String = Nothing
+        Dim ds, de As Date
+        GetPickedRange(RadioButton2.Checked, DateTimePicker7, DateTimePicker3, DateTimePicker2, ds, de)
+        If String.IsNullOrEmpty(mac) Then Return
+        Dim key As String = mac & GetRadioButton51.Checked.ToString() & ds.ToString() & de.ToString()
+        If Not force And key = shown Then Return
+        Dim dev As Device = daoDev.getItemByMac(mac)
+        If dev Is Nothing Then Return
+        shown = key
+
+        EntriesGrid.Rows.Clear()
+        If Not GetRadioButton51.Checked Then
+            AddPowerLogRows(dev, ds, de)
+            Return
+        End If
+
+        Dim rows As Integer = Math.Max(1, CInt(GetNumericUpDown5.Value))
+        Dim total As Integer = daoCaBankHistLog.getItemCountBetweenDatesForMac(mac, de, ds)
+        Dim trans As Integer = _sysConfig.getTemperatureTransform()
+        Dim h As BankCAHistory
+        For Each h In daoCaBankHistLog.getItemsBetweenDatesForMac(mac, de, ds, 0, rows, True)
+            EntriesGrid.Rows.Add(dev.getIp(), h.getTimeStamp().ToString(ST_DT_FMT), h.getBank(), (h.getBankCurrent() / 10).ToString("f1"), _
+                                 UtilClass.getUserTemperature(h.getTemperature(), trans).ToString("f1"), h.getHumidity())
+        Next
+        GetLabel8.Text = "1/" & Math.Max(1, Math.Ceiling(total / rows)).ToString()
+
+        SettingLabel1.Text = (daoCaBankHistLog.getAvgCurrentBetweenDatesForMac(mac, de, ds) / 10).ToString("f1") + "A"
+        SettingLabel2.Text = (daoCaBankHistLog.getAccuCurrentBetweenDatesForMac(mac, de, ds) / 10).ToString("f1") + "A"
+        Label21.Text = UtilClass.getUserTemperature(daoCaBankHistLog.getAvgTemperatureBetweenDatesForMac(mac, de, ds), trans).ToString("f1") + "°" + UtilClass.getUserTemperatureUnit(trans)
+        Label23.Text = daoCaBankHistLog.getAvgHumidityBetweenDatesForMac(mac, de, ds).ToString("f1") + "%"
+    End Sub
+
+    ''' <summary>
+    ''' Data log tab for a group: the current log lists the group's current history (one page) with
+    ''' its average and accumulated current; the power log lists the daily energy of each device of
+    ''' the group. Without force, the same log is not loaded again.
+    ''' </summary>
+    Private Sub update_group_log(ByVal group As String, ByVal force As Boolean)
+        Static shown As String = Nothing
+        Dim ds, de As Date
+        GetPickedRange(RadioButton2.Checked, DateTimePicker7, DateTimePicker3, DateTimePicker2, ds, de)
+        If String.IsNullOrEmpty(group) Then Return
+        Dim key As String = group & GetRadioButton51.Checked.ToString() & ds.ToString() & de.ToString()
+        If Not force And key = shown Then Return
+        shown = key
+
+        EntriesGrid.Rows.Clear()
+        If Not GetRadioButton51.Checked Then
+            Dim devs As ArrayList
+            If group = grpAllDevices Then
+                devs = daoDev.items()
+            Else
+                devs = daoDev.getItemsForGroup(group)
+            End If
+            If devs Is Nothing Then Return
+            Dim dev As Device
+            For Each dev In devs
+                If checkPerm(dev.getGroupname()) > 0 Then AddPowerLogRows(dev, ds, de)
+            Next
+            Return
+        End If
+
+        Dim rows As Integer = Math.Max(1, CInt(GetNumericUpDown5.Value))
+        Dim total As Integer = daoCaGroupHistLog.getItemCountBetweenDatesForGroup(group, de, ds)
+        Dim h As GroupCAHistory
+        For Each h In daoCaGroupHistLog.getItemsBetweenDatesForGroup(group, de, ds, 0, rows, True)
+            EntriesGrid.Rows.Add(h.getGroupname(), h.getTimeStamp().ToString(ST_DT_FMT), "-", (h.getGroupCurrent() / 10).ToString("f1"), "-", "-")
+        Next
+        GetLabel8.Text = "1/" & Math.Max(1, Math.Ceiling(total / rows)).ToString()
+
+        SettingLabel1.Text = (daoCaGroupHistLog.getAvgCurrentBetweenDatesForGroup(group, de, ds) / 10).ToString("f1") + "A"
+        SettingLabel2.Text = (daoCaGroupHistLog.getAccuCurrentBetweenDatesForGroup(group, de, ds) / 10).ToString("f1") + "A"
+        Label21.Text = "-"
+        Label23.Text = "-"
+    End Sub
+
+    ''' <summary>
+    ''' Adds a data log row per bank and day of the device's energy results in the range: the
+    ''' stored energy (kept scaled by 1000), or else the bank voltage times the day's accumulated
+    ''' counter divided by 3,600,000.
+    ''' </summary>
+    Private Sub AddPowerLogRows(ByVal dev As Device, ByVal ds As Date, ByVal de As Date)
+        Dim r As BankCAResult
+        Dim bc As BankCurrent
+        Dim kwh As Double
+        For Each r In daoCaBankRes.getItemsBetweenDatesForMac(dev.getMac(), de, ds)
+            If r.getBank() < 1 Then Continue For
+            kwh = 0
+            If r.getKwhEnergy() > 0 Then
+                kwh = r.getKwhEnergy() / 1000
+            Else
+                bc = daoBankCurr.getItemByMacBank(dev.getMac(), r.getBank())
+                If bc IsNot Nothing Then kwh = bc.getBankVoltage() * r.getBankCxdegree() / 3600000
+            End If
+            EntriesGrid.Rows.Add(dev.getIp(), New Date(r.getYear(), r.getMonth(), r.getDay()).ToString("yyyy/MM/dd"), r.getBank(), kwh.ToString("f3"), "-", "-")
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Device events tab: the device's events over the month or range its pickers give. Without
+    ''' force, the same list is not loaded again.
+    ''' </summary>
+    Private Sub plot_log(ByVal mac As String, ByVal force As Boolean)
+        Static shown As String = Nothing
+        Dim ds, de As Date
+        GetPickedRange(RadioButton4.Checked, DateTimePicker4, DateTimePicker6, DateTimePicker5, ds, de)
+        If String.IsNullOrEmpty(mac) Then Return
+        Dim key As String = mac & ds.ToString() & de.ToString()
+        If Not force And key = shown Then Return
+        shown = key
+
+        ErrorGrid.Rows.Clear()
+        AddEventRows(mac, ds, de)
+    End Sub
+
+    ''' <summary>
+    ''' Adds a row per event of the device in the range; bank 0 marks a device-level event.
+    ''' </summary>
+    Private Sub AddEventRows(ByVal mac As String, ByVal ds As Date, ByVal de As Date)
+        Dim ev As BaseClasses.EventLog
+        Dim bank As String
+        For Each ev In daoEventLog.getItemsBetweenDatesForMac(mac, de, ds)
+            bank = IIf(ev.getBank() = 0, "-", ev.getBank().ToString())
+            ErrorGrid.Rows.Add(ev.getHostname(), ev.getIp(), ev.getTimeStamp().ToString(ST_DT_FMT), bank, ev.getDescription(), (ev.getCurrent() / 10).ToString("f1") + "A")
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Report tab for a group: the devices of the group (all devices the user may see for the
+    ''' all-devices group) ranked by the report its radio buttons pick, the top GetComboBoxSlot24
+    ''' of them drawn as bars. The average current reports rank the present bank currents; the
+    ''' others rank the history of the month or range picked. Without force, the same report is
+    ''' not drawn again.
+    ''' </summary>
+    Private Sub plot_group_log(ByVal group As String, ByVal force As Boolean)
+        Static shown As String = Nothing
+        Dim ds, de As Date
+        GetPickedRange(RadioButton1.Checked, GetDateTimePickerSlot05, DateTimePicker1, GetDateTimePickerSlot02, ds, de)
+        If String.IsNullOrEmpty(group) Then Return
+
+        ' Radio buttons in the order of the report group box: high, then low, of the average
+        ' humidity, average temperature, average current and accumulated current.
+        Dim radios() As RadioButton = {GetRadioButtonSlot19, GetRadioButtonSlot20, GetRadioButtonSlot21, GetRadioButtonSlot22, _
+                                       GetRadioButtonSlot13, GetRadioButtonSlot14, GetRadioButtonSlot15, GetRadioButtonSlot16}
+        Dim types() As DaoBankCAHistory.ReportType = {DaoBankCAHistory.ReportType.HighAvgHumidity, DaoBankCAHistory.ReportType.HighAvgTemperature, _
+                                                      DaoBankCAHistory.ReportType.HighAvgCurrent, DaoBankCAHistory.ReportType.HighAccuPower, _
+                                                      DaoBankCAHistory.ReportType.LowAvgHumidity, DaoBankCAHistory.ReportType.LowAvgTemperature, _
+                                                      DaoBankCAHistory.ReportType.LowAvgCurrent, DaoBankCAHistory.ReportType.LowAccuPower}
+        Dim sel As Integer = Array.FindIndex(radios, Function(r As RadioButton) r.Checked)
+        If sel < 0 Then Return
+        Dim key As String = group & sel.ToString() & ds.ToString() & de.ToString() & GetComboBoxSlot24.Text
+        If Not force And key = shown Then Return
+        shown = key
+
+        Dim high As Boolean = sel < 4
+        Dim items As New ArrayList
+        Dim rv As DaoBankCAHistory.ReportValue
+        If types(sel) = DaoBankCAHistory.ReportType.HighAvgCurrent Or types(sel) = DaoBankCAHistory.ReportType.LowAvgCurrent Then
+            Dim cv As DaoBankCurrent.ReportValue
+            For Each cv In daoBankCurr.getReportItems(IIf(high, DaoBankCurrent.ReportType.HighAvgCurrent, DaoBankCurrent.ReportType.LowAvgCurrent))
+                rv = New DaoBankCAHistory.ReportValue
+                rv.mac = cv.mac
+                rv.valFloat = cv.valFloat / 10
+                items.Add(rv)
+            Next
+        Else
+            Dim hv As DaoBankCAHistory.ReportValue
+            For Each hv In daoCaBankHistLog.getReportItemsBetweenDates(types(sel), de, ds)
+                ' Power reports come as whole numbers; they are ranked like the others.
+                If types(sel) = DaoBankCAHistory.ReportType.HighAccuPower Or types(sel) = DaoBankCAHistory.ReportType.LowAccuPower Then
+                    hv.valFloat = hv.valInt
+                End If
+                items.Add(hv)
+            Next
+        End If
+        If high Then
+            items.Sort(New ReportValueDescendingComparer())
+        Else
+            items.Sort(New ReportValueAscendingComparer())
+        End If
+
+        Dim topN As Integer = CInt(Val(GetComboBoxSlot24.Text))
+        Dim labels As New System.Collections.Generic.List(Of String)
+        Dim values As New PointPairList
+        Dim dev As Device
+        For Each rv In items
+            If topN > 0 And labels.Count >= topN Then Exit For
+            dev = daoDev.getItemByMac(rv.mac)
+            If dev Is Nothing Then Continue For
+            If checkPerm(dev.getGroupname()) <= 0 Then Continue For
+            If group <> grpAllDevices And dev.getGroupname() <> group Then Continue For
+            labels.Add(dev.getIp())
+            values.Add(labels.Count, rv.valFloat)
+        Next
+
+        Dim pane As GraphPane = GetZedGraphControlSlot27.GraphPane
+        pane.CurveList.Clear()
+        pane.Title.Text = radios(sel).Text
+        pane.XAxis.Title.Text = group
+        pane.YAxis.Title.Text = String.Empty
+        pane.XAxis.Type = AxisType.Text
+        pane.XAxis.Scale.TextLabels = labels.ToArray()
+        pane.AddBar(String.Empty, values, Color.MediumBlue)
+        pane.Legend.IsVisible = False
+        pane.Chart.Fill = New Fill(Color.White, Color.LightGoldenrodYellow, 45.0F)
+        pane.Fill = New Fill(Color.White, Color.FromArgb(220, 220, 255), 45.0F)
+        GetZedGraphControlSlot27.AxisChange()
+        GetZedGraphControlSlot27.Refresh()
     End Sub
     Private Function RequireDeviceSelected() As Boolean
         Return IsDeviceNodeSelected(True)

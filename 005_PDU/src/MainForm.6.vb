@@ -359,16 +359,16 @@ Partial Public Class MainForm
     ''' switching options never leaves a stale picker active.
     ''' </summary>
     Private Sub UpdateRangeOptionState(ByVal sender As System.Object, ByVal e As EventArgs)
-        RangeDatePicker.Enabled = False
+        DateTimePicker7.Enabled = False
         DateTimePicker3.Enabled = False
-        RangeEndDatePicker.Enabled = False
+        DateTimePicker2.Enabled = False
 
         ' The single-date option needs one picker; the range option needs both start and end.
         If RadioButton2.Checked Then
-            RangeDatePicker.Enabled = True
+            DateTimePicker7.Enabled = True
         ElseIf RadioButton12.Checked Then
             DateTimePicker3.Enabled = True
-            RangeEndDatePicker.Enabled = True
+            DateTimePicker2.Enabled = True
         End If
     End Sub
 
@@ -412,14 +412,14 @@ Partial Public Class MainForm
     ''' </summary>
     Private Sub UpdateAlarmControlsState(ByVal sender As System.Object, ByVal e As EventArgs)
         GetDateTimePickerSlot54().Enabled = False
-        GetAlarmDatePicker().Enabled = False
+        DateTimePickerSlot46.Enabled = False
         GetDateTimePickerSlot51().Enabled = False
         GetDateTimePickerSlot50().Enabled = False
 
         If GetRadioButtonSlot56().Checked Then
             GetDateTimePickerSlot54().Enabled = True
         ElseIf GetRadioButtonSlot49().Checked Then
-            GetAlarmDatePicker().Enabled = True
+            DateTimePickerSlot46.Enabled = True
         ElseIf GetRadioButtonSlot48().Checked Then
             GetDateTimePickerSlot51().Enabled = True
             GetDateTimePickerSlot50().Enabled = True
@@ -510,6 +510,47 @@ Partial Public Class MainForm
         If Not String.IsNullOrEmpty(cur_groupname) Then
             reloadEvents(cur_groupname, True)
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Draws the bank's current, temperature or humidity chart for the range its radio buttons
+    ''' pick. The chart reads the current selection (cur_mac, cur_pdu_bank), which callers pass
+    ''' in; without force, the bank already drawn is not drawn again.
+    ''' </summary>
+    Private Sub populateBankCALog(ByVal mac As String, ByVal bank As Integer, ByVal force As Boolean, ByVal is_ats As Boolean)
+        Static shown As String = Nothing
+        If String.IsNullOrEmpty(mac) Then Return
+        If Not force And mac & ":" & bank = shown Then Return
+        shown = mac & ":" & bank
+        ApplySelectedDateRange()
+    End Sub
+
+    ''' <summary>
+    ''' Device events tab for a group: the events of each device of the group that the user may
+    ''' see (every such device for the all-devices group) over the month or range picked. Without
+    ''' force, the same list is not loaded again.
+    ''' </summary>
+    Private Sub reloadEvents(ByVal group As String, ByVal force As Boolean)
+        Static shown As String = Nothing
+        Dim ds, de As Date
+        GetPickedRange(RadioButton4.Checked, DateTimePicker4, DateTimePicker6, DateTimePicker5, ds, de)
+        Dim key As String = group & ds.ToString() & de.ToString()
+        If Not force And key = shown Then Return
+        shown = key
+
+        Dim devs As ArrayList
+        If group = grpAllDevices Then
+            devs = daoDev.items()
+        Else
+            devs = daoDev.getItemsForGroup(group)
+        End If
+
+        ErrorGrid.Rows.Clear()
+        If devs Is Nothing Then Return
+        Dim dev As Device
+        For Each dev In devs
+            If checkPerm(dev.getGroupname()) > 0 Then AddEventRows(dev.getMac(), ds, de)
+        Next
     End Sub
 
     Private Sub ShowSettingsDialog(ByVal sender As System.Object, ByVal e As System.EventArgs)

@@ -34,7 +34,7 @@ Partial Public Class MainForm
                     Me.GetDataGridViewTextBoxColumnSlot32.HeaderText = _translation.LoadResourceString(StringResolver.ResolveString(253111634))
                 End If
                 GetDataGridViewTextBoxColumnSlot33.Visible = False
-                lblPhase1WireConn.Visible = False
+                Label42.Visible = False
             Else
                 GetLabel4.Visible = True
                 GetNumericUpDown5.Visible = True
@@ -48,7 +48,7 @@ Partial Public Class MainForm
                     Me.GetDataGridViewTextBoxColumnSlot32.HeaderText = _translation.LoadResourceString(StringResolver.ResolveString(253111634))
                 End If
                 GetDataGridViewTextBoxColumnSlot33.Visible = True
-                lblPhase1WireConn.Visible = True
+                Label42.Visible = True
             End If
         ElseIf GetRadioButton50.Checked Then
             If Single_line Then
@@ -64,12 +64,12 @@ Partial Public Class MainForm
                     Me.GetDataGridViewTextBoxColumnSlot32.HeaderText = _translation.LoadResourceString(StringResolver.ResolveString(253109656))
                 End If
                 GetDataGridViewTextBoxColumnSlot33.Visible = False
-                lblPhase1WireConn.Visible = False
+                Label42.Visible = False
                 ' reset textbox value
                 Label23.Text = StringResolver.ResolveString(253123368)
                 Label21.Text = StringResolver.ResolveString(253123368)
-                txtPhase3CApp.Text = StringResolver.ResolveString(253123368)
-                txtNCurrent.Text = StringResolver.ResolveString(253123368)
+                SettingLabel1.Text = StringResolver.ResolveString(253123368)
+                SettingLabel2.Text = StringResolver.ResolveString(253123368)
             Else
                 GetLabel4.Visible = False
                 GetNumericUpDown5.Visible = False
@@ -83,12 +83,12 @@ Partial Public Class MainForm
                     Me.GetDataGridViewTextBoxColumnSlot32.HeaderText = _translation.LoadResourceString(StringResolver.ResolveString(253109656))
                 End If
                 GetDataGridViewTextBoxColumnSlot33.Visible = False
-                lblPhase1WireConn.Visible = False
+                Label42.Visible = False
                 ' reset textbox value
                 Label23.Text = StringResolver.ResolveString(253123368)
                 Label21.Text = StringResolver.ResolveString(253123368)
-                txtPhase3CApp.Text = StringResolver.ResolveString(253123368)
-                txtNCurrent.Text = StringResolver.ResolveString(253123368)
+                SettingLabel1.Text = StringResolver.ResolveString(253123368)
+                SettingLabel2.Text = StringResolver.ResolveString(253123368)
             End If
 
         End If
@@ -98,6 +98,37 @@ Partial Public Class MainForm
             If cur_groupname IsNot Nothing Then HandleViewGroup(cur_groupname, True)
         Else
             If cur_mac IsNot Nothing Then HandleViewPdu(cur_mac, True)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Shows a group in the open tab: its devices and chart, its data log, its devices' events or
+    ''' its report. Without force, a tab that already shows this group is left as it is.
+    ''' </summary>
+    Private Sub HandleViewGroup(ByVal group As String, ByVal force As Boolean)
+        Dim tab As TabPage = MainTabs.SelectedTab
+        If tab Is DetailsTab Then
+            plot_group_device_current_log(group, force)
+        ElseIf tab Is SettingsTab Then
+            update_group_log(group, force)
+        ElseIf tab Is LogTab Then
+            reloadEvents(group, force)
+        ElseIf tab Is TabPage1 Then
+            plot_group_log(group, force)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Shows a device in the open tab: its details and banks, its data log or its events.
+    ''' </summary>
+    Private Sub HandleViewPdu(ByVal mac As String, ByVal force As Boolean)
+        Dim tab As TabPage = MainTabs.SelectedTab
+        If tab Is OverviewTab Then
+            plot_bank_current_log(mac, force)
+        ElseIf tab Is SettingsTab Then
+            update_dev_log(mac, force)
+        ElseIf tab Is LogTab Then
+            plot_log(mac, force)
         End If
     End Sub
 
@@ -156,14 +187,14 @@ Partial Public Class MainForm
         ' them again.
         If GetRadioButtonSlot15.Checked = True Or GetRadioButtonSlot21.Checked = True Then
             RadioButton1.Enabled = False
-            txtPhase2DelayImpulse.Enabled = False
+            RadioButtonSlot01.Enabled = False
             DateTimePicker1.Enabled = False
             GetDateTimePickerSlot05.Enabled = False
             GetDateTimePickerSlot02.Enabled = False
         Else
 
             RadioButton1.Enabled = True
-            txtPhase2DelayImpulse.Enabled = True
+            RadioButtonSlot01.Enabled = True
             DateTimePicker1.Enabled = True
             GetDateTimePickerSlot05.Enabled = True
             GetDateTimePickerSlot02.Enabled = True
@@ -231,6 +262,18 @@ Partial Public Class MainForm
             HandleViewPduBank(cur_mac, cur_pdu_bank, True, cur_pdu_is_ats)
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Shows a bank: its details, outlets and chart in the bank tab; any other tab shows its
+    ''' device.
+    ''' </summary>
+    Private Sub HandleViewPduBank(ByVal mac As String, ByVal bank As Integer, ByVal force As Boolean, ByVal is_ats As Boolean)
+        If MainTabs.SelectedTab Is TabPage12 Then
+            update_bank_data(mac, bank, force, is_ats)
+        Else
+            HandleViewPdu(mac, force)
+        End If
     End Sub
 
     ' searching function for ca history aggregation
@@ -336,7 +379,7 @@ Partial Public Class MainForm
             cur_date = GetDateTimePickerSlot54.Value
             endDate = New System.DateTime(cur_date.Year, cur_date.Month, cur_date.Day, 23, 59, 59)
         ElseIf d = 1 Then
-            cur_date = MonthCalendarLogCA_2.Value
+            cur_date = DateTimePickerSlot46.Value
             ' The end is the last second of the month. A 30-day month ends on the 30th at
             ' 23:59:59.
             endDate = New System.DateTime(cur_date.Year, cur_date.Month, System.DateTime.DaysInMonth(cur_date.Year, cur_date.Month), 23, 59, 59)
@@ -357,7 +400,7 @@ Partial Public Class MainForm
             cur_date = GetDateTimePickerSlot54.Value
             endDate = New System.DateTime(cur_date.Year, cur_date.Month, cur_date.Day, 23, 59, 59)
         ElseIf GetRadioButtonSlot49.Checked Then
-            cur_date = MonthCalendarLogCA_2.Value
+            cur_date = DateTimePickerSlot46.Value
             endDate = New System.DateTime(cur_date.Year, cur_date.Month, System.DateTime.DaysInMonth(cur_date.Year, cur_date.Month), 23, 59, 59)
         Else
             cur_date = GetDateTimePickerSlot51.Value
@@ -503,16 +546,16 @@ Partial Public Class MainForm
                 ' Deletion needs permission level 2 for the group; any other result only shows a
                 ' message.
                 If checkPerm(cur_groupname) = 2 Then
-                    If (frm.RdbDelAll.Checked) Then
+                    If (frm.AllRadio.Checked) Then
                         daoCaGroupHistLog.DeleteAllForGroup(cur_groupname)
-                    ElseIf (frm.RdbDelBefore.Checked) Then
-                        daoCaGroupHistLog.DeleteBeforeDateForGroup(cur_groupname, frm.DateTimePickerDelBefore.Value)
+                    ElseIf (frm.BeforeRadio.Checked) Then
+                        daoCaGroupHistLog.DeleteBeforeDateForGroup(cur_groupname, frm.BeforeDatePicker.Value)
 
-                    ElseIf (frm.RdbDelAfter.Checked) Then
-                        daoCaGroupHistLog.DeleteAfterDateForGroup(cur_groupname, frm.DateTimePickerDelAfter.Value)
+                    ElseIf (frm.AfterRadio.Checked) Then
+                        daoCaGroupHistLog.DeleteAfterDateForGroup(cur_groupname, frm.AfterDatePicker.Value)
 
-                    ElseIf (frm.RdbDelFromTo.Checked) Then
-                        daoCaGroupHistLog.DeleteFromToDateForGroup(cur_groupname, frm.DateTimePickerDelTfrom.Value, frm.DateTimePickerDelTto.Value)
+                    ElseIf (frm.BetweenRadio.Checked) Then
+                        daoCaGroupHistLog.DeleteFromToDateForGroup(cur_groupname, frm.FromDatePicker.Value, frm.ToDatePicker.Value)
                     End If
                 Else
                     MsgBox(_translation.LoadResourceString(StringResolver.ResolveString(253108932)))
@@ -527,16 +570,16 @@ Partial Public Class MainForm
                     Dim name As String = NavigationTree.Nodes.Item(i).Text
                     If name = grpAllDevices Then Continue For
                     If checkPerm(name) = 2 Then
-                        If (frm.RdbDelAll.Checked) Then
+                        If (frm.AllRadio.Checked) Then
                             daoCaGroupHistLog.DeleteAllForGroup(name)
-                        ElseIf (frm.RdbDelBefore.Checked) Then
-                            daoCaGroupHistLog.DeleteBeforeDateForGroup(name, frm.DateTimePickerDelBefore.Value)
+                        ElseIf (frm.BeforeRadio.Checked) Then
+                            daoCaGroupHistLog.DeleteBeforeDateForGroup(name, frm.BeforeDatePicker.Value)
 
-                        ElseIf (frm.RdbDelAfter.Checked) Then
-                            daoCaGroupHistLog.DeleteAfterDateForGroup(name, frm.DateTimePickerDelAfter.Value)
+                        ElseIf (frm.AfterRadio.Checked) Then
+                            daoCaGroupHistLog.DeleteAfterDateForGroup(name, frm.AfterDatePicker.Value)
 
-                        ElseIf (frm.RdbDelFromTo.Checked) Then
-                            daoCaGroupHistLog.DeleteFromToDateForGroup(name, frm.DateTimePickerDelTfrom.Value, frm.DateTimePickerDelTto.Value)
+                        ElseIf (frm.BetweenRadio.Checked) Then
+                            daoCaGroupHistLog.DeleteFromToDateForGroup(name, frm.FromDatePicker.Value, frm.ToDatePicker.Value)
                         End If
                     Else
                         ' hasAuthority is set when a group fails the permission check; the message

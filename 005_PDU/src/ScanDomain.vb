@@ -243,16 +243,16 @@ Public Class ScanDomain
     Private Sub redirectWebForIp(ByVal index As Integer)
         Dim row As DataGridViewRow
         Dim ip As String
-        Dim fr As IpConfigForm
+        Dim fr As ModifyIpDlg
 
         row = Me.dgvScanResult.Rows.Item(index)
 
         ip = row.Cells(1).Value
         Me.Cursor = Cursors.WaitCursor
-        fr = New IpConfigForm(ip, wp)
+        fr = New ModifyIpDlg(ip, wp)
         ' The cursor is reset before the message box appears. "%%" in the translated text is
         ' replaced by the IP.
-        If Not fr.asc() Then
+        If Not fr.init() Then
             Me.Update()
             Me.Cursor = Cursors.Default
             If Not trans Is Nothing Then

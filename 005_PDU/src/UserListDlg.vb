@@ -7,6 +7,14 @@ Public Class UserListDlg
     Private userpermdao As DaoUserPerm
     Private groupdao As DaoGroup
     Private MAXUSER As Integer = 8
+    Private trans As UtilLib.Translation
+
+    ''' <summary>
+    ''' The translation is handed on to the add and edit dialogs opened from this list.
+    ''' </summary>
+    Public Sub setTrans(ByVal trans As UtilLib.Translation)
+        Me.trans = trans
+    End Sub
 
     Private Sub btnAddUser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddUser.Click
         Dim dlg As New UserAdd
@@ -20,6 +28,7 @@ Public Class UserListDlg
         Dim perms As ArrayList
         Dim perm As UserPerm
 
+        dlg.SetTrans(trans)
         dlg.setGroups(groups)
 
         If dlg.ShowDialog() <> Windows.Forms.DialogResult.OK Then
@@ -27,9 +36,9 @@ Public Class UserListDlg
             Exit Sub
         End If
 
-        Dim name As String = dlg.txtUsername.Text.Trim()
-        Dim passwd As String = dlg.txtPassword.Text.Trim()
-        Dim passwd_again As String = dlg.txtPasswdAgain.Text.Trim()
+        Dim name As String = dlg.UsernameTextBox.Text.Trim()
+        Dim passwd As String = dlg.PasswordTextBox.Text.Trim()
+        Dim passwd_again As String = dlg.PasswordAgainTextBox.Text.Trim()
 
         If name.Length = 0 Then
             MsgBox("User name is empty")
@@ -141,6 +150,7 @@ Public Class UserListDlg
         Dim perms As ArrayList = userpermdao.getItemsByUsername(username)
         Dim result As DialogResult
 
+        dlg.SetTrans(trans)
         dlg.setUsername(username)
         dlg.setGroups(groupdao.items(), perms)
         result = dlg.ShowDialog()

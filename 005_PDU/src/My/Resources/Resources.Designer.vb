@@ -44,5 +44,86 @@ Namespace My.Resources
                 resourceCulture = value
             End Set
         End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to /kWh.
+        '''</summary>
+        Friend ReadOnly Property LbsTTL() As String
+            Get
+                Return ResourceManager.GetString("LbsTTL", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to CHF.
+        '''</summary>
+        Friend ReadOnly Property UnitPricePerCHFOrienFranc() As String
+            Get
+                Return ResourceManager.GetString("UnitPricePerCHFOrienFranc", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Dollar.
+        '''</summary>
+        Friend ReadOnly Property UnitPricePerDollar() As String
+            Get
+                Return ResourceManager.GetString("UnitPricePerDollar", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Euro.
+        '''</summary>
+        Friend ReadOnly Property UnitPricePerEuro() As String
+            Get
+                Return ResourceManager.GetString("UnitPricePerEuro", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Other.
+        '''</summary>
+        Friend ReadOnly Property UnitPricePerOther() As String
+            Get
+                Return ResourceManager.GetString("UnitPricePerOther", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Pound.
+        '''</summary>
+        Friend ReadOnly Property UnitPricePerPound() As String
+            Get
+                Return ResourceManager.GetString("UnitPricePerPound", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Unit price: .
+        '''</summary>
+        Friend ReadOnly Property UnitPricePerShort() As String
+            Get
+                Return ResourceManager.GetString("UnitPricePerShort", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Yen.
+        '''</summary>
+        Friend ReadOnly Property UnitPricePerYen() As String
+            Get
+                Return ResourceManager.GetString("UnitPricePerYen", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Yuan.
+        '''</summary>
+        Friend ReadOnly Property UnitPricePerYuan() As String
+            Get
+                Return ResourceManager.GetString("UnitPricePerYuan", resourceCulture)
+            End Get
+        End Property
     End Module
 End Namespace
