@@ -313,7 +313,7 @@ Partial Public Class EasyModeForm
 
     End Sub
 
-    Private Sub OnGroupChanged(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub OnGroupChanged(ByVal d As Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
 
         Dim itms As ArrayList
         Dim dev As Device
@@ -392,7 +392,7 @@ Partial Public Class EasyModeForm
 
     End Sub
 
-    Private Sub OnDeviceSelected(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub OnDeviceSelected(ByVal d As Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
 
         If ComboBox1.SelectedItem Is Nothing Then
             Return
@@ -442,7 +442,7 @@ Partial Public Class EasyModeForm
 
     End Sub
 
-    Private Sub OnLinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub OnLinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
 
         Me.OpenLink(LinkLabel1.Links(0).LinkData)
 
@@ -811,7 +811,7 @@ Partial Public Class EasyModeForm
 
     End Sub
 
-    Private Sub OnBankButtonClicked(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub OnBankButtonClicked(ByVal d As Object, ByVal e As System.EventArgs) Handles Button1.Click, Button2.Click, Button3.Click, Button4.Click, Button5.Click, Button6.Click, Button7.Click, Button8.Click
 
         Dim curr_ats As AtsInfo
         Dim bnk_id As Integer = -1

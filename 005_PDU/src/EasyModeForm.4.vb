@@ -9,7 +9,7 @@ Partial Public Class EasyModeForm
 
 #Region "event handlers and tick function"
 
-    Private Sub UpdateEnvironmentGauge(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub UpdateEnvironmentGauge(ByVal sender As Object, ByVal e As EventArgs) Handles Button12.Click, Button11.Click
         Dim b As Button = sender
         Dim d As BaseClasses.Device = _mainForm.daoDev.getItemByIp(_mainForm.cur_ip)
         ' A Nothing sender means a timer refresh. The button for the current display mode is
@@ -318,7 +318,7 @@ Partial Public Class EasyModeForm
         GetZedGraphControl1.Refresh()
     End Sub
 
-    Private Sub OnEasyModeExit(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnEasyModeExit(ByVal sender As Object, ByVal e As EventArgs) Handles Label10.Click
         ' The timer is stopped before hiding so no tick runs while the main form is in charge.
         GetRefreshTimer.Enabled = False
         Me.Hide()
@@ -375,7 +375,7 @@ Partial Public Class EasyModeForm
         Return ret
     End Function
 
-    Private Sub OnTick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnTick(ByVal sender As Object, ByVal e As EventArgs) Handles RefreshTimer.Tick
         If Not IsTickDue() Then Return
         Me.Cursor = Cursors.WaitCursor
         Static _counter1 As Integer = 0
@@ -628,7 +628,7 @@ Partial Public Class EasyModeForm
         GetGaugePictureBox.Image = gaugeImageOut
     End Sub
 
-    Private Sub UpdatePowerGauge(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub UpdatePowerGauge(ByVal sender As Object, ByVal e As EventArgs) Handles Button9.Click
         If _translation Is Nothing Then
             _configKey = "Energy Consumption"
         Else

@@ -6,7 +6,7 @@ Partial Public Class EasyModeForm
 
     'Language support
 
-    Private Sub UpdatePowerDisplay(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub UpdatePowerDisplay(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button10.Click
         If _translation Is Nothing Then
             ' The key depends on the button's current caption. With a translation loaded, one
             ' branch reads a localised resource instead of the fixed string.
@@ -56,7 +56,7 @@ Partial Public Class EasyModeForm
         Call DrawGaugeImage(_configKey, _fontSizeMedium, _statusColor, True)
     End Sub
 
-    Private Sub RefreshDateRange(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub RefreshDateRange(ByVal sender As Object, ByVal e As EventArgs) Handles DateTimePicker1.ValueChanged, DateTimePicker2.ValueChanged, DateTimePicker3.ValueChanged, DateTimePicker4.ValueChanged
         ' Get Start Time and End Time
         Dim dtp_start = GetDateTimePicker2().Value
         Dim dtp_end = GetStartTimePicker().Value
@@ -73,7 +73,7 @@ Partial Public Class EasyModeForm
 
     Private Sub DrawComboItem( _
         ByVal sender As Object, _
-        ByVal e As System.Windows.Forms.DrawItemEventArgs)
+        ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles ThemeComboBox.DrawItem, ModeComboBox.DrawItem, ProfileComboBox.DrawItem, UnitComboBox.DrawItem, LanguageComboBox.DrawItem
 
         Dim g As Graphics = e.Graphics
         Dim sf As New StringFormat()
@@ -122,7 +122,7 @@ Partial Public Class EasyModeForm
         br.Dispose()
     End Sub
 
-    Private Sub OnPeriodChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnPeriodChanged(ByVal sender As Object, ByVal e As EventArgs) Handles LanguageComboBox.SelectedIndexChanged
         ' The list order must match ChartMode's values. With nothing selected, the index is -1.
         _selectedPeriod = CType(GetLanguageComboBox().SelectedIndex, ChartMode)
         ' Get Start Time and End Time
@@ -137,7 +137,7 @@ Partial Public Class EasyModeForm
         Call DrawBankChart(_mainForm.cur_mac, _mainForm.cur_pdu_bank, _selectedPeriod, start_time, stop_time, True)
     End Sub
 
-    Private Sub OnDeviceSelected2(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnDeviceSelected2(ByVal sender As Object, ByVal e As EventArgs) Handles ThemeComboBox.SelectedIndexChanged, ModeComboBox.SelectedIndexChanged, ProfileComboBox.SelectedIndexChanged, UnitComboBox.SelectedIndexChanged
         Dim ecombo As ComboBox = CType(sender, ComboBox)
         ' Ensure we haven't re-selected our Header item
         If ecombo.SelectedIndex = 0 Then

@@ -145,10 +145,10 @@ Partial Class EasyModeForm
         '
         Me.ContentLayoutPanel.BackColor = System.Drawing.Color.White
         resources.ApplyResources(Me.ContentLayoutPanel, StringResolver.ResolveString(253131152))
-        Me.ContentLayoutPanel.Controls.Add(Me.HintLabel, 0, 3)
+        Me.ContentLayoutPanel.Controls.Add(Me.HintLabel, 1, 3)
         Me.ContentLayoutPanel.Controls.Add(Me.NoteLabel, 0, 3)
-        Me.ContentLayoutPanel.Controls.Add(Me.Label14, 0, 3)
-        Me.ContentLayoutPanel.Controls.Add(Me.ErrorLabel, 0, 3)
+        Me.ContentLayoutPanel.Controls.Add(Me.Label14, 3, 3)
+        Me.ContentLayoutPanel.Controls.Add(Me.ErrorLabel, 2, 3)
         Me.ContentLayoutPanel.Controls.Add(Me.GaugeCaptionLabel, 3, 0)
         Me.ContentLayoutPanel.Controls.Add(Me.MinLabel, 2, 0)
         Me.ContentLayoutPanel.Controls.Add(Me.MaxLabel, 1, 0)

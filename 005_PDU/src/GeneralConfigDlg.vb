@@ -181,7 +181,11 @@ Public Class GeneralConfigDlg
 
         ' For the free-text currency an empty name is refused.
         If (Me.cbxCurrency.SelectedIndex = Me.cbxCurrency.Items.Count - 1 AndAlso Me.txtCurrency.Text.Length = 0) Then
-            MsgBox(trans.LoadResourceString("IDS_INPUT_UINT_CURRENCY"))
+            If (trans IsNot Nothing) Then
+                MsgBox(trans.LoadResourceString("IDS_INPUT_UINT_CURRENCY"))
+            Else
+                MsgBox("Please input Unit Currency")
+            End If
             Exit Sub
         End If
         Me.DialogResult = System.Windows.Forms.DialogResult.OK

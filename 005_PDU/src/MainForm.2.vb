@@ -301,7 +301,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub OnFormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub OnFormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         RemoveHandler Me._dbConnection.Connection.StateChange, AddressOf Me.OnConnectionStateChanged
         Me._dbConnection.Connection.Close()
     End Sub

@@ -10,7 +10,7 @@ Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
     Private Sub OnFormLoad(ByVal sender As Object,
-                               ByVal e As System.EventArgs)
+                               ByVal e As System.EventArgs) Handles MyBase.Load
 
 
         Dim devs As New ArrayList()
@@ -456,7 +456,7 @@ Partial Public Class MainForm
         x = 1
     End Sub
 
-    Private Sub OnDeleteDeviceClick(sender As Object, e As EventArgs)
+    Private Sub OnDeleteDeviceClick(sender As Object, e As EventArgs) Handles ExitMenuItem.Click
         If Not (RequireDeviceSelected()) Then
             Return
         End If
@@ -546,7 +546,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub OnDeletePduClick(sender As Object, e As EventArgs)
+    Private Sub OnDeletePduClick(sender As Object, e As EventArgs) Handles HelpMenuItem.Click
         Dim ip As String
         Dim mac As String
         ' The IP and MAC are captured from the current selection before it is validated.
@@ -651,7 +651,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub OnDeleteGroupClick(sender As Object, e As EventArgs)
+    Private Sub OnDeleteGroupClick(sender As Object, e As EventArgs) Handles ToolStripMenuItem5.Click
         ' Only the user matching this resolved name may delete groups.
         If myname <> StringResolver.ResolveString(253123594) Then
             MsgBox(_translation.LoadResourceString("76"))

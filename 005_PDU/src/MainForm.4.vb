@@ -275,7 +275,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub EditDevice(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub EditDevice(ByVal sender As Object, ByVal e As System.EventArgs) Handles AboutMenuItem.Click
         Dim d As Device
         If False = RequireLeafNodeSelected() Then Exit Sub
 
@@ -520,7 +520,7 @@ Partial Public Class MainForm
         End Select
     End Function
 
-    Private Sub RefreshDetailView(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub RefreshDetailView(ByVal d As Object, ByVal e As System.EventArgs) Handles RefreshTimer.Tick, SaveButton.Click
         ' Level 0 is a group node. Level 2 is a bank node, shown as ip or mac plus ":" and the
         ' bank name. Only the data for the open tab is refreshed.
         If (cur_nodelevel = 0) Then
@@ -560,7 +560,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub ExportCaBankResults(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub ExportCaBankResults(ByVal d As Object, ByVal e As System.EventArgs) Handles RefreshMenuItem.Click
         Dim dlg As SaveFileDialog = New SaveFileDialog
 
         dlg.Filter = "Text (*.txt)|*.txt|All files (*.*)|*.*"
@@ -628,7 +628,7 @@ Partial Public Class MainForm
         fs = Nothing
     End Sub
 
-    Private Sub ExportEventLog(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub ExportEventLog(ByVal d As Object, ByVal e As System.EventArgs) Handles GetToolStripMenuItem16.Click
         Dim dlg As SaveFileDialog = New SaveFileDialog
 
         dlg.Filter = "Text (*.txt)|*.txt|All files (*.*)|*.*"
@@ -686,14 +686,14 @@ Partial Public Class MainForm
         fs = Nothing
     End Sub
 
-    Private Sub ExitClick(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub ExitClick(ByVal d As Object, ByVal e As System.EventArgs) Handles PrintMenuItem.Click
         Me.Close()
     End Sub
 
     ''' <summary>
     ''' Only root may rename, and the all-devices group can never be renamed.
     ''' </summary>
-    Private Sub RenameGroup(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub RenameGroup(ByVal d As Object, ByVal e As System.EventArgs) Handles ImportMenuItem.Click
         If (myname <> "root") Then
             MsgBox(_translation.LoadResourceString("_NO_PERM_"))
             Exit Sub
@@ -769,13 +769,13 @@ Partial Public Class MainForm
         NavigationTree.Sort()
     End Sub
 
-    Private Sub ReloadGroupView(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub ReloadGroupView(ByVal d As Object, ByVal e As System.EventArgs) Handles GetButton13.Click
         If (Not cur_groupname Is Nothing) Then
             plot_group_device_current_log(cur_groupname, True)
         End If
     End Sub
 
-    Private Sub OpenGeneralConfig(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub OpenGeneralConfig(ByVal d As Object, ByVal e As System.EventArgs) Handles PasteMenuItem.Click
 
         Dim dlg As GeneralConfigDlg = New GeneralConfigDlg
         dlg.setValue(_sysConfig)

@@ -14,7 +14,7 @@ Partial Public Class MainForm
 
     'commonly used
 
-    Private Sub OnScanDevicesClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnScanDevicesClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyMenuItem.Click
 
         Dim scd As New ScanDomain
         scd.setTv(NavigationTree, Me, grpAllDevices)
@@ -245,7 +245,7 @@ Partial Public Class MainForm
             newNode.SelectedImageIndex = 0
         End If
     End Sub
-    Private Sub OnUserManageClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnUserManageClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
 
         Dim f As New UserListDlg(daoUser, daoUserPerm, daoGroup)
         f.setTrans(_translation)
@@ -274,26 +274,26 @@ Partial Public Class MainForm
 
         End If
     End Sub
-    Private Sub OnFirstLinkClicked(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnFirstLinkClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LinkLabel1.LinkClicked
 
         Dim txt As String = LinkLabel1.Links(0).LinkData
         OpenLink(txt)
 
 
     End Sub
-    Private Sub OnSecondLinkClicked(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnSecondLinkClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GetLinkLabel37.LinkClicked
 
         Dim txt As String = GetLinkLabel37.Links(0).LinkData
         OpenLink(txt)
 
 
     End Sub
-    Private Sub OnAboutClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnAboutClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SettingsMenuItem.Click
         Dim a As New AboutBox()
         a.SetTrans(_translation)
         a.ShowDialog()
     End Sub
-    Private Sub OnViewCurrentMacClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnViewCurrentMacClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GetButton21.Click
         If cur_mac Is Nothing = False Then
             plot_bank_current_log(cur_mac, True)
         End If
@@ -555,7 +555,7 @@ Partial Public Class MainForm
         GetZedGraphControlSlot26.AxisChange()
         GetZedGraphControlSlot26.Refresh()
     End Sub
-    Private Sub OnReportTabChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnReportTabChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MainTabs.SelectedIndexChanged
 
         Dim tname As String = MainTabs.SelectedTab.Name
         If tname = DetailsTab.Name Then

@@ -19,7 +19,7 @@ Imports BaseClasses.DeviceData
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub ClearCaResultsClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ClearCaResultsClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem2.Click
         Dim rangedlg As RmRangePickerDlg
         rangedlg = CreateRangePicker("著作100@26401", True)
 
@@ -150,7 +150,7 @@ Partial Public Class MainForm
         Me.Cursor = Cursors.Default
     End Sub
 
-    Private Sub ClearEventLogClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ClearEventLogClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem4.Click
         Dim rangedlg As RmRangePickerDlg
         rangedlg = CreateRangePicker("著作100@26465", False)
 
@@ -251,7 +251,7 @@ Partial Public Class MainForm
         Me.Cursor = Cursors.Default
     End Sub
 
-    Private Sub ClearBankHistoryClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ClearBankHistoryClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem3.Click
         Dim rangedlg As RmRangePickerDlg
         rangedlg = CreateRangePicker("著作100@26488", False)
 
@@ -358,7 +358,7 @@ Partial Public Class MainForm
     ''' Every picker is disabled first and then only the ones for the checked radio are enabled, so
     ''' switching options never leaves a stale picker active.
     ''' </summary>
-    Private Sub UpdateRangeOptionState(ByVal sender As System.Object, ByVal e As EventArgs)
+    Private Sub UpdateRangeOptionState(ByVal sender As System.Object, ByVal e As EventArgs) Handles RadioButton2.CheckedChanged, RadioButton12.CheckedChanged
         DateTimePicker7.Enabled = False
         DateTimePicker3.Enabled = False
         DateTimePicker2.Enabled = False
@@ -375,7 +375,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Same disable-then-enable pattern: one picker for the single-date option, two for the range.
     ''' </summary>
-    Private Sub UpdateThresholdControlsState(ByVal sender As System.Object, ByVal e As EventArgs)
+    Private Sub UpdateThresholdControlsState(ByVal sender As System.Object, ByVal e As EventArgs) Handles RadioButton4.CheckedChanged, RadioButton3.CheckedChanged
         DateTimePicker4.Enabled = False
         DateTimePicker6.Enabled = False
         DateTimePicker5.Enabled = False
@@ -391,7 +391,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Same pattern across three options; if no radio is checked, all four pickers stay disabled.
     ''' </summary>
-    Private Sub UpdateModeControlsState(ByVal sender As System.Object, ByVal e As EventArgs)
+    Private Sub UpdateModeControlsState(ByVal sender As System.Object, ByVal e As EventArgs) Handles GetRadioButton34.CheckedChanged, GetRadioButton27.CheckedChanged, GetRadioButton26.CheckedChanged
         GetDateTimePicker32().Enabled = False
         GetDateTimePicker24().Enabled = False
         GetDateTimePicker29().Enabled = False
@@ -410,7 +410,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Same pattern; the third option enables both range pickers.
     ''' </summary>
-    Private Sub UpdateAlarmControlsState(ByVal sender As System.Object, ByVal e As EventArgs)
+    Private Sub UpdateAlarmControlsState(ByVal sender As System.Object, ByVal e As EventArgs) Handles GetRadioButtonSlot56.CheckedChanged, GetRadioButtonSlot49.CheckedChanged, GetRadioButtonSlot48.CheckedChanged
         GetDateTimePickerSlot54().Enabled = False
         DateTimePickerSlot46.Enabled = False
         GetDateTimePickerSlot51().Enabled = False
@@ -426,7 +426,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub ForceUpdateDevice(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ForceUpdateDevice(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportMenuItem.Click
         If Not RequireDeviceSelected() Then
             Return
         End If
@@ -466,7 +466,7 @@ Partial Public Class MainForm
     ''' Clicking the same column again flips the direction; clicking a new column always starts
     ''' ascending. Only the state is recorded here.
     ''' </summary>
-    Private Sub OnFirstGridColumnHeaderClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs)
+    Private Sub OnFirstGridColumnHeaderClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles EntriesGrid.ColumnHeaderMouseClick
         If Me._firstSortColumn = e.ColumnIndex Then
             If Me._firstSortDirection = ComponentModel.ListSortDirection.Ascending Then
                 Me._firstSortDirection = ComponentModel.ListSortDirection.Descending
@@ -484,7 +484,7 @@ Partial Public Class MainForm
     ''' Same toggle rule as the first grid, but kept in a separate pair of fields so each grid keeps
     ''' its own order.
     ''' </summary>
-    Private Sub OnSecondGridColumnHeaderClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs)
+    Private Sub OnSecondGridColumnHeaderClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles ErrorGrid.ColumnHeaderMouseClick
         If Me._pendingSortColumnIndex = e.ColumnIndex Then
             If Me._pendingSortDirection = ComponentModel.ListSortDirection.Ascending Then
                 Me._pendingSortDirection = ComponentModel.ListSortDirection.Descending
@@ -498,14 +498,14 @@ Partial Public Class MainForm
         Me._pendingSortColumnIndex = e.ColumnIndex
     End Sub
 
-    Private Sub ReloadCurrentPduData(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ReloadCurrentPduData(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GetComboBoxSlot41.SelectedIndexChanged
         ' Both cur_pdu and cur_mac must be set; otherwise the click does nothing.
         If (Not Me.cur_pdu Is Nothing) And (Not Me.cur_mac Is Nothing) Then
             populateBankCALog(Me.cur_mac, Me.cur_pdu_bank, True, Me.cur_pdu_is_ats)
         End If
     End Sub
 
-    Private Sub ShowGroupDetails(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ShowGroupDetails(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearButton.Click
         ' Does nothing while no group is current, whether the name is Nothing or empty.
         If Not String.IsNullOrEmpty(cur_groupname) Then
             reloadEvents(cur_groupname, True)
@@ -553,7 +553,7 @@ Partial Public Class MainForm
         Next
     End Sub
 
-    Private Sub ShowSettingsDialog(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ShowSettingsDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GetToolStripMenuItem12.Click
         Dim dlg As DbSettingDlg
         dlg = New DbSettingDlg
 
@@ -583,7 +583,7 @@ Partial Public Class MainForm
         enableTick()
     End Sub
 
-    Private Sub ExportBankHistoryToFile(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ExportBankHistoryToFile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SortMenuItem.Click
         Dim dlg As SaveFileDialog
         dlg = New SaveFileDialog
         dlg.Filter = "著作100@26516"
@@ -657,7 +657,7 @@ Partial Public Class MainForm
         fs = Nothing
     End Sub
 
-    Private Sub ShowServiceControlDialog(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ShowServiceControlDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GetToolStripMenuItem38.Click
         Dim dlg As ServiceCtrlDlg
         dlg = New ServiceCtrlDlg
 

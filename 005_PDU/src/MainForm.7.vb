@@ -12,7 +12,7 @@ Partial Public Class MainForm
 
     'the Ui mode (1 easymode, 2 expert mode)
 
-    Private Sub OnDisplayModeChanged(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub OnDisplayModeChanged(ByVal d As Object, ByVal e As System.EventArgs) Handles GetRadioButton50.CheckedChanged, GetRadioButton51.CheckedChanged
         Dim chg As RadioButton = d
         ' CheckedChanged fires for the button being cleared as well as the one being set;
         ' returning on the cleared one makes the work run once per switch.
@@ -132,7 +132,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub OnWindowStateChanged(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub OnWindowStateChanged(ByVal d As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
 
         Static oldSize As Boolean = False
 
@@ -182,7 +182,7 @@ Partial Public Class MainForm
         Return res
     End Function
 
-    Private Sub UpdateControlsEnabled(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub UpdateControlsEnabled(ByVal d As Object, ByVal e As System.EventArgs) Handles GetRadioButtonSlot19.CheckedChanged, GetRadioButtonSlot20.CheckedChanged, GetRadioButtonSlot21.CheckedChanged, GetRadioButtonSlot22.CheckedChanged, GetRadioButtonSlot13.CheckedChanged, GetRadioButtonSlot14.CheckedChanged, GetRadioButtonSlot15.CheckedChanged, GetRadioButtonSlot16.CheckedChanged
         ' Either of these two choices disables the date controls, and any other choice enables
         ' them again.
         If GetRadioButtonSlot15.Checked = True Or GetRadioButtonSlot21.Checked = True Then
@@ -207,7 +207,7 @@ Partial Public Class MainForm
     End Sub
 
 
-    Private Sub RefreshPduTitle(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub RefreshPduTitle(ByVal d As Object, ByVal e As System.EventArgs) Handles RefreshTimer.Tick
 
         Try
 
@@ -233,7 +233,7 @@ Partial Public Class MainForm
         End Try
     End Sub
 
-    Private Sub OnSwitchToEasyMode(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub OnSwitchToEasyMode(ByVal d As Object, ByVal e As System.EventArgs) Handles GetToolStripMenuItemSlot28.Click
 
         ModeUI = 1
         Me.Hide()
@@ -255,7 +255,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub OnReloadHistory(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub OnReloadHistory(ByVal d As Object, ByVal e As System.EventArgs) Handles Button1.Click
         ' A reload needs both a PDU and a MAC; both conditions are evaluated, since And does not
         ' short-circuit.
         If cur_pdu IsNot Nothing And cur_mac IsNot Nothing Then
@@ -478,7 +478,7 @@ Partial Public Class MainForm
         GetZedGraphControlSlot45.Refresh()
     End Sub
 
-    Private Sub OnExportHistoryClicked(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub OnExportHistoryClicked(ByVal d As Object, ByVal e As System.EventArgs) Handles GetToolStripMenuItemSlot59.Click
 
 
         Dim sf As New SaveFileDialog()
@@ -529,7 +529,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub OnDeleteHistoryClicked(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub OnDeleteHistoryClicked(ByVal d As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem6.Click
         ' Nothing happens unless a group node is selected and the range dialog returns a form.
         If RequireGroupNodeSelected() = False Then Return
         Dim frm As RmRangePickerDlg = CreateRangePicker(StringResolver.ResolveString(253108861), True)

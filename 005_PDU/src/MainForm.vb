@@ -223,4 +223,20 @@ Partial Public Class MainForm
     Private _translation As UtilLib.Translation
 #End Region
 
+    ' The objects first, since handlers run while InitializeComponent sets the controls (a
+    ' radio button's Checked); OnFormLoad (Load) does the rest.
+    Public Sub New()
+        _translation = New UtilLib.Translation()
+        _snmpClient = New SNMPWp()
+        _sysConfig = New SysConfig.SysConfig()
+        _serviceCtrl = New ServiceCtrl.ServiceCtrl()
+        _dbConnection = New OdbcConnectionWrapper()
+        _appMutex = New Mutex()
+        _easyModeForm = New EasyModeForm()
+        _fileEncoding = System.Text.Encoding.Default
+        _cultureInfo = System.Globalization.CultureInfo.InvariantCulture
+
+        InitializeComponent()
+    End Sub
+
 End Class

@@ -43,7 +43,9 @@ Public Class SmartPDUService
 
     Private _ThreadSnmpGet As Thread
 
-    Private dbp As New OdbcConnection()
+    ' The DAOs share the connection through one wrapper; dbp is its connection.
+    Private dbw As New OdbcConnectionWrapper()
+    Private dbp As OdbcConnection = dbw.Connection
 
     '***** dao part define
     Private daoDev As DaoDevice
@@ -244,8 +246,9 @@ Public Class SmartPDUService
         ' attempts do not start reconnect threads.
         AddHandler dbp.StateChange, AddressOf onDbpStateChange
 
+        Dim bMSSQL As Boolean = UtilLib.UtilClass.getDbType(dc.getDbType()) = UtilLib.UtilClass.DB_TYPE.MSSQL
         daoDbInfo = New DaoDatabaseInfo()
-        daoDbInfo.setDB(dbp)
+        daoDbInfo.setDB(dbw, bMSSQL)
         ' Start-up stops here if the schema does not match, before any DAO or thread is created.
         If daoDbInfo.checkDbVersioin() = False Then
             Throw New Exception("The version of database schema is not matched the expected one, please update!")
@@ -253,25 +256,25 @@ Public Class SmartPDUService
 
         'create dao and set the db connection
         daoEvents = New DaoEventLog()
-        daoEvents.setDB(dbp)
+        daoEvents.setDB(dbw, bMSSQL)
 
 
         daoDev = New DaoDevice
-        daoDev.setDB(dbp)
+        daoDev.setDB(dbw, bMSSQL)
 
         daoBankCAHist = New DaoBankCAHistory
-        daoBankCAHist.setDB(dbp)
+        daoBankCAHist.setDB(dbw, bMSSQL)
         daoBankCARes = New DaoBankCAResult()
-        daoBankCARes.setDB(dbp)
+        daoBankCARes.setDB(dbw, bMSSQL)
         daoBankCurr = New DaoBankCurrent
-        daoBankCurr.setDB(dbp)
+        daoBankCurr.setDB(dbw, bMSSQL)
 
         daoPlugCAHist = New DaoPlugCAHistory
-        daoPlugCAHist.setDB(dbp)
+        daoPlugCAHist.setDB(dbw, bMSSQL)
         daoPlugCARes = New DaoPlugCAResult
-        daoPlugCARes.setDB(dbp)
+        daoPlugCARes.setDB(dbw, bMSSQL)
         daoPlugCurr = New DaoPlugCurrent
-        daoPlugCurr.setDB(dbp)
+        daoPlugCurr.setDB(dbw, bMSSQL)
 
 
         '### current account
@@ -286,10 +289,10 @@ Public Class SmartPDUService
 
         'create dao for log
         daoBankCAHistLog = New DaoBankCAHistoryLog()
-        daoBankCAHistLog.setDB(dbp)
+        daoBankCAHistLog.setDB(dbw, bMSSQL)
 
         daoPlugCAHistLog = New DaoPlugCAHistoryLog()
-        daoPlugCAHistLog.setDB(dbp)
+        daoPlugCAHistLog.setDB(dbw, bMSSQL)
 
         '### Make sure for every 1 minute save a value, no more 
         cahl_interval = 60
@@ -330,31 +333,31 @@ Public Class SmartPDUService
             daoCurrAcct.setPlugCaResultDao(Nothing)
             daoCurrAcct = Nothing
 
-            daoDev.setDB(Nothing)
+            daoDev.setDB(Nothing, False)
             daoDev = Nothing
 
-            daoEvents.setDB(Nothing)
+            daoEvents.setDB(Nothing, False)
             daoEvents = Nothing
 
-            daoBankCAHist.setDB(Nothing)
+            daoBankCAHist.setDB(Nothing, False)
             daoBankCAHist = Nothing
-            daoBankCARes.setDB(Nothing)
+            daoBankCARes.setDB(Nothing, False)
             daoBankCARes = Nothing
-            daoBankCurr.setDB(Nothing)
+            daoBankCurr.setDB(Nothing, False)
             daoBankCurr = Nothing
 
-            daoPlugCAHist.setDB(Nothing)
+            daoPlugCAHist.setDB(Nothing, False)
             daoPlugCAHist = Nothing
-            daoPlugCARes.setDB(Nothing)
+            daoPlugCARes.setDB(Nothing, False)
             daoPlugCARes = Nothing
-            daoPlugCurr.setDB(Nothing)
+            daoPlugCurr.setDB(Nothing, False)
             daoPlugCurr = Nothing
 
             'dao for log
-            daoBankCAHistLog.setDB(Nothing)
+            daoBankCAHistLog.setDB(Nothing, False)
             daoBankCAHistLog = Nothing
 
-            daoPlugCAHistLog.setDB(Nothing)
+            daoPlugCAHistLog.setDB(Nothing, False)
             daoPlugCAHistLog = Nothing
 
             '### Third: Close the Database
@@ -2184,7 +2187,7 @@ Public Class SmartPDUService
                             ' power-lost value.
                             If current >= 0 Then
                                 daoBankCurr.setCurrentStatusForMacBank(mac, b + 1, current, bank_new_status, Now)
-                                daoCurrAcct.updateBankAccount(mac, ip, b + 1, CLng(current), Now)
+                                daoCurrAcct.updateBankAccountCurrent(mac, ip, b + 1, CLng(current), Now)
                             Else
                                 daoBankCurr.setCurrentStatusForMacBank(mac, b + 1, current, bank_new_status, Now)
                             End If
@@ -2202,7 +2205,7 @@ Public Class SmartPDUService
 
                 Try
                     If total_curr >= 0 Then
-                        daoCurrAcct.updateBankAccount(mac, ip, 0, CLng(total_curr), Now)
+                        daoCurrAcct.updateBankAccountCurrent(mac, ip, 0, CLng(total_curr), Now)
                         daoDev.updateTotalCurrentForMac(mac, total_curr)
                         ' Device thresholds use strictly greater than, while bank thresholds use
                         ' greater than or equal.
