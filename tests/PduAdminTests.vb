@@ -73,6 +73,7 @@ Public Class PduAdminTests
                 Catch ex As InvalidOperationException
                     Return
                 End Try
+                IO.File.AppendAllText("/tmp/adm/trace.log", Threading.Thread.CurrentThread.ManagedThreadId & " " & Now.ToString("HH:mm:ss.fff") & " top=" & If(top Is Nothing, "-", top.GetType().Name & ":" & top.GetHashCode()) & " last=" & If(last Is Nothing, "-", last.GetHashCode().ToString()) & " todo=" & todo.Count & " forms=" & Application.OpenForms.Count & vbLf)
                 If top Is Nothing Then Return
                 If failure Is Nothing And Now < limit Then
                     If top Is last Or todo.Count = 0 Then Return

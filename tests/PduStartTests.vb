@@ -54,7 +54,8 @@ Public Class PduStartTests
         Using t As New Timer With {.Interval = 200}
             AddHandler t.Tick, Sub()
                                    For Each o As Form In Application.OpenForms
-                                       If Not o.Visible Then Continue For
+                                       ' Only this thread's dialogs: test classes run side by side.
+                                       If Not o.Visible Or o.InvokeRequired Then Continue For
                                        Select Case o.GetType().Name
                                            Case "MessageBoxForm"
                                                seen.Add("MessageBox")

@@ -114,7 +114,12 @@ Public Class ServiceTests
         Settings(False)
         GetType(PDUService.SmartPDUService).GetField("dc", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(svc, New SysConfig.SysConfig(ini))
         Run("OnStart", New Object() {New String() {}})
+        ' Stopped while it holds no database lock, which would be left abandoned.
+        Dim db As DbDao.OdbcConnectionWrapper = CType(Member("dbw"), DbDao.OdbcConnectionWrapper)
+        db.lock()
         CType(Member("_ThreadSnmpGet"), Threading.Thread).Abort()
+        CType(Member("_ThreadSnmpGet"), Threading.Thread).Join()
+        db.unlock()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

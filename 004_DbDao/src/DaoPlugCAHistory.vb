@@ -289,7 +289,7 @@ Public Class DaoPlugCAHistory
       Dim result As New ArrayList
       Me.db.lock(600)
       Dim cmd As OdbcCommand = Me.db.CreateCommand
-      cmd.CommandText = "select " & Me.allColumns & " from " & Me.tablename & " where mac=? and bank=? and plug_offset=?"
+      cmd.CommandText = "select " & Me.allColumns & " from " & Me.tablename & " where mac=? and bank=? and plug_offset=? order by time_stamp"
       cmd.Parameters.Add(String.Empty, Me.stringType).Value = mac
       cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = bank
       cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = offset
