@@ -17,11 +17,16 @@ Imports Xunit
 ''' DaoGroup.items() fails on its hidden SQL, so the user list hands its dialogs no groups; the
 ''' permission grid is filled here from Group objects.
 ''' </summary>
+<Collection("forms")>
 Public Class PduAdminTests
     Private Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
     Private ReadOnly users As New DaoUser, perms As New DaoUserPerm, groups As New DaoGroup
 
     Public Sub New()
+        ' Under WinForms' own context on this thread xunit would run other classes' tests inside
+        ' a dialog's message loop; the thread keeps xunit's.
+        If TypeOf Threading.SynchronizationContext.Current Is WindowsFormsSynchronizationContext Then WindowsFormsSynchronizationContext.Uninstall()
+        WindowsFormsSynchronizationContext.AutoInstall = False
         Dim server As String = String.Format("DRIVER={{{0}}};SERVER={1};UID={2};PWD={3};", UtilClass.getMySQLOdbcDriverName(),
             Environment.GetEnvironmentVariable("PDU_TEST_DB_HOST"), Environment.GetEnvironmentVariable("PDU_TEST_DB_USER"),
             Environment.GetEnvironmentVariable("PDU_TEST_DB_PASSWORD"))
@@ -68,12 +73,11 @@ Public Class PduAdminTests
                 Dim top As Form = Nothing
                 Try
                     For Each f As Form In Application.OpenForms
-                        If f.Visible And Not f.InvokeRequired Then top = f
+                        If f.Visible And f.IsHandleCreated AndAlso Not f.InvokeRequired Then top = f
                     Next
                 Catch ex As InvalidOperationException
                     Return
                 End Try
-                IO.File.AppendAllText("/tmp/adm/trace.log", Threading.Thread.CurrentThread.ManagedThreadId & " " & Now.ToString("HH:mm:ss.fff") & " top=" & If(top Is Nothing, "-", top.GetType().Name & ":" & top.GetHashCode()) & " last=" & If(last Is Nothing, "-", last.GetHashCode().ToString()) & " todo=" & todo.Count & " forms=" & Application.OpenForms.Count & vbLf)
                 If top Is Nothing Then Return
                 If failure Is Nothing And Now < limit Then
                     If top Is last Or todo.Count = 0 Then Return

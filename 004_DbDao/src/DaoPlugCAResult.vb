@@ -530,14 +530,13 @@ Public Class DaoPlugCAResult
         Dim cmd As System.Data.Odbc.OdbcCommand
         cmd = dbp.CreateCommand()
 
-        ' WHEREAfterBeforeMac binds the first date to "<=" and the second to ">=". So d_from acts
-        ' as the upper bound and d_to as the lower one, and only days with d_to <= day <= d_from
-        ' are deleted.
+        ' WHEREAfterBeforeMac takes the upper bound ("<=") first, so d_to is bound ahead of d_from;
+        ' days with d_from <= day <= d_to are deleted.
         cmd.CommandText = "delete from " + TableName + " " + WHEREAfterBeforeMac
 
         cmd.Parameters.Add(String.Empty, MSSQLtype).Value = mac
-        cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = (d_from.Year() * 10000 + d_from.Month() * 100 + d_from.Day())
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = (d_to.Year() * 10000 + d_to.Month() * 100 + d_to.Day())
+        cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = (d_from.Year() * 10000 + d_from.Month() * 100 + d_from.Day())
 
         Try
             cmd.ExecuteNonQuery()

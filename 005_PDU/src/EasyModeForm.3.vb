@@ -250,7 +250,8 @@ Partial Public Class EasyModeForm
         updateGrpDevList()
         LanguageComboBox.SelectedIndex = 0
 
-        _selectedPeriod = ChartMode.VOLTAGE
+        ' The chart combo's first item, selected just above.
+        _selectedPeriod = ChartMode.Current
 
         Dim pane As GraphPane = ZedGraphControl1.GraphPane
 

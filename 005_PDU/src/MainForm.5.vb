@@ -734,6 +734,7 @@ Partial Public Class MainForm
         EntriesGrid.Rows.Clear()
         If Not GetRadioButton51.Checked Then
             AddPowerLogRows(dev, ds, de)
+            ResortGrid(EntriesGrid)
             Return
         End If
 
@@ -741,11 +742,11 @@ Partial Public Class MainForm
         Dim total As Integer = daoCaBankHistLog.getItemCountBetweenDatesForMac(mac, de, ds)
         Dim trans As Integer = _sysConfig.getTemperatureTransform()
         Dim h As BankCAHistory
-        For Each h In daoCaBankHistLog.getItemsBetweenDatesForMac(mac, de, ds, 0, rows, True)
+        For Each h In daoCaBankHistLog.getItemsBetweenDatesForMac(mac, de, ds, GetDataLogPageStart(key, total, rows), rows, True)
             EntriesGrid.Rows.Add(dev.getIp(), h.getTimeStamp().ToString(ST_DT_FMT), h.getBank(), (h.getBankCurrent() / 10).ToString("f1"), _
                                  UtilClass.getUserTemperature(h.getTemperature(), trans).ToString("f1"), h.getHumidity())
         Next
-        GetLabel8.Text = "1/" & Math.Max(1, Math.Ceiling(total / rows)).ToString()
+        ResortGrid(EntriesGrid)
 
         SettingLabel1.Text = (daoCaBankHistLog.getAvgCurrentBetweenDatesForMac(mac, de, ds) / 10).ToString("f1") + "A"
         SettingLabel2.Text = (daoCaBankHistLog.getAccuCurrentBetweenDatesForMac(mac, de, ds) / 10).ToString("f1") + "A"
@@ -780,16 +781,17 @@ Partial Public Class MainForm
             For Each dev In devs
                 If checkPerm(dev.getGroupname()) > 0 Then AddPowerLogRows(dev, ds, de)
             Next
+            ResortGrid(EntriesGrid)
             Return
         End If
 
         Dim rows As Integer = Math.Max(1, CInt(GetNumericUpDown5.Value))
         Dim total As Integer = daoCaGroupHistLog.getItemCountBetweenDatesForGroup(group, de, ds)
         Dim h As GroupCAHistory
-        For Each h In daoCaGroupHistLog.getItemsBetweenDatesForGroup(group, de, ds, 0, rows, True)
+        For Each h In daoCaGroupHistLog.getItemsBetweenDatesForGroup(group, de, ds, GetDataLogPageStart(key, total, rows), rows, True)
             EntriesGrid.Rows.Add(h.getGroupname(), h.getTimeStamp().ToString(ST_DT_FMT), "-", (h.getGroupCurrent() / 10).ToString("f1"), "-", "-")
         Next
-        GetLabel8.Text = "1/" & Math.Max(1, Math.Ceiling(total / rows)).ToString()
+        ResortGrid(EntriesGrid)
 
         SettingLabel1.Text = (daoCaGroupHistLog.getAvgCurrentBetweenDatesForGroup(group, de, ds) / 10).ToString("f1") + "A"
         SettingLabel2.Text = (daoCaGroupHistLog.getAccuCurrentBetweenDatesForGroup(group, de, ds) / 10).ToString("f1") + "A"
@@ -819,6 +821,71 @@ Partial Public Class MainForm
         Next
     End Sub
 
+    ' The current log's page (from 1) and page count, and the log they belong to.
+    Private _dataLogPage As Integer = 1
+    Private _dataLogPages As Integer = 1
+    Private _dataLogKey As String
+
+    ''' <summary>
+    ''' The first row of the current log's page to show: page 1 of a log (key) not shown before,
+    ''' else the page stepped to, kept within the pages that total rows make; GetLabel8 shows it as
+    ''' page/pages.
+    ''' </summary>
+    Private Function GetDataLogPageStart(ByVal key As String, ByVal total As Integer, ByVal rows As Integer) As Integer
+        If key <> _dataLogKey Then _dataLogPage = 1
+        _dataLogKey = key
+        _dataLogPages = Math.Max(1, CInt(Math.Ceiling(total / rows)))
+        _dataLogPage = Math.Min(Math.Max(1, _dataLogPage), _dataLogPages)
+        GetLabel8.Text = _dataLogPage.ToString() & "/" & _dataLogPages.ToString()
+        Return (_dataLogPage - 1) * rows
+    End Function
+
+    Private Sub OnDataLogPageClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles GetButton7.Click, GetButton9.Click, GetButton6.Click, GetButton10.Click
+        If sender Is GetButton7 Then
+            StepDataLogPage(PAGE_OPERATION.FIRST_PAGE)
+        ElseIf sender Is GetButton9 Then
+            StepDataLogPage(PAGE_OPERATION.PREV_PAGE)
+        ElseIf sender Is GetButton6 Then
+            StepDataLogPage(PAGE_OPERATION.NEXT_PAGE)
+        Else
+            StepDataLogPage(PAGE_OPERATION.LAST_PAGE)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Steps the data log's current log to the first, previous, next or last page and shows it.
+    ''' </summary>
+    Private Sub StepDataLogPage(ByVal op As PAGE_OPERATION)
+        Select Case op
+            Case PAGE_OPERATION.FIRST_PAGE
+                _dataLogPage = 1
+            Case PAGE_OPERATION.PREV_PAGE
+                _dataLogPage -= 1
+            Case PAGE_OPERATION.NEXT_PAGE
+                _dataLogPage += 1
+            Case PAGE_OPERATION.LAST_PAGE
+                _dataLogPage = _dataLogPages
+        End Select
+        If cur_nodelevel = 0 Then
+            update_group_log(cur_groupname, True)
+        Else
+            update_dev_log(cur_mac, True)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' A reloaded data log or events grid that a header click put in order gets that order again:
+    ''' the column and direction its header clicks recorded.
+    ''' </summary>
+    Private Sub ResortGrid(ByVal grid As DataGridView)
+        If grid.SortedColumn Is Nothing Then Return
+        If grid Is EntriesGrid Then
+            grid.Sort(grid.Columns(_firstSortColumn), _firstSortDirection)
+        Else
+            grid.Sort(grid.Columns(_pendingSortColumnIndex), _pendingSortDirection)
+        End If
+    End Sub
+
     ''' <summary>
     ''' Device events tab: the device's events over the month or range its pickers give. Without
     ''' force, the same list is not loaded again.
@@ -834,6 +901,7 @@ Partial Public Class MainForm
 
         ErrorGrid.Rows.Clear()
         AddEventRows(mac, ds, de)
+        ResortGrid(ErrorGrid)
     End Sub
 
     ''' <summary>

@@ -464,7 +464,7 @@ Partial Public Class MainForm
 
     ''' <summary>
     ''' Clicking the same column again flips the direction; clicking a new column always starts
-    ''' ascending. Only the state is recorded here.
+    ''' ascending. The grid takes that order, and takes it again when reloaded (ResortGrid).
     ''' </summary>
     Private Sub OnFirstGridColumnHeaderClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles EntriesGrid.ColumnHeaderMouseClick
         If Me._firstSortColumn = e.ColumnIndex Then
@@ -478,6 +478,7 @@ Partial Public Class MainForm
         End If
 
         Me._firstSortColumn = e.ColumnIndex
+        ResortGrid(EntriesGrid)
     End Sub
 
     ''' <summary>
@@ -496,6 +497,7 @@ Partial Public Class MainForm
         End If
 
         Me._pendingSortColumnIndex = e.ColumnIndex
+        ResortGrid(ErrorGrid)
     End Sub
 
     Private Sub ReloadCurrentPduData(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GetComboBoxSlot41.SelectedIndexChanged
@@ -551,6 +553,7 @@ Partial Public Class MainForm
         For Each dev In devs
             If checkPerm(dev.getGroupname()) > 0 Then AddEventRows(dev.getMac(), ds, de)
         Next
+        ResortGrid(ErrorGrid)
     End Sub
 
     Private Sub ShowSettingsDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GetToolStripMenuItem12.Click

@@ -202,6 +202,12 @@ Partial Public Class MainForm
         End If
     End Sub
 
+    Private Sub OnShowReportClick(ByVal d As Object, ByVal e As System.EventArgs) Handles GetButtonSlot07.Click
+        If Not String.IsNullOrEmpty(cur_groupname) Then
+            plot_group_log(cur_groupname, True)
+        End If
+    End Sub
+
     Public Sub RestoreWindowState()
         Me.WindowState = Me._previousWindowState
     End Sub
@@ -273,6 +279,52 @@ Partial Public Class MainForm
             update_bank_data(mac, bank, force, is_ats)
         Else
             HandleViewPdu(mac, force)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The selected node becomes the current selection by its level, as BuildDeviceTree makes
+    ''' them: a group (0), a device by its IP (1) or a bank "Bank1:name/" (2), the last two seen in
+    ''' their group. The open tab shows it; a tab that can't show that level gives way to the
+    ''' level's own tab (group info, device info, bank info).
+    ''' </summary>
+    Private Sub OnTreeNodeSelected(ByVal d As Object, ByVal e As TreeViewEventArgs) Handles NavigationTree.AfterSelect
+        Dim n As TreeNode = e.Node
+        Dim devNode As TreeNode = IIf(n.Level = 2, n.Parent, n)
+        Dim dev As BaseClasses.Device = Nothing
+        If n.Level > 0 Then
+            dev = daoDev.getItemByIp(devNode.Text)
+            If dev Is Nothing Then Return
+        End If
+
+        Dim grpNode As TreeNode = IIf(n.Level = 0, n, devNode.Parent)
+        cur_nodelevel = n.Level
+        cur_groupname = grpNode.Text
+        cur_ip = Nothing
+        cur_mac = Nothing
+        cur_pdu = Nothing
+        cur_pdu_bank = -1
+        cur_pdu_is_ats = False
+        If dev IsNot Nothing Then
+            cur_ip = dev.getIp()
+            cur_mac = dev.getMac()
+            cur_pdu_is_ats = _atsInfoDao.getItemByMac(cur_mac) IsNot Nothing
+        End If
+        If n.Level = 2 Then
+            cur_pdu = n.Text
+            cur_pdu_bank = Integer.Parse(n.Text.Substring(4, n.Text.IndexOf(":") - 4))
+        End If
+
+        Dim tab As TabPage = MainTabs.SelectedTab
+        If cur_nodelevel = 0 Then
+            If tab Is OverviewTab Or tab Is TabPage12 Then MainTabs.SelectedTab = DetailsTab
+            HandleViewGroup(cur_groupname, True)
+        ElseIf cur_nodelevel = 1 Then
+            If tab Is DetailsTab Or tab Is TabPage12 Or tab Is TabPage1 Then MainTabs.SelectedTab = OverviewTab
+            HandleViewPdu(cur_mac, True)
+        Else
+            If tab Is DetailsTab Or tab Is TabPage1 Then MainTabs.SelectedTab = TabPage12
+            HandleViewPduBank(cur_mac, cur_pdu_bank, True, cur_pdu_is_ats)
         End If
     End Sub
 
