@@ -52,10 +52,9 @@ Public Class PduAdminTests
         Return o.GetType().GetMethod(name, Flags).Invoke(o, args)
     End Function
 
-    ''' <summary>Clicks a dialog's button once the step that asks for it has returned.</summary>
-    Private Shared Sub Click(ByVal f As Form, ByVal button As String)
-        Dim b As Button = CType(Member(f, button), Button)
-        f.BeginInvoke(New MethodInvoker(AddressOf b.PerformClick))
+    ''' <summary>Runs a dialog's OK handler once the step that asks for it has returned.</summary>
+    Private Shared Sub ClickOk(ByVal f As Form)
+        f.BeginInvoke(New MethodInvoker(Sub() Run(f, "OK_Button_Click", Nothing, EventArgs.Empty)))
     End Sub
 
     ''' <summary>
@@ -117,7 +116,7 @@ Public Class PduAdminTests
                 Member(d, "UsernameTextBox").Text = name
                 Member(d, "PasswordTextBox").Text = pw
                 Member(d, "PasswordAgainTextBox").Text = again
-                Click(d, "OkButton")
+                ClickOk(d)
             End Sub}
         steps.AddRange(more)
         Answer(Sub() Run(list, "btnAddUser_Click", Nothing, EventArgs.Empty), steps.ToArray())
@@ -214,7 +213,7 @@ Public Class PduAdminTests
                    Dim d As UserEdit = CType(f, UserEdit)
                    Member(d, "txtPassword").Text = "pw9"
                    Member(d, "txtPasswdAgain").Text = "pw9"
-                   Click(d, "OK_Button")
+                   ClickOk(d)
                End Sub)
         Assert.Equal(UtilClass.EncodeStrToMD5("reader", "pw9"), users.getItemByUsername("reader").getPassword())
     End Sub
@@ -227,7 +226,7 @@ Public Class PduAdminTests
                    Dim d As UserAdminEdit = CType(f, UserAdminEdit)
                    Member(d, "txtPassword").Text = "secret"
                    Member(d, "txtPasswdAgain").Text = "secret"
-                   Click(d, "OK_Button")
+                   ClickOk(d)
                End Sub)
         Assert.Equal(UtilClass.EncodeStrToMD5("admin", "secret"), users.getItemByUsername("admin").getPassword())
         Assert.Empty(perms.getItemsByUsername("admin"))
@@ -265,19 +264,19 @@ Public Class PduAdminTests
                        Member(d, "SMTPSvr").Text = "127.0.0.1" : Member(d, "SMTPPort").Text = "2525" : Member(d, "SMTPAcct").Text = "pdu@example.org"
                        Member(d, "SMTPTo_2").Text = "ops@example.org"
                        Member(d, "txtDataLogPeriod").Text = "1441"
-                       Click(d, "OK_Button")
+                       ClickOk(d)
                    End Sub,
                    Reply(DialogResult.OK),
                    Sub(f)
                        ' The last currency, "other", needs a name.
                        Member(d, "cbxCurrency").SelectedIndex = 6
                        Member(d, "txtDataLogPeriod").Text = "30"
-                       Click(d, "OK_Button")
+                       ClickOk(d)
                    End Sub,
                    Reply(DialogResult.OK),
                    Sub(f)
                        Member(d, "cbxCurrency").SelectedIndex = 5
-                       Click(d, "OK_Button")
+                       ClickOk(d)
                    End Sub)
             Assert.Equal(DialogResult.OK, ret)
             Assert.True(d.getValue(dc))

@@ -595,7 +595,8 @@ Partial Public Class EasyModeForm
     End Function
 
     Private Sub DrawGaugeImage(ByVal leftTitle As String, ByVal gaugeCurrentValue As Single, ByVal bankColor As Color, Optional ByVal isTempHumi As Boolean = False)
-        Dim gaugeImageOut As New Bitmap(GetGaugePictureBox.Width, GetGaugePictureBox.Height, PixelFormat.Format24bppRgb)
+        ' 32 bits: Mono's libgdiplus shows a 24-bit bitmap in a PictureBox blank.
+        Dim gaugeImageOut As New Bitmap(GetGaugePictureBox.Width, GetGaugePictureBox.Height, PixelFormat.Format32bppArgb)
         Dim g As Graphics = Graphics.FromImage(gaugeImageOut)
         GetLoadGaugeLabel.Visible = False
 

@@ -271,6 +271,7 @@ Partial Public Class MainForm
             Me.InfoLabel8.Visible = True
         Else
             Me.GetLinkLabel37().Text = cur_ip
+            Me.GetLinkLabel37().Visible = True
             Me.InfoLabel8.Visible = False
             Me.GetLinkLabel37().Links.Item(0).LinkData = "http://" + cur_ip + "/"
         End If

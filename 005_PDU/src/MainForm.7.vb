@@ -323,7 +323,7 @@ Partial Public Class MainForm
             If tab Is DetailsTab Or tab Is TabPage12 Or tab Is TabPage1 Then MainTabs.SelectedTab = OverviewTab
             HandleViewPdu(cur_mac, True)
         Else
-            If tab Is DetailsTab Or tab Is TabPage1 Then MainTabs.SelectedTab = TabPage12
+            If tab Is DetailsTab Or tab Is OverviewTab Or tab Is TabPage1 Then MainTabs.SelectedTab = TabPage12
             HandleViewPduBank(cur_mac, cur_pdu_bank, True, cur_pdu_is_ats)
         End If
     End Sub
