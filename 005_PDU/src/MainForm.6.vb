@@ -529,11 +529,16 @@ Partial Public Class MainForm
 
     ''' <summary>
     ''' Device events tab for a group: the events of each device of the group that the user may
-    ''' see (every such device for the all-devices group) over the month or range picked. Without
-    ''' force, the same list is not loaded again.
+    ''' see (every such device for the all-devices group) over the month or range picked; while a
+    ''' device or bank of the group is selected, that device's events. Without force, the same list
+    ''' is not loaded again.
     ''' </summary>
     Private Sub reloadEvents(ByVal group As String, ByVal force As Boolean)
         Static shown As String = Nothing
+        If cur_nodelevel > 0 Then
+            plot_log(cur_mac, force)
+            Return
+        End If
         Dim ds, de As Date
         GetPickedRange(RadioButton4.Checked, DateTimePicker4, DateTimePicker6, DateTimePicker5, ds, de)
         Dim key As String = group & ds.ToString() & de.ToString()
