@@ -365,4 +365,89 @@ Public Class PduDeviceJobTests
         Assert.Equal("g9", CType(f.daoUserPerm.getItemsByUsername("op")(0), UserPerm).getGroupname())
     End Sub
 
+    ''' <summary>The history daos and the dashboard controls that the delete jobs use and reset.</summary>
+    Private Sub ForDelete(ByVal f As MainForm)
+        For Each fi As FieldInfo In GetType(MainForm).GetFields(BindingFlags.Public Or BindingFlags.Instance)
+            If fi.Name.StartsWith("daoCa") OrElse fi.Name = "daoEventLog" Then
+                fi.SetValue(f, Activator.CreateInstance(fi.FieldType))
+                fi.FieldType.GetMethod("setDB").Invoke(fi.GetValue(f), {db, False})
+            End If
+        Next
+        For Each n As String In {"GetTableLayoutPanelSlot36", "GetDataGridView23", "GetSplitContainer22", "GetComboBoxSlot41", "GetZedGraphControlSlot26", "GetRadioButton34"}
+            Dim fi As FieldInfo = GetType(MainForm).GetField("_" & n, Flags)   ' the field, so no handler runs
+            fi.SetValue(f, Activator.CreateInstance(fi.FieldType))
+        Next
+        Dim t As TableLayoutPanel = CType(C(f, "GetTableLayoutPanelSlot36"), TableLayoutPanel)
+        For i As Integer = 0 To 5
+            t.RowStyles.Add(New RowStyle())
+        Next
+        C(f, "GetComboBoxSlot41").Items.Add("-")
+    End Sub
+
+    Private Function NewBank(ByVal f As MainForm, ByVal mac As String, ByVal bank As Integer) As BankCurrent
+        Dim b As New BankCurrent
+        b.setMac(mac) : b.setBank(bank) : b.setTimeStamp(Now) : b.setBankVoltage(220) : b.setBankWarning(100) : b.setBankCritical(150)
+        b.setBankModelName("PDU-A") : b.setBankModelNo("PA/16/8") : b.setBankIdentify("Left") : b.setBankStatus("N")
+        Assert.True(f.daoBankCurr.persist(b) > 0)
+        Return b
+    End Function
+
+    <Fact>
+    Public Sub DeleteDevice_RowsAndBothTreeNodesGo()
+        Const M As String = "00:0A:0B:0C:03:48"
+        Dim f As MainForm = NewMainForm()
+        ForDelete(f)
+        NewDevice(f, M, "127.0.3.48", "g1")
+        NewBank(f, M, 1)
+        Dim nodes As TreeNodeCollection = Tree(f).Nodes
+        nodes.Add("All").Nodes.Add("127.0.3.48")
+        nodes.Add("g1").Nodes.Add("127.0.3.48")
+        Tree(f).SelectedNode = nodes(1).Nodes(0)
+        f.cur_mac = M : f.cur_ip = "127.0.3.48"
+
+        Call New Script().Play(Sub() Run(f, "OnDeleteDeviceClick", Nothing, EventArgs.Empty))
+
+        Assert.Null(f.daoDev.getItemByMac(M))
+        Assert.Null(f.daoBankCurr.getItemByMacBank(M, 1))
+        Assert.Equal({0, 0}, {nodes(0).Nodes.Count, nodes(1).Nodes.Count})
+    End Sub
+
+    <Fact>
+    Public Sub DeleteBank_ItsRowsAndNodesGo_TheDeviceStays()
+        Const M As String = "00:0A:0B:0C:03:49"
+        Dim f As MainForm = NewMainForm()
+        ForDelete(f)
+        NewDevice(f, M, "127.0.3.49", "g1")
+        NewBank(f, M, 1)
+        NewBank(f, M, 2)
+        Dim nodes As TreeNodeCollection = Tree(f).Nodes
+        For Each g As String In {"All", "g1"}
+            Dim dn As TreeNode = nodes.Add(g).Nodes.Add("127.0.3.49")
+            dn.Nodes.Add("Bank1") : dn.Nodes.Add("Bank2")
+        Next
+        Tree(f).SelectedNode = nodes(1).Nodes(0).Nodes(0)
+        f.cur_mac = M : f.cur_ip = "127.0.3.49" : f.cur_pdu = "Bank1" : f.cur_pdu_bank = 1
+
+        Call New Script().Play(Sub() Run(f, "OnDeletePduClick", Nothing, EventArgs.Empty))
+
+        Assert.Null(f.daoBankCurr.getItemByMacBank(M, 1))
+        Assert.NotNull(f.daoBankCurr.getItemByMacBank(M, 2))
+        Assert.NotNull(f.daoDev.getItemByMac(M))
+        For Each g As TreeNode In nodes
+            Assert.Equal({"Bank2"}, (From n As TreeNode In g.Nodes(0).Nodes Select n.Text).ToArray())
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ForcePoll_SetsTheDevicesFlag()
+        Const M As String = "00:0A:0B:0C:03:50"
+        Dim f As MainForm = NewMainForm()
+        NewDevice(f, M, "127.0.3.50", "g1")
+        Tree(f).SelectedNode = Tree(f).Nodes.Add("g1").Nodes.Add("127.0.3.50")
+
+        Call New Script().Play(Sub() Run(f, "ForceUpdateDevice", Nothing, EventArgs.Empty))
+
+        Assert.Equal(1, f.daoDev.getItemByMac(M).getForceUpdate())
+    End Sub
+
 End Class
