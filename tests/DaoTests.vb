@@ -14,18 +14,23 @@ Public Class DaoDb
     Public ReadOnly Db As New OdbcConnectionWrapper
 
     Public Sub New()
+        Create(Db, "pdutest_dao")
+    End Sub
+
+    ''' <summary>Makes the database name anew from the wizard's schema and opens db on it.</summary>
+    Public Shared Sub Create(ByVal db As OdbcConnectionWrapper, ByVal name As String)
         Dim server As String = String.Format("DRIVER={{{0}}};SERVER={1};UID={2};PWD={3};", UtilClass.getMySQLOdbcDriverName(),
             Environment.GetEnvironmentVariable("PDU_TEST_DB_HOST"), Environment.GetEnvironmentVariable("PDU_TEST_DB_USER"),
             Environment.GetEnvironmentVariable("PDU_TEST_DB_PASSWORD"))
         Using c As New OdbcConnection(server)
             c.Open()
-            Exec(c, "DROP DATABASE IF EXISTS pdutest_dao")
-            Exec(c, "CREATE DATABASE pdutest_dao character set utf8")
+            Exec(c, "DROP DATABASE IF EXISTS " & name)
+            Exec(c, "CREATE DATABASE " & name & " character set utf8")
         End Using
-        Db.Connection.ConnectionString = server & "DATABASE=pdutest_dao;"
-        Db.Connection.Open()
+        db.Connection.ConnectionString = server & "DATABASE=" & name & ";"
+        db.Connection.Open()
         For Each sql As String In InitSql()
-            Exec(Db.Connection, sql)
+            Exec(db.Connection, sql)
         Next
     End Sub
 

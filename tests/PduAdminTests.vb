@@ -27,20 +27,8 @@ Public Class PduAdminTests
         ' a dialog's message loop; the thread keeps xunit's.
         If TypeOf Threading.SynchronizationContext.Current Is WindowsFormsSynchronizationContext Then WindowsFormsSynchronizationContext.Uninstall()
         WindowsFormsSynchronizationContext.AutoInstall = False
-        Dim server As String = String.Format("DRIVER={{{0}}};SERVER={1};UID={2};PWD={3};", UtilClass.getMySQLOdbcDriverName(),
-            Environment.GetEnvironmentVariable("PDU_TEST_DB_HOST"), Environment.GetEnvironmentVariable("PDU_TEST_DB_USER"),
-            Environment.GetEnvironmentVariable("PDU_TEST_DB_PASSWORD"))
-        Using c As New OdbcConnection(server)
-            c.Open()
-            DaoDb.Exec(c, "DROP DATABASE IF EXISTS pdutest_admin")
-            DaoDb.Exec(c, "CREATE DATABASE pdutest_admin character set utf8")
-        End Using
         Dim db As New OdbcConnectionWrapper
-        db.Connection.ConnectionString = server & "DATABASE=pdutest_admin;"
-        db.Connection.Open()
-        For Each sql As String In DaoDb.InitSql()
-            DaoDb.Exec(db.Connection, sql)
-        Next
+        DaoDb.Create(db, "pdutest_admin")
         users.setDB(db, False) : perms.setDB(db, False) : groups.setDB(db, False)
     End Sub
 

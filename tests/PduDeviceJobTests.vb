@@ -25,19 +25,7 @@ Public Class PduDeviceJobTests
     Private ReadOnly db As New OdbcConnectionWrapper
 
     Public Sub New()
-        Dim server As String = String.Format("DRIVER={{{0}}};SERVER={1};UID={2};PWD={3};", UtilClass.getMySQLOdbcDriverName(),
-            Environment.GetEnvironmentVariable("PDU_TEST_DB_HOST"), Environment.GetEnvironmentVariable("PDU_TEST_DB_USER"),
-            Environment.GetEnvironmentVariable("PDU_TEST_DB_PASSWORD"))
-        Using c As New OdbcConnection(server)
-            c.Open()
-            DaoDb.Exec(c, "DROP DATABASE IF EXISTS pdutest_devjobs")
-            DaoDb.Exec(c, "CREATE DATABASE pdutest_devjobs character set utf8")
-        End Using
-        db.Connection.ConnectionString = server & "DATABASE=pdutest_devjobs;"
-        db.Connection.Open()
-        For Each sql As String In DaoDb.InitSql()
-            DaoDb.Exec(db.Connection, sql)
-        Next
+        DaoDb.Create(db, "pdutest_devjobs")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -16,20 +16,8 @@ Public Class PduEasyModeTests
 
     <Fact>
     Public Sub PduAtsVoltage_IsTheVoltageOfTheBankRow_ZeroWithoutOne()
-        Dim server As String = String.Format("DRIVER={{{0}}};SERVER={1};UID={2};PWD={3};", UtilClass.getMySQLOdbcDriverName(),
-            Environment.GetEnvironmentVariable("PDU_TEST_DB_HOST"), Environment.GetEnvironmentVariable("PDU_TEST_DB_USER"),
-            Environment.GetEnvironmentVariable("PDU_TEST_DB_PASSWORD"))
-        Using c As New OdbcConnection(server)
-            c.Open()
-            DaoDb.Exec(c, "DROP DATABASE IF EXISTS pdutest_pdu_easy")
-            DaoDb.Exec(c, "CREATE DATABASE pdutest_pdu_easy character set utf8")
-        End Using
         Dim db As New OdbcConnectionWrapper
-        db.Connection.ConnectionString = server & "DATABASE=pdutest_pdu_easy;"
-        db.Connection.Open()
-        For Each sql As String In DaoDb.InitSql()
-            DaoDb.Exec(db.Connection, sql)
-        Next
+        DaoDb.Create(db, "pdutest_pdu_easy")
 
         Dim dao As New DaoBankCurrent
         dao.setDB(db, False)
@@ -63,20 +51,8 @@ Public Class PduEasyModeJobTests
     Public Sub New()
         If TypeOf Threading.SynchronizationContext.Current Is WindowsFormsSynchronizationContext Then WindowsFormsSynchronizationContext.Uninstall()
         WindowsFormsSynchronizationContext.AutoInstall = False
-        Dim server As String = String.Format("DRIVER={{{0}}};SERVER={1};UID={2};PWD={3};", UtilClass.getMySQLOdbcDriverName(),
-            Environment.GetEnvironmentVariable("PDU_TEST_DB_HOST"), Environment.GetEnvironmentVariable("PDU_TEST_DB_USER"),
-            Environment.GetEnvironmentVariable("PDU_TEST_DB_PASSWORD"))
-        Using c As New OdbcConnection(server)
-            c.Open()
-            DaoDb.Exec(c, "DROP DATABASE IF EXISTS pdutest_easymode")
-            DaoDb.Exec(c, "CREATE DATABASE pdutest_easymode character set utf8")
-        End Using
         Dim db As New OdbcConnectionWrapper
-        db.Connection.ConnectionString = server & "DATABASE=pdutest_easymode;"
-        db.Connection.Open()
-        For Each sql As String In DaoDb.InitSql()
-            DaoDb.Exec(db.Connection, sql)
-        Next
+        DaoDb.Create(db, "pdutest_easymode")
 
         main = CType(FormatterServices.GetUninitializedObject(GetType(PDU.MainForm)), PDU.MainForm)
         GC.SuppressFinalize(main)

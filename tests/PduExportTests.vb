@@ -27,19 +27,7 @@ Public Class PduExportTests
     Private ReadOnly file As String = Path.Combine(Path.GetTempPath(), "pdutest_export.csv")
 
     Public Sub New()
-        Dim server As String = String.Format("DRIVER={{{0}}};SERVER={1};UID={2};PWD={3};", UtilClass.getMySQLOdbcDriverName(),
-            Environment.GetEnvironmentVariable("PDU_TEST_DB_HOST"), Environment.GetEnvironmentVariable("PDU_TEST_DB_USER"),
-            Environment.GetEnvironmentVariable("PDU_TEST_DB_PASSWORD"))
-        Using c As New OdbcConnection(server)
-            c.Open()
-            DaoDb.Exec(c, "DROP DATABASE IF EXISTS pdutest_export")
-            DaoDb.Exec(c, "CREATE DATABASE pdutest_export character set utf8")
-        End Using
-        db.Connection.ConnectionString = server & "DATABASE=pdutest_export;"
-        db.Connection.Open()
-        For Each sql As String In DaoDb.InitSql()
-            DaoDb.Exec(db.Connection, sql)
-        Next
+        DaoDb.Create(db, "pdutest_export")
         System.IO.File.Delete(file)
     End Sub
 

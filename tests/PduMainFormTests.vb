@@ -60,20 +60,8 @@ Public Class PduMainFormTests
 
     <Fact>
     Public Sub KnownDevice_NewAddressAndGroup_ReachDatabaseAndTree()
-        Dim server As String = String.Format("DRIVER={{{0}}};SERVER={1};UID={2};PWD={3};", UtilLib.UtilClass.getMySQLOdbcDriverName(),
-            Environment.GetEnvironmentVariable("PDU_TEST_DB_HOST"), Environment.GetEnvironmentVariable("PDU_TEST_DB_USER"),
-            Environment.GetEnvironmentVariable("PDU_TEST_DB_PASSWORD"))
-        Using c As New OdbcConnection(server)
-            c.Open()
-            DaoDb.Exec(c, "DROP DATABASE IF EXISTS pdutest_gui")
-            DaoDb.Exec(c, "CREATE DATABASE pdutest_gui character set utf8")
-        End Using
         Dim db As New OdbcConnectionWrapper
-        db.Connection.ConnectionString = server & "DATABASE=pdutest_gui;"
-        db.Connection.Open()
-        For Each sql As String In DaoDb.InitSql()
-            DaoDb.Exec(db.Connection, sql)
-        Next
+        DaoDb.Create(db, "pdutest_gui")
 
         Dim f As MainForm = NewMainForm()
         f.daoDev = New DaoDevice()

@@ -22,17 +22,7 @@ Public Class PduStartTests
     Private ReadOnly db As New OdbcConnectionWrapper
 
     Public Sub New()
-        Dim server As String = String.Format("DRIVER={{{0}}};SERVER={1};UID={2};PWD={3};", UtilClass.getMySQLOdbcDriverName(), host, user, pass)
-        Using c As New OdbcConnection(server)
-            c.Open()
-            DaoDb.Exec(c, "DROP DATABASE IF EXISTS pdutest_start")
-            DaoDb.Exec(c, "CREATE DATABASE pdutest_start character set utf8")
-        End Using
-        db.Connection.ConnectionString = server & "DATABASE=pdutest_start;"
-        db.Connection.Open()
-        For Each sql As String In DaoDb.InitSql()
-            DaoDb.Exec(db.Connection, sql)
-        Next
+        DaoDb.Create(db, "pdutest_start")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -19,19 +19,7 @@ Public Class PduViewTests
     Private ReadOnly f As New MainForm()
 
     Public Sub New()
-        Dim server As String = String.Format("DRIVER={{{0}}};SERVER={1};UID={2};PWD={3};", UtilClass.getMySQLOdbcDriverName(),
-            Environment.GetEnvironmentVariable("PDU_TEST_DB_HOST"), Environment.GetEnvironmentVariable("PDU_TEST_DB_USER"),
-            Environment.GetEnvironmentVariable("PDU_TEST_DB_PASSWORD"))
-        Using c As New OdbcConnection(server)
-            c.Open()
-            DaoDb.Exec(c, "DROP DATABASE IF EXISTS pdutest_views")
-            DaoDb.Exec(c, "CREATE DATABASE pdutest_views character set utf8")
-        End Using
-        db.Connection.ConnectionString = server & "DATABASE=pdutest_views;"
-        db.Connection.Open()
-        For Each sql As String In DaoDb.InitSql()
-            DaoDb.Exec(db.Connection, sql)
-        Next
+        DaoDb.Create(db, "pdutest_views")
         ' Every DAO of the form, as OnFormLoad makes them.
         For Each fi As FieldInfo In GetType(MainForm).GetFields(BindingFlags.Public Or BindingFlags.Instance)
             If fi.FieldType.Namespace = "DbDao" AndAlso fi.FieldType.GetMethod("setDB") IsNot Nothing Then
