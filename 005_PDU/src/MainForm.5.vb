@@ -616,6 +616,12 @@ Partial Public Class MainForm
         End If
     End Sub
 
+    ''' <summary>The devices of a group; every device for the all-devices group.</summary>
+    Private Function GetGroupDevices(ByVal group As String) As ArrayList
+        If group = grpAllDevices Then Return daoDev.items()
+        Return daoDev.getItemsForGroup(group)
+    End Function
+
     ''' <summary>
     ''' Group info tab: the devices of the group (every device the user may see for the
     ''' all-devices group) with their status and last reading, then the group's current chart over
@@ -628,12 +634,7 @@ Partial Public Class MainForm
         If Not force And group = shown Then Return
         shown = group
 
-        Dim devs As ArrayList
-        If group = grpAllDevices Then
-            devs = daoDev.items()
-        Else
-            devs = daoDev.getItemsForGroup(group)
-        End If
+        Dim devs As ArrayList = GetGroupDevices(group)
 
         Label27.Text = group
         PagesGrid.Rows.Clear()
@@ -770,12 +771,7 @@ Partial Public Class MainForm
 
         EntriesGrid.Rows.Clear()
         If Not GetRadioButton51.Checked Then
-            Dim devs As ArrayList
-            If group = grpAllDevices Then
-                devs = daoDev.items()
-            Else
-                devs = daoDev.getItemsForGroup(group)
-            End If
+            Dim devs As ArrayList = GetGroupDevices(group)
             If devs Is Nothing Then Return
             Dim dev As Device
             For Each dev In devs

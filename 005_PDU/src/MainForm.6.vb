@@ -545,12 +545,7 @@ Partial Public Class MainForm
         If Not force And key = shown Then Return
         shown = key
 
-        Dim devs As ArrayList
-        If group = grpAllDevices Then
-            devs = daoDev.items()
-        Else
-            devs = daoDev.getItemsForGroup(group)
-        End If
+        Dim devs As ArrayList = GetGroupDevices(group)
 
         ErrorGrid.Rows.Clear()
         If devs Is Nothing Then Return
