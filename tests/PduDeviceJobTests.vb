@@ -42,7 +42,7 @@ Public Class PduDeviceJobTests
     Private Function Device(ByVal ip As String, ByVal mac As String) As String
         Dim file As String = Path.GetTempFileName()
         System.IO.File.WriteAllLines(file, {
-            "descr=Stand-in PDU", "mac=" & mac, "name=pdu", "ipinfo=static/" & ip & "/255.255.255.0/127.0.3.254/0/0", "banks=1",
+            "descr=Stand-in PDU", "mac=" & mac, "name=pdu", "location=", "contact=", "ipinfo=static/" & ip & "/255.255.255.0/127.0.3.254/0/0", "banks=1",
             "bank1.current=52", "bank1.thres1=100", "bank1.thres2=150", "bank1.volt=220", "bank1.modelname=PDU-A",
             "bank1.modelno=PA/16/8", "bank1.identify=Left", "bank1.plug1=Web,1,0,0,0", "bank1.plug2=Mail,1,0,0,0",
             "ats.thres1=80", "ats.thres2=120", "ats.inputa=Mains", "ats.inputb=UPS", "ats.primary=1"})
@@ -311,6 +311,120 @@ Public Class PduDeviceJobTests
         Assert.Equal({"Grid", "UPS"}, {a.getInputAId(), a.getInputBId()})
         b = f.daoBankCurr.getItemByMacBank(M, 1)
         Assert.Equal({100, 140}, {b.getBankWarning(), b.getBankCritical()})
+    End Sub
+
+    <Fact>
+    Public Sub AddDevice_EmptyAddressIsRefused_ThenTheDeviceJoinsItsGroupWithItsDestinations()
+        Const M As String = "00:0A:0B:0C:03:51"
+        Device("127.0.3.51", M)
+        Dim f As MainForm = NewMainForm()
+        Dim nodes As TreeNodeCollection = Tree(f).Nodes
+        nodes.Add("All")
+        nodes.Add("g1")
+
+        Dim s As New Script()
+        s.Add("DeviceEntry", Sub(d)
+                                 C(d, "lstDeviceGroups").SelectedItem = "g1"
+                                 C(d, "OK_Button").PerformClick()
+                             End Sub)
+        s.Add("DeviceEntry", Sub(d)
+                                 C(d, "lstDeviceGroups").SelectedItem = "g1"
+                                 C(d, "txtIp").Text = "127.0.3.51"
+                                 C(d, "txtCommunity").Text = "private"
+                                 C(d, "txtTrapDest").Text = "127.0.0.9"
+                                 C(d, "txtSyslogDest").Text = "127.0.0.8"
+                                 C(d, "OK_Button").PerformClick()
+                             End Sub)
+        s.Play(Sub()
+                   Run(f, "OnAddDeviceClick", Nothing, EventArgs.Empty)
+                   Assert.Null(f.daoDev.getItemByMac(M))
+                   Run(f, "OnAddDeviceClick", Nothing, EventArgs.Empty)
+               End Sub)
+
+        Dim dev As Device = f.daoDev.getItemByMac(M)
+        Assert.Equal({"127.0.3.51", "g1", "private", "127.0.0.9", "127.0.0.8"},
+                     {dev.getIp(), dev.getGroupname(), dev.getCommunity(), dev.getTrapDest(), dev.getSyslogDest()})
+        For Each g As TreeNode In nodes
+            Assert.Equal({"127.0.3.51"}, (From n As TreeNode In g.Nodes Select n.Text).ToArray())
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub EditDevice_HighTemperatureBelowLowIsRefused_ThenFieldsReachDeviceAndDatabaseInCelsius()
+        Const M As String = "00:0A:0B:0C:03:52"
+        Dim file As String = Device("127.0.3.52", M)
+        Dim f As MainForm = NewMainForm()
+        f._sysConfig = New SysConfig.SysConfig()
+        f._sysConfig.setTemperatureTransform(1)   ' Fahrenheit
+        NewDevice(f, M, "127.0.3.52", "g1")        ' 0..100 C
+        Dim nodes As TreeNodeCollection = Tree(f).Nodes
+        nodes.Add("All").Nodes.Add("127.0.3.52")
+        nodes.Add("g1").Nodes.Add("127.0.3.52")
+        nodes.Add("g2")
+        Tree(f).SelectedNode = nodes(1).Nodes(0)
+
+        Dim shown As String = Nothing
+        Dim s As New Script()
+        s.Add("DeviceEdit", Sub(d)
+                                shown = C(d, "txtTempLow").Text & "/" & C(d, "txtTempHigh").Text
+                                C(d, "txtTempLow").Text = "104"
+                                C(d, "txtTempHigh").Text = "50"
+                                C(d, "OK_Button").PerformClick()
+                            End Sub)
+        s.Add("DeviceEdit", Sub(d)
+                                C(d, "txtTempLow").Text = "50"
+                                C(d, "txtTempHigh").Text = "104"
+                                C(d, "txtHumiLow").Text = "20"
+                                C(d, "txtHumiHigh").Text = "80"
+                                C(d, "txtWarningCurrent").Text = "8"
+                                C(d, "txtCriticalCurrent").Text = "12.5"
+                                C(d, "txtSysName").Text = "pdu-9"
+                                C(d, "txtSysLoc").Text = "rack 9"
+                                C(d, "txtSysContact").Text = "ops"
+                                C(d, "txtSyslogDest").Text = "127.0.0.8"
+                                C(d, "txtECER").Text = "1.5"
+                                C(d, "lstDeviceGroups").SelectedItem = "g2"
+                                C(d, "OK_Button").PerformClick()
+                            End Sub)
+        s.Play(Sub() Run(f, "OnEditDeviceClick", Nothing, EventArgs.Empty))
+
+        Assert.Equal("32/212", shown)
+        Dim dev As Device = f.daoDev.getItemByMac(M)
+        Assert.Equal({"pdu-9", "rack 9", "ops", "127.0.0.8", "g2"},
+                     {dev.getHostname(), dev.getLocation(), dev.getContact(), dev.getSyslogDest(), dev.getGroupname()})
+        Assert.Equal({10, 40, 20, 80, 80, 125, 1500},
+                     {dev.getTempLow(), dev.getTempHigh(), dev.getHumiLow(), dev.getHumiHigh(), dev.getDevWarning(), dev.getDevCritical(), dev.getKwhECER()})
+        Dim lines() As String = System.IO.File.ReadAllLines(file)
+        Assert.Equal({"name=pdu-9", "location=rack 9", "contact=ops"}, lines.Skip(2).Take(3).ToArray())
+        Assert.Equal({0, 1}, {nodes(1).Nodes.Count, nodes(2).Nodes.Count})
+    End Sub
+
+    <Fact>
+    Public Sub EditDevice_ChangeAddress_GoesThroughModifyIpDlg_AndTheRowAndTreeFollow()
+        Const M As String = "00:0A:0B:0C:03:53"
+        Dim file As String = Device("127.0.3.53", M)
+        Dim f As MainForm = NewMainForm()
+        f._sysConfig = New SysConfig.SysConfig()
+        NewDevice(f, M, "127.0.3.53", "g1")
+        Dim nodes As TreeNodeCollection = Tree(f).Nodes
+        nodes.Add("All").Nodes.Add("127.0.3.53")
+        nodes.Add("g1").Nodes.Add("127.0.3.53")
+        Tree(f).SelectedNode = nodes(1).Nodes(0)
+        f.cur_ip = "127.0.3.53"
+
+        Dim s As New Script()
+        s.Add("DeviceEdit", Sub(d) C(d, "btnModifyIP").PerformClick())
+        s.Add("ModifyIpDlg", Sub(md)
+                                 C(md, "txtNewIp").Text = "127.0.3.54"
+                                 C(md, "OK_Button").PerformClick()
+                             End Sub)
+        s.Play(Sub() Run(f, "OnEditDeviceClick", Nothing, EventArgs.Empty))
+
+        Assert.Contains("ipinfo=static/127.0.3.54/255.255.255.0/127.0.3.254/0/0", System.IO.File.ReadAllLines(file))
+        Assert.Equal({"127.0.3.54", "127.0.3.54"}, {f.daoDev.getItemByMac(M).getIp(), f.cur_ip})
+        For Each g As TreeNode In nodes
+            Assert.Equal("127.0.3.54", g.Nodes(0).Text)
+        Next
     End Sub
 
     <Fact>

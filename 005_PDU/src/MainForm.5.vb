@@ -194,6 +194,106 @@ Partial Public Class MainForm
 
     End Sub
 
+    Private Sub OnAddDeviceClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenMenuItem.Click
+        Dim dlg As New DeviceEntry
+        dlg.setTv(NavigationTree, Me, grpAllDevices)
+        disableTick()
+        Dim ret As DialogResult = dlg.ShowDialog()
+        enableTick()
+        If ret <> Windows.Forms.DialogResult.OK Then Exit Sub
+
+        Dim ip As String = dlg.txtIp.Text.Trim()
+        ' AddDeviceByIp refuses an address already stored; that device keeps its destinations.
+        Dim known As Boolean = daoDev.getItemByIp(ip) IsNot Nothing
+        AddDeviceByIp(ip, dlg.lstDeviceGroups.SelectedItem.ToString(), dlg.txtCommunity.Text.Trim())
+        Dim dev As Device = daoDev.getItemByIp(ip)
+        If Not known And dev IsNot Nothing Then
+            daoDev.updateForwardDestForMac(dev.getMac(), dlg.txtTrapDest.Text.Trim(), dlg.txtSyslogDest.Text.Trim())
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Edits the selected device: its address (through ModifyIpDlg, as the scan does), or its
+    ''' group, community, destinations, name, location, contact and limits. Temperatures are shown
+    ''' in the unit of the settings and stored in Celsius, currents shown in A and stored in 0.1 A.
+    ''' </summary>
+    Private Sub OnEditDeviceClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveMenuItem.Click
+        If Not RequireDeviceSelected() Then Exit Sub
+        Dim d As Device = daoDev.getItemByIp(NavigationTree.SelectedNode.Text)
+        If d Is Nothing Then
+            MsgBox(_translation.LoadResourceString("_ERR_DB_"))
+            Exit Sub
+        End If
+        If checkPerm(d.getGroupname()) <> 2 Then
+            MsgBox(_translation.LoadResourceString("ST_NO_PERMISSION"))
+            Exit Sub
+        End If
+
+        Dim ip As String = d.getIp()
+        Dim trans As Integer = _sysConfig.getTemperatureTransform()
+        Dim dlg As New DeviceEdit
+        dlg.SetTrans(_translation)
+        dlg.TemperatureTransform = trans
+        dlg.lbHostname.Text = d.getHostname()
+        dlg.txtIP.Text = ip
+        dlg.txtCommunity.Text = d.getCommunity()
+        dlg.txtTrapDest.Text = d.getTrapDest()
+        dlg.txtSyslogDest.Text = d.getSyslogDest()
+        dlg.txtSysName.Text = d.getHostname()
+        dlg.txtSysLoc.Text = d.getLocation()
+        dlg.txtSysContact.Text = d.getContact()
+        dlg.txtWarningCurrent.Text = (d.getDevWarning() / 10).ToString()
+        dlg.txtCriticalCurrent.Text = (d.getDevCritical() / 10).ToString()
+        dlg.txtTempLow.Text = CInt(UtilClass.getUserTemperature(d.getTempLow(), trans)).ToString()
+        dlg.txtTempHigh.Text = CInt(UtilClass.getUserTemperature(d.getTempHigh(), trans)).ToString()
+        dlg.txtHumiLow.Text = d.getHumiLow().ToString()
+        dlg.txtHumiHigh.Text = d.getHumiHigh().ToString()
+        dlg.dev_kwhECER = d.getKwhECER()
+        dlg.setTv(NavigationTree, d.getGroupname(), Me, grpAllDevices)
+        dlg.setWP(_snmpClient)
+        disableTick()
+        Dim ret As DialogResult = dlg.ShowDialog()
+        enableTick()
+        If ret <> Windows.Forms.DialogResult.OK Then Exit Sub
+
+        Dim mac As String = d.getMac()
+        If dlg.IsModifyIp() Then
+            Dim fr As New ModifyIpDlg(ip, _snmpClient)
+            fr.setCommunity(d.getCommunity())
+            If Not fr.init() Then
+                MsgBox(_translation.LoadResourceString(&H4186).Replace("%%", ip))
+                Exit Sub
+            End If
+            If fr.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                update_device_with_ip(mac, ip, fr.txtNewIp.Text)
+                If ip = cur_ip Then cur_ip = fr.txtNewIp.Text
+                daoDev.setForceUpdateForIp(fr.txtNewIp.Text, 1)
+            End If
+            Exit Sub
+        End If
+
+        Dim comm As String = dlg.txtCommunity.Text.Trim()
+        Dim tempLow As Single = Integer.Parse(dlg.txtTempLow.Text)
+        Dim tempHigh As Single = Integer.Parse(dlg.txtTempHigh.Text)
+        If trans <> 0 Then
+            tempLow = (tempLow - 32) * 5 / 9
+            tempHigh = (tempHigh - 32) * 5 / 9
+        End If
+        daoDev.updateSnmpInfoForMac(mac, dlg.txtSysName.Text, comm, dlg.txtSysLoc.Text, dlg.txtSysContact.Text)
+        daoDev.updateForwardDestForMac(mac, dlg.txtTrapDest.Text.Trim(), dlg.txtSyslogDest.Text.Trim())
+        daoDev.updateCurrentLimitForMac(mac, CInt(Single.Parse(dlg.txtWarningCurrent.Text) * 10), CInt(Single.Parse(dlg.txtCriticalCurrent.Text) * 10))
+        daoDev.updateEnvLimitForMac(mac, CInt(tempLow), CInt(tempHigh), Integer.Parse(dlg.txtHumiLow.Text), Integer.Parse(dlg.txtHumiHigh.Text))
+        daoDev.updateKwhInfoForMac(mac, d.getKwhVoltage(), d.getKwhFrequency(), d.getKwhPowerFactor(), d.getKwhActivePower(), d.getKwhApparentPower(), d.getKwhEnergy(), d.getKwhCurrent(), d.getKwhSubTotal(), dlg.dev_kwhECER)
+        ' The service's full read of the device writes these three back into the row.
+        _snmpClient.setSysName(ip, comm, dlg.txtSysName.Text)
+        _snmpClient.setSysLocation(ip, comm, dlg.txtSysLoc.Text)
+        _snmpClient.setSysContact(ip, comm, dlg.txtSysContact.Text)
+        If dlg.lstDeviceGroups.SelectedItem IsNot Nothing AndAlso dlg.lstDeviceGroups.SelectedItem.ToString() <> d.getGroupname() Then
+            update_device_with_group(ip, d.getGroupname(), dlg.lstDeviceGroups.SelectedItem.ToString())
+        End If
+        daoDev.setForceUpdateForIp(ip, 1)
+    End Sub
+
     ''' <summary>
     ''' A known device (mac) answered at a new address: the stored IP and the device's nodes in
     ''' the tree (under every group node) change from old_ip to new_ip.

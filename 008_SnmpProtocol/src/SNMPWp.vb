@@ -292,6 +292,18 @@ Public Class SNMPWp
         Return s.retStr.TrimEnd(Chr(0))
     End Function
 
+    Public Function setSysName(ByVal ip As String, ByVal community As String, ByVal name As String) As Boolean
+        Return setValue(ip, community, oid(DEV_NAME, 0), 1, 0, name) IsNot Nothing
+    End Function
+
+    Public Function setSysLocation(ByVal ip As String, ByVal community As String, ByVal location As String) As Boolean
+        Return setValue(ip, community, oid(DEV_LOCATION, 0), 1, 0, location) IsNot Nothing
+    End Function
+
+    Public Function setSysContact(ByVal ip As String, ByVal community As String, ByVal contact As String) As Boolean
+        Return setValue(ip, community, oid(DEV_CONTACT, 0), 1, 0, contact) IsNot Nothing
+    End Function
+
     Public Function setKwhECER(ByVal ip As String, ByVal community As String, ByVal value As Integer) As Boolean
         Return setValue(ip, community, oid(DEV_KWHECER, 0), 2, value, Nothing) IsNot Nothing
     End Function
