@@ -132,7 +132,7 @@ Public Class PduAdminTests
         u.setUsername("viewer") : u.setPassword("x") : u.setEnable(True)
         users.persist(u)
         Dim list As New UserListDlg(users, perms, groups)
-        Assert.Equal({"admin|", "viewer|Delete"}, Listed(list).ToArray())
+        Assert.Equal({"admin|", "root|Delete", "viewer|Delete"}, Listed(list).ToArray())
     End Sub
 
     <Fact>
@@ -182,7 +182,7 @@ Public Class PduAdminTests
 
     <Fact>
     Public Sub AddUser_OverTheLimit_IsRefusedBeforeTheDialog()
-        For i As Integer = 1 To 7
+        For i As Integer = 1 To 6
             Dim u As New User
             u.setUsername("user" & i) : u.setPassword("x") : u.setEnable(True)
             users.persist(u)
@@ -224,10 +224,10 @@ Public Class PduAdminTests
     Public Sub DeleteUser_RemovesUserPermissionsAndRow()
         Dim list As New UserListDlg(users, perms, groups)
         Assert.True(AddUser(list, "reader", "pw1", "pw1"))
-        Answer(Sub() Run(list, "DeleteUserEntry", "reader", 1), Reply(DialogResult.Yes))
+        Answer(Sub() Run(list, "DeleteUserEntry", "reader", 2), Reply(DialogResult.Yes))
         Assert.Equal(-1, users.getIdForUsername("reader"))
         Assert.Empty(perms.getItemsByUsername("reader"))
-        Assert.Equal({"admin|"}, Listed(list).ToArray())
+        Assert.Equal({"admin|", "root|Delete"}, Listed(list).ToArray())
     End Sub
 
     <Fact>

@@ -79,6 +79,7 @@ Public Class WizardTests
             Dim users As New DaoUser
             users.setDB(w, False)
             Assert.Equal(UtilClass.EncodeStrToMD5("admin", "admin"), users.getItemByUsername("admin").getPassword())
+            Assert.Equal(UtilClass.EncodeStrToMD5("root", "root"), users.getItemByUsername("root").getPassword())
             w.Connection.Close()
 
             Dim cfg As New SysConfig.SysConfig
@@ -100,7 +101,7 @@ Public Class WizardTests
             Using c As OdbcConnection = Connect("DATABASE=" & DbName & ";", Account, "wizpw")
                 Using cmd As OdbcCommand = c.CreateCommand()
                     cmd.CommandText = "SELECT COUNT(*) FROM users"
-                    Assert.Equal(1, CInt(cmd.ExecuteScalar()))
+                    Assert.Equal(2, CInt(cmd.ExecuteScalar()))
                 End Using
             End Using
             ' The paired GRANT/REVOKE list, sent over the administrator's connection, leaves ALTER

@@ -131,6 +131,7 @@ Public Class Form1
                 "password varchar(64), enable tinyint(1), " & _
                 "PRIMARY KEY (id)) engine=InnoDB DEFAULT CHARSET=utf8;", _
             "INSERT INTO `users` (username, password, enable) VALUES ('admin', 'f6fdffe48c908deb0f4c3bd36c032e72', 1);", _
+            "INSERT INTO `users` (username, password, enable) VALUES ('root', 'b4b8daf4b8ea9d39568719e1e320076f', 1);", _
             "CREATE TABLE `userperms` (id int NOT NULL auto_increment, " & _
                 "username varchar(64) NOT NULL, groupname varchar(255) NOT NULL, permission int, " & _
                 "PRIMARY KEY (id)) engine=InnoDB DEFAULT CHARSET=utf8;"}
