@@ -497,15 +497,13 @@ Public Class PduDeviceJobTests
     <Fact>
     Public Sub DeleteDevice_RowsAndBothTreeNodesGo()
         Const M As String = "00:0A:0B:0C:03:48"
-        Dim f As MainForm = NewMainForm()
-        ForDelete(f)
+        Dim f As MainForm = PduViewTests.WiredMainForm(db)   ' selecting a node runs OnTreeNodeSelected
         NewDevice(f, M, "127.0.3.48", "g1")
         NewBank(f, M, 1)
+        Run(f, "BuildDeviceTree", f.daoDev.items(), New ArrayList, Tree(f))
+        Dim h As IntPtr = Tree(f).Handle   ' a tree raises AfterSelect once it has its window
         Dim nodes As TreeNodeCollection = Tree(f).Nodes
-        nodes.Add("All").Nodes.Add("127.0.3.48")
-        nodes.Add("g1").Nodes.Add("127.0.3.48")
         Tree(f).SelectedNode = nodes(1).Nodes(0)
-        f.cur_mac = M : f.cur_ip = "127.0.3.48"
 
         Call New Script().Play(Sub() Run(f, "OnDeleteDeviceClick", Nothing, EventArgs.Empty))
 

@@ -16,23 +16,32 @@ Public Class PduViewTests
     Implements IDisposable
     Private Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
     Private ReadOnly db As New OdbcConnectionWrapper
-    Private ReadOnly f As New MainForm()
+    Private ReadOnly f As MainForm
 
     Public Sub New()
         DaoDb.Create(db, "pdutest_views")
-        ' Every DAO of the form, as OnFormLoad makes them.
+        f = WiredMainForm(db)
+        ' The bank history log's table name is hidden text: the log is read from the history table,
+        ' which has the same columns.
+        GetType(DaoBankCAHistory).GetField("tablename", Flags).SetValue(f.daoCaBankHistLog, "bank_ca_history")
+    End Sub
+
+    ''' <summary>
+    ''' A MainForm built by its own constructor (its handlers attached as the program attaches
+    ''' them), every DAO of it on db as OnFormLoad makes them, logged in as root.
+    ''' </summary>
+    Friend Shared Function WiredMainForm(ByVal db As OdbcConnectionWrapper) As MainForm
+        Dim f As New MainForm()
         For Each fi As FieldInfo In GetType(MainForm).GetFields(BindingFlags.Public Or BindingFlags.Instance)
             If fi.FieldType.Namespace = "DbDao" AndAlso fi.FieldType.GetMethod("setDB") IsNot Nothing Then
                 fi.SetValue(f, Activator.CreateInstance(fi.FieldType))
                 fi.FieldType.GetMethod("setDB").Invoke(fi.GetValue(f), New Object() {db, False})
             End If
         Next
-        ' The bank history log's table name is hidden text: the log is read from the history table,
-        ' which has the same columns.
-        GetType(DaoBankCAHistory).GetField("tablename", Flags).SetValue(f.daoCaBankHistLog, "bank_ca_history")
         f.myname = "root"
         f.grpAllDevices = "All"
-    End Sub
+        Return f
+    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         db.Connection.Close()
@@ -88,7 +97,13 @@ Public Class PduViewTests
         Assert.Same(C("TabPage12"), tabs.SelectedTab)
         Assert.Equal("B2", CType(C("Label38"), Label).Text)
 
-        tree.SelectedNode = tree.Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "Rack B")
+        ' A click on the group, as Mono's tree takes it: a group chosen by the user lets go of the
+        ' device (one selected from code keeps it for the delete).
+        Dim rackB As TreeNode = tree.Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "Rack B")
+        Dim at As New MouseEventArgs(MouseButtons.Left, 1, rackB.Bounds.X + 2, rackB.Bounds.Y + 2, 0)
+        For Each m As String In {"OnMouseDown", "OnMouseUp"}
+            GetType(Control).GetMethod(m, Flags).Invoke(tree, {at})
+        Next
         Assert.Equal(0, f.cur_nodelevel)
         Assert.Equal("Rack B", f.cur_groupname)
         Assert.Null(f.cur_mac)

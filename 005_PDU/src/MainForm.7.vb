@@ -300,8 +300,13 @@ Partial Public Class MainForm
         Dim grpNode As TreeNode = IIf(n.Level = 0, n, devNode.Parent)
         cur_nodelevel = n.Level
         cur_groupname = grpNode.Text
-        cur_ip = Nothing
-        cur_mac = Nothing
+        ' A group selected from code (the device delete selects the first one) keeps the device
+        ' that the caller is still working on; one clicked by the user lets go of it. (Mono gives
+        ' a selection by the arrow keys the same Unknown action as one from code.)
+        If e.Action <> TreeViewAction.Unknown Then
+            cur_ip = Nothing
+            cur_mac = Nothing
+        End If
         cur_pdu = Nothing
         cur_pdu_bank = -1
         cur_pdu_is_ats = False
