@@ -38,6 +38,8 @@ Friend Class ServiceController
         If Not File.Exists(exe) Then Throw New InvalidOperationException("Cannot start service " & name)
         Dim psi As New ProcessStartInfo("mono-service", "-l:" & getLockFile() & " -d:" & dir & " " & exe)
         psi.UseShellExecute = False
+        ' A lock file left by a service that ended without OnStop keeps mono-service from starting.
+        If Status = ServiceControllerStatus.Stopped Then File.Delete(getLockFile())
         ' mono-service puts the service in the background and returns at once.
         Process.Start(psi).WaitForExit()
     End Sub
