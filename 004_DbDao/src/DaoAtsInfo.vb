@@ -176,7 +176,7 @@ Public Class DaoAtsInfo
         cmd.Parameters.Add(System.String.Empty, kType).Value = mac
 
         Try
-            Dim rdr As OdbcDataReader = cmd.ExecuteReader
+            Using rdr As OdbcDataReader = cmd.ExecuteReader
 
             If rdr.Read() Then
                 retval = rdr.GetInt32(0)
@@ -184,6 +184,7 @@ Public Class DaoAtsInfo
 
             rdr.Close()
 
+            End Using
         Catch e As Exception
         End Try
 
@@ -207,7 +208,7 @@ Public Class DaoAtsInfo
         cmd.CommandText = "select " & tableColumns & " from " & tableName & " order by " & orderByColumns
 
         Try
-            Dim rdr As OdbcDataReader = cmd.ExecuteReader()
+            Using rdr As OdbcDataReader = cmd.ExecuteReader()
 
             While rdr.Read()
                 Dim object_ As New AtsInfo()
@@ -218,6 +219,7 @@ Public Class DaoAtsInfo
             End While
 
             rdr.Close()
+            End Using
         Catch e As Exception
         End Try
 
@@ -281,7 +283,7 @@ Public Class DaoAtsInfo
         cmd.Parameters.Add(System.String.Empty, System.Data.Odbc.OdbcType.Int).Value = id
 
         Try
-            Dim rdr As OdbcDataReader = cmd.ExecuteReader()
+            Using rdr As OdbcDataReader = cmd.ExecuteReader()
 
             If rdr.Read() Then
                 ats = New AtsInfo()
@@ -289,6 +291,7 @@ Public Class DaoAtsInfo
             End If
 
             rdr.Close()
+            End Using
 
         Catch e As Exception
         End Try
