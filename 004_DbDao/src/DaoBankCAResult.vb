@@ -51,7 +51,7 @@ Public Class DaoBankCAResult
         prms.Add(String.Empty, OdbcType.Int).Value = item.getYear()
         prms.Add(String.Empty, OdbcType.Int).Value = item.getMonth()
         prms.Add(String.Empty, OdbcType.Int).Value = item.getDay()
-        prms.Add(String.Empty, OdbcType.Int).Value = item.getBankCxdegree()
+        prms.Add(String.Empty, OdbcType.BigInt).Value = item.getBankCxdegree()
         prms.Add(String.Empty, OdbcType.Int).Value = item.getKwhEnergy()
         prms.Add(String.Empty, OdbcType.Int).Value = item.getKwhEce()
     End Sub
@@ -113,7 +113,7 @@ Public Class DaoBankCAResult
 
     ''' <summary>
     ''' Inserts one row and returns an id, or -1 when the insert fails. The id is fetched afterwards
-    ''' by a lookup that binds the mac alone.
+    ''' by a lookup that binds the row's mac, ip, bank, year, month and day.
     ''' </summary>
     Public Function persist(ByRef item As BankCAResult) As Integer
 
@@ -133,10 +133,10 @@ Public Class DaoBankCAResult
         Catch ex As Exception
         End Try
 
-        ' The lock is released here because getIdByMac takes it again.
+        ' The lock is released here because getIdByMacBankDate takes it again.
         m_db.unlock()
         If be > 0 Then
-            bf = getIdByMac(item.getMac())
+            bf = getIdByMacBankDate(item.getMac(), item.getIp(), item.getBank(), item.getYear(), item.getMonth(), item.getDay())
         End If
         Return bf
     End Function
@@ -165,6 +165,7 @@ Public Class DaoBankCAResult
             End If
             rdr.Close()
         Catch ex As Exception
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
         m_db.unlock()
 
@@ -186,8 +187,9 @@ Public Class DaoBankCAResult
                 + at(-994615137) + m_table + at(-994615126)
         End With
 
+        Dim r As OdbcDataReader = Nothing
         Try
-            Dim r As OdbcDataReader = lcm.ExecuteReader()
+            r = lcm.ExecuteReader()
 
             Do While r.Read()
                 Dim c As New BankCAResult
@@ -197,6 +199,7 @@ Public Class DaoBankCAResult
             Loop
             r.Close()
         Catch ex As Exception
+            If r IsNot Nothing Then r.Close()
         End Try
 
         m_db.unlock()
@@ -266,6 +269,7 @@ End Sub
             End If
             r.Close()
         Catch ex As Exception
+            If r IsNot Nothing Then r.Close()
         End Try
 
         m_db.unlock()
@@ -291,6 +295,7 @@ End Sub
         End With
         c.Parameters.Add(String.Empty, m_textType).Value() = mac
 
+        r = Nothing
         Try
             r = c.ExecuteReader()
             Do While r.Read()
@@ -300,6 +305,7 @@ End Sub
             Loop
             r.Close()
         Catch ex As Exception
+            If r IsNot Nothing Then r.Close()
         End Try
 
         m_db.unlock()
@@ -332,6 +338,7 @@ End Sub
             Loop
             r.Close()
         Catch ex As Exception
+            If r IsNot Nothing Then r.Close()
         End Try
 
         m_db.unlock()
@@ -369,6 +376,7 @@ End Sub
             End If
             r.Close()
         Catch ex As Exception
+            If r IsNot Nothing Then r.Close()
         End Try
         m_db.unlock()
 
@@ -385,7 +393,7 @@ End Sub
         cmd.CommandText = at(-994609678) + m_table + at(-994609920)
         ' The binding order is the three values, then the six key fields. It must match the
         ' placeholders in the update text.
-        cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = cxdegree
+        cmd.Parameters.Add(String.Empty, OdbcType.BigInt).Value = cxdegree
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = kwh_energy
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = kwh_ece
         cmd.Parameters.Add(String.Empty, m_textType).Value = mac
@@ -475,6 +483,7 @@ End Sub
             Loop
             r.Close()
         Catch ex As Exception
+            If r IsNot Nothing Then r.Close()
         End Try
         m_db.unlock()
         Return items
@@ -571,7 +580,7 @@ End Sub
         Dim cmd As OdbcCommand = m_db.CreateCommand
         cmd.CommandText = at(-994609678) + m_table + at(-994609077)
         ' Same binding order as updateByMacBankDate: three values, then the six key fields.
-        cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = cxdegree
+        cmd.Parameters.Add(String.Empty, OdbcType.BigInt).Value = cxdegree
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = kwh_energy
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = kwh_ece
         cmd.Parameters.Add(String.Empty, m_textType).Value = mac
@@ -598,7 +607,7 @@ End Sub
         Dim cmd As OdbcCommand = m_db.CreateCommand
         cmd.CommandText = at(-994609678) + m_table + at(-994608648)
         ' The value is bound ahead of the id.
-        cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = cxdegree
+        cmd.Parameters.Add(String.Empty, OdbcType.BigInt).Value = cxdegree
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = item_id
         Try
             cmd.ExecuteNonQuery()
@@ -697,6 +706,7 @@ End Sub
             End If
             r.Close()
         Catch ex As Exception
+            If r IsNot Nothing Then r.Close()
         End Try
 
 
@@ -736,6 +746,7 @@ End Sub
             End If
             r.Close()
         Catch ex As Exception
+            If r IsNot Nothing Then r.Close()
         End Try
 
         m_db.unlock()
@@ -775,6 +786,7 @@ End Sub
             End If
             r.Close()
         Catch ex As Exception
+            If r IsNot Nothing Then r.Close()
         End Try
 
         m_db.unlock()
@@ -832,6 +844,7 @@ End Sub
             Loop
             r.Close()
         Catch ex As Exception
+            If r IsNot Nothing Then r.Close()
         End Try
 
         m_db.unlock()
@@ -906,6 +919,7 @@ End Sub
             Loop
             r.Close()
         Catch ex As Exception
+            If r IsNot Nothing Then r.Close()
         End Try
         m_db.unlock()
         Return items
