@@ -53,7 +53,7 @@ Public Class DaoDatabaseInfo
 
     Public Function items() As System.Collections.ArrayList
         Dim lst As New System.Collections.ArrayList
-        Dim _reader As Odbc.OdbcDataReader
+        Dim _reader As Odbc.OdbcDataReader = Nothing
         db.lock(600)
         Dim cmd As Odbc.OdbcCommand = db.CreateCommand
         cmd.CommandText = "Select " & col_id & ",dbVersion FROM " & tbl & " order by id desc"
@@ -67,6 +67,7 @@ Public Class DaoDatabaseInfo
             Loop
             _reader.Close()
         Catch ex As Exception
+            If _reader IsNot Nothing Then _reader.Close()
         End Try
         db.unlock()
         Return lst
@@ -74,7 +75,7 @@ Public Class DaoDatabaseInfo
 
     Public Function itemAt(ByVal id As Integer) As DbInfo
         Dim cmd As Odbc.OdbcCommand
-        Dim _reader As Odbc.OdbcDataReader
+        Dim _reader As Odbc.OdbcDataReader = Nothing
         Dim db_info As DbInfo = Nothing
         db.lock(600)
         cmd = db.CreateCommand()
@@ -89,6 +90,9 @@ Public Class DaoDatabaseInfo
             End If
             _reader.Close()
         Catch ex As Exception
+            If _reader IsNot Nothing Then _reader.Close()
+            db.unlock()
+            Throw
         End Try
         db.unlock()
         Return db_info
@@ -105,6 +109,8 @@ Public Class DaoDatabaseInfo
 		Try
 			cmd.ExecuteNonQuery()
 		Catch ex As Exception
+			db.unlock()
+			Throw
 		End Try
 		db.unlock()
 	End Sub
