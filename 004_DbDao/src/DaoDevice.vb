@@ -230,6 +230,7 @@ Public Class DaoDevice
             End If
             c.Close()
         Catch ex As Exception
+            If c IsNot Nothing Then c.Close()
         End Try
         dbp.unlock()
         Return dummy
@@ -250,6 +251,7 @@ Public Class DaoDevice
             End If
             c.Close()
         Catch ex As Exception
+            If c IsNot Nothing Then c.Close()
         End Try
         dbp.unlock()
         Return dummy
@@ -261,7 +263,7 @@ Public Class DaoDevice
     Public Function items() As ArrayList
         Dim list As New ArrayList
         Dim cmd As OdbcCommand
-        Dim d As OdbcDataReader
+        Dim d As OdbcDataReader = Nothing
         Dim tmp As Device
 
         dbp.lock(600)
@@ -276,6 +278,7 @@ Public Class DaoDevice
             End While
             d.Close()
         Catch ex As Exception
+            If d IsNot Nothing Then d.Close()
         End Try
         dbp.unlock()
         Return list
@@ -328,6 +331,7 @@ Public Class DaoDevice
             End If
             d.Close()
         Catch ex As Exception
+            If d IsNot Nothing Then d.Close()
         End Try
         dbp.unlock()
         Return dev
@@ -586,6 +590,7 @@ Public Class DaoDevice
             End While
             c.Close()
         Catch ex As Exception
+            If c IsNot Nothing Then c.Close()
         End Try
         dbp.unlock()
         Return list
@@ -631,6 +636,7 @@ Public Class DaoDevice
             End While
             c.Close()
         Catch ex As Exception
+            If c IsNot Nothing Then c.Close()
         End Try
         dbp.unlock()
         Return list
@@ -651,6 +657,7 @@ Public Class DaoDevice
             End While
             c.Close()
         Catch ex As Exception
+            If c IsNot Nothing Then c.Close()
         End Try
         dbp.unlock()
         Return list
@@ -708,6 +715,7 @@ Public Class DaoDevice
             End While
             c.Close()
         Catch ex As Exception
+            If c IsNot Nothing Then c.Close()
         End Try
         dbp.unlock()
         Return list
@@ -743,6 +751,7 @@ Public Class DaoDevice
             End While
             c.Close()
         Catch ex As Exception
+            If c IsNot Nothing Then c.Close()
         End Try
         dbp.unlock()
         Return list
@@ -912,7 +921,7 @@ Public Class DaoDevice
         dbp.lock(600)
         cmd = dbp.CreateCommand
         cmd.CommandText = "SELECT GROUPNAME, SUM(CURRENT) FROM " & table & " GROUP BY GROUPNAME"
-
+        c = Nothing
         Try
             c = cmd.ExecuteReader
             While c.Read
@@ -921,6 +930,7 @@ Public Class DaoDevice
             End While
             c.Close()
         Catch ex As Exception
+            If c IsNot Nothing Then c.Close()
         End Try
         dbp.unlock()
         Return list
@@ -960,6 +970,7 @@ Public Class DaoDevice
             End If
             c.Close()
         Catch ex As Exception
+            If c IsNot Nothing Then c.Close()
         End Try
         dbp.unlock()
         Return ret
