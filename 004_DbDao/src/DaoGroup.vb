@@ -96,13 +96,14 @@ Public Class DaoGroup
         cmd.CommandText = "SELECT id FROM " & ie & " WHERE groupname = ?"
         cmd.Parameters.Add(String.Empty, il).Value = StringToBase64(grp)
         Try
-            Dim rdr As OdbcDataReader = cmd.ExecuteReader()
+            Using rdr As OdbcDataReader = cmd.ExecuteReader()
             If rdr.Read = True Then
                 ' Only the first matching row is used. -1 is returned if there is no match or the
                 ' query fails.
                 t = rdr.GetInt32(0)
             End If
             rdr.Close()
+            End Using
         Catch ex As Exception
 
         End Try
@@ -119,11 +120,12 @@ Public Class DaoGroup
         cmd.CommandText = "SELECT groupname FROM " & ie & " WHERE id = ?"
         cmd.Parameters.Add(String.Empty, OdbcType.Text).Value = gid
         Try
-            Dim rdr As OdbcDataReader = cmd.ExecuteReader()
+            Using rdr As OdbcDataReader = cmd.ExecuteReader()
             If rdr.Read = True Then
                 t = StringFromBase64(rdr.GetString(0))
             End If
             rdr.Close()
+            End Using
         Catch ex As Exception
 
         End Try
@@ -139,7 +141,7 @@ Public Class DaoGroup
         Dim cmd As OdbcCommand = ic.CreateCommand()
         cmd.CommandText = "SELECT " & ig & " FROM " & ie & " ORDER BY id ASC"
         Try
-            Dim rdr As OdbcDataReader = cmd.ExecuteReader()
+            Using rdr As OdbcDataReader = cmd.ExecuteReader()
             Dim grp As Group
             ' A failure partway through returns the groups read so far. An empty table gives an
             ' empty list.
@@ -149,6 +151,7 @@ Public Class DaoGroup
                 ret.Add(grp)
             End While
             rdr.Close()
+            End Using
         Catch ex As Exception
 
         End Try
@@ -164,6 +167,8 @@ Public Class DaoGroup
         Try
             cmd.ExecuteNonQuery()
         Catch ex As Exception
+            ic.unlock()
+            Throw
 
         End Try
         ic.unlock()
@@ -190,12 +195,13 @@ Public Class DaoGroup
         cmd.CommandText = "SELECT " & ig & " FROM " & ie & " WHERE id = ?"
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = id
         Try
-            Dim rdr As OdbcDataReader = cmd.ExecuteReader()
+            Using rdr As OdbcDataReader = cmd.ExecuteReader()
             If rdr.Read = True Then
                 ret = New Group
                 im(rdr, ret)
             End If
             rdr.Close()
+            End Using
         Catch ex As Exception
 
         End Try
@@ -212,12 +218,13 @@ Public Class DaoGroup
         cmd.CommandText = "SELECT " & ig & " FROM " & ie & " WHERE groupname = ?"
         cmd.Parameters.Add(String.Empty, il).Value = StringToBase64(grp)
         Try
-            Dim rdr As OdbcDataReader = cmd.ExecuteReader()
+            Using rdr As OdbcDataReader = cmd.ExecuteReader()
             If rdr.Read = True Then
                 ret = New Group
                 im(rdr, ret)
             End If
             rdr.Close()
+            End Using
         Catch ex As Exception
 
         End Try
@@ -254,6 +261,8 @@ Public Class DaoGroup
         Try
             cmd.ExecuteNonQuery()
         Catch ex As Exception
+            ic.unlock()
+            Throw
 
         End Try
         ic.unlock()
