@@ -195,6 +195,9 @@ Public Class DaoTests
         Dim g As ArrayList = grp.getItemsByGid(77)
         Assert.Single(g)
         Assert.Equal(500L, CType(g(0), GroupCAResult).getGroupCxdegree())
+        grp.addWPS2Gid(3000000000L, 77, 2024, 3, 5)
+        g = grp.getItemsByGid(77)
+        Assert.Equal(3000000000L, g.Cast(Of GroupCAResult).Single().getGroupCxdegree())
     End Sub
 
     <Fact>

@@ -54,7 +54,7 @@ Public Class DaoGroupCAResult
         m.Add("", OdbcType.Int).Value = d.getYear()
         m.Add("", OdbcType.Int).Value = d.getMonth()
         m.Add("", OdbcType.Int).Value = d.getDay()
-        m.Add("", OdbcType.Int).Value = d.getGroupCxdegree()
+        m.Add("", OdbcType.BigInt).Value = d.getGroupCxdegree()
     End Sub
 
     ' naplni objekt daty z databaze 
@@ -130,7 +130,7 @@ Public Class DaoGroupCAResult
 
         ' ziskani noveho id 
         If (changedRows > 0) Then
-            ret = getId(item.getGid())
+            ret = getIdBy4Key(item.getGid(), item.getYear(), item.getMonth(), item.getDay())
         End If
 
         Return ret
@@ -164,6 +164,7 @@ Public Class DaoGroupCAResult
 
             Reader.Close()
         Catch e As Exception    ' setkani s db 
+            If Reader IsNot Nothing Then Reader.Close()
         End Try
         db.unlock()
 
@@ -194,6 +195,7 @@ Public Class DaoGroupCAResult
             End While
             Reader.Close()
         Catch e As Exception    ' setkani s db 
+            If Reader IsNot Nothing Then Reader.Close()
         End Try
         db.unlock()
 
@@ -261,6 +263,7 @@ Public Class DaoGroupCAResult
             End If
             Reader.Close()
         Catch e As Exception    ' setkani s db 
+            If Reader IsNot Nothing Then Reader.Close()
         End Try
         db.unlock()
 
@@ -291,6 +294,7 @@ Public Class DaoGroupCAResult
             End While
             Reader.Close()
         Catch e As Exception    ' setkani s db 
+            If Reader IsNot Nothing Then Reader.Close()
         End Try
         db.unlock()
 
@@ -330,6 +334,7 @@ Public Class DaoGroupCAResult
 
             Reader.Close()
         Catch e As Exception    ' setkani s db 
+            If Reader IsNot Nothing Then Reader.Close()
         End Try
         db.unlock()
 
@@ -351,7 +356,7 @@ Public Class DaoGroupCAResult
             " AND " & fname_year & " = ? AND " & fname_month & " = ?" &
             " AND " & fname_day & " = ?"
 
-        sql.Parameters.Add("", OdbcType.Int).Value = cxdegree
+        sql.Parameters.Add("", OdbcType.BigInt).Value = cxdegree
         sql.Parameters.Add("", OdbcType.Int).Value = gid
         sql.Parameters.Add("", OdbcType.Int).Value = year
         sql.Parameters.Add("", OdbcType.Int).Value = month
@@ -479,7 +484,7 @@ Public Class DaoGroupCAResult
             " AND " & fname_year & " = ? AND " & fname_month & " = ?" &
             " AND " & fname_day & " = ?"
 
-        sql.Parameters.Add("", OdbcType.Int).Value = wps
+        sql.Parameters.Add("", OdbcType.BigInt).Value = wps
         sql.Parameters.Add("", OdbcType.Int).Value = gid
         sql.Parameters.Add("", OdbcType.Int).Value = year
         sql.Parameters.Add("", OdbcType.Int).Value = month
@@ -502,7 +507,7 @@ Public Class DaoGroupCAResult
             fname_group_cxdegree & " = ?" &
             " WHERE " & fname_gid & " = ?"
 
-        sql.Parameters.Add("", OdbcType.Int).Value = wps
+        sql.Parameters.Add("", OdbcType.BigInt).Value = wps
         sql.Parameters.Add("", OdbcType.Int).Value = gid
         Try
             sql.ExecuteNonQuery()
@@ -532,7 +537,7 @@ Public Class DaoGroupCAResult
             newItem.setDay(d)
             persist(newItem)
         Else
-            updateAccuPowerSum(id, wps)
+            updateAccuPowerSum(wps, gid, y, m, d)
         End If
 
     End Sub
@@ -566,6 +571,7 @@ Public Class DaoGroupCAResult
 
             Reader.Close()
         Catch e As Exception    ' setkani s db 
+            If Reader IsNot Nothing Then Reader.Close()
         End Try
         db.unlock()
 
@@ -575,7 +581,7 @@ Public Class DaoGroupCAResult
 
     ''' <summary>
     ''' Sums only rows dated today by the local clock. With no matching rows SUM yields NULL;
-    ''' GetInt64 then throws, the catch swallows it and 0 is returned.
+    ''' the value is then not read and 0 is returned.
     ''' </summary>
     Public Function getTISMonthForMac(ByVal gid As Integer) As Long
         Dim sql As OdbcCommand
@@ -600,12 +606,13 @@ Public Class DaoGroupCAResult
         Try
             Reader = sql.ExecuteReader()
 
-            If (Reader.Read()) Then
+            If (Reader.Read() AndAlso Not Reader.IsDBNull(0)) Then
                 maxTis = Reader.GetInt64(0)
             End If
 
             Reader.Close()
         Catch e As Exception    ' setkani s db 
+            If Reader IsNot Nothing Then Reader.Close()
         End Try
         db.unlock()
 
@@ -705,10 +712,7 @@ Public Class DaoGroupCAResult
                     setFields(Reader, vse)
                 Else
                     id = Reader.GetInt32(0)
-                    vse.setYear(id \ 10000)
-                    id = id Mod 10000
-                    vse.setMonth(id \ 100)
-                    vse.setDay(id Mod 100)
+                    vse.setGid(id)
                     vse.setGroupCxdegree(CLng(Reader.GetDouble(1)))     'to je asi suma wps
 
                 End If
@@ -717,6 +721,7 @@ Public Class DaoGroupCAResult
 
             Reader.Close()
         Catch e As Exception    ' setkani s db 
+            If Reader IsNot Nothing Then Reader.Close()
         End Try
         db.unlock()
 
@@ -822,6 +827,7 @@ Public Class DaoGroupCAResult
             End While
             Reader.Close()
         Catch e As Exception    ' setkani s db 
+            If Reader IsNot Nothing Then Reader.Close()
         End Try
         db.unlock()
 
