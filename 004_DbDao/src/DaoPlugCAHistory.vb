@@ -165,6 +165,7 @@ Public Class DaoPlugCAHistory
          End If
          dr.Close()
       Catch ee As Exception
+         If dr IsNot Nothing Then dr.Close()
       End Try
       Me.db.unlock()
       Return n
@@ -178,13 +179,14 @@ Public Class DaoPlugCAHistory
       Dim cmd As OdbcCommand = Me.db.CreateCommand
       cmd.CommandText = "select " & Me.allColumns & " from " & Me.tablename & " order by mac"
       Try
-         Dim dr As OdbcDataReader = cmd.ExecuteReader()
+         Using dr As OdbcDataReader = cmd.ExecuteReader()
          While (dr.Read())
             Dim entry As New PlugCAHistory
             readItem(dr, entry)
             result.Add(entry)
          End While
          dr.Close()
+         End Using
       Catch ee As Exception
       End Try
       Me.db.unlock()
@@ -229,12 +231,13 @@ Public Class DaoPlugCAHistory
       cmd.CommandText = "select " & Me.allColumns & " from " & Me.tablename & " where id=?"
       cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = id
       Try
-         Dim dr As OdbcDataReader = cmd.ExecuteReader()
+         Using dr As OdbcDataReader = cmd.ExecuteReader()
          If (dr.Read()) Then
             entry = New PlugCAHistory
             readItem(dr, entry)
          End If
          dr.Close()
+         End Using
       Catch ee As Exception
       End Try
       Me.db.unlock()
@@ -251,13 +254,14 @@ Public Class DaoPlugCAHistory
       cmd.CommandText = "select " & Me.allColumns & " from " & Me.tablename & " where mac=? order by plug_offset"
       cmd.Parameters.Add(String.Empty, Me.stringType).Value = mac
       Try
-         Dim dr As OdbcDataReader = cmd.ExecuteReader()
+         Using dr As OdbcDataReader = cmd.ExecuteReader()
          While (dr.Read())
             Dim entry As New PlugCAHistory
             readItem(dr, entry)
             result.Add(entry)
          End While
          dr.Close()
+         End Using
       Catch ee As Exception
       End Try
       Me.db.unlock()
@@ -272,13 +276,14 @@ Public Class DaoPlugCAHistory
       cmd.Parameters.Add(String.Empty, Me.stringType).Value = mac
       cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = bank
       Try
-         Dim dr As OdbcDataReader = cmd.ExecuteReader()
+         Using dr As OdbcDataReader = cmd.ExecuteReader()
          While (dr.Read())
             Dim entry As New PlugCAHistory
             readItem(dr, entry)
             result.Add(entry)
          End While
          dr.Close()
+         End Using
       Catch ee As Exception
       End Try
       Me.db.unlock()
@@ -294,13 +299,14 @@ Public Class DaoPlugCAHistory
       cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = bank
       cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = offset
       Try
-         Dim dr As OdbcDataReader = cmd.ExecuteReader()
+         Using dr As OdbcDataReader = cmd.ExecuteReader()
          While (dr.Read())
             Dim entry As New PlugCAHistory
             readItem(dr, entry)
             result.Add(entry)
          End While
          dr.Close()
+         End Using
       Catch ee As Exception
       End Try
       Me.db.unlock()
@@ -342,13 +348,14 @@ Public Class DaoPlugCAHistory
          Return result
       End If
       Try
-         Dim dr As OdbcDataReader = cmd.ExecuteReader()
+         Using dr As OdbcDataReader = cmd.ExecuteReader()
          While (dr.Read())
             Dim entry As New PlugCAHistory
             readItem(dr, entry)
             result.Add(entry)
          End While
          dr.Close()
+         End Using
       Catch ee As Exception
       End Try
       Me.db.unlock()
