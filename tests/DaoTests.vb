@@ -189,6 +189,10 @@ Public Class DaoTests
         Dim rows As ArrayList = plug.getItemsBetweenDatesForMacBank("00:11:22:33:44:06", 1, t0.AddDays(1), t0)
         Assert.Single(rows)
         Assert.Equal(800L, CType(rows(0), PlugCAResult).getPlug8Cxdegree())
+        ' A later total of the same day, past the 32-bit range, replaces the day's values.
+        plug.addWPS2Host(1, 2, 3, 4, 5, 6, 7, 3000000000L, "00:11:22:33:44:06", "127.0.0.26", 1, 0, 2024, 3, 5)
+        rows = plug.getItemsBetweenDatesForMacBank("00:11:22:33:44:06", 1, t0.AddDays(1), t0)
+        Assert.Equal(3000000000L, rows.Cast(Of PlugCAResult).Single().getPlug8Cxdegree())
         Dim grp As New DaoGroupCAResult
         grp.setDB(db, False)
         grp.addWPS2Gid(500, 77, 2024, 3, 5)

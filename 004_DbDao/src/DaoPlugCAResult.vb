@@ -79,20 +79,20 @@ Public Class DaoPlugCAResult
         pp.Add(String.Empty, OdbcType.Int).Value = d.getYear
         pp.Add(String.Empty, OdbcType.Int).Value = d.getMonth
         pp.Add(String.Empty, OdbcType.Int).Value = d.getDay
-        pp.Add(String.Empty, OdbcType.Int).Value = d.getPlug1Cxdegree
-        pp.Add(String.Empty, OdbcType.Int).Value = d.getPlug2Cxdegree
-        pp.Add(String.Empty, OdbcType.Int).Value = d.getPlug3Cxdegree
-        pp.Add(String.Empty, OdbcType.Int).Value = d.getPlug4Cxdegree
-        pp.Add(String.Empty, OdbcType.Int).Value = d.getPlug5Cxdegree
-        pp.Add(String.Empty, OdbcType.Int).Value = d.getPlug6Cxdegree
-        pp.Add(String.Empty, OdbcType.Int).Value = d.getPlug7Cxdegree
-        pp.Add(String.Empty, OdbcType.Int).Value = d.getPlug8Cxdegree
+        pp.Add(String.Empty, OdbcType.BigInt).Value = d.getPlug1Cxdegree
+        pp.Add(String.Empty, OdbcType.BigInt).Value = d.getPlug2Cxdegree
+        pp.Add(String.Empty, OdbcType.BigInt).Value = d.getPlug3Cxdegree
+        pp.Add(String.Empty, OdbcType.BigInt).Value = d.getPlug4Cxdegree
+        pp.Add(String.Empty, OdbcType.BigInt).Value = d.getPlug5Cxdegree
+        pp.Add(String.Empty, OdbcType.BigInt).Value = d.getPlug6Cxdegree
+        pp.Add(String.Empty, OdbcType.BigInt).Value = d.getPlug7Cxdegree
+        pp.Add(String.Empty, OdbcType.BigInt).Value = d.getPlug8Cxdegree
 
     End Sub
 
     ''' <summary>
-    ''' Degrees are read with GetInt64 although they are written bound as Int, so the column type
-    ''' must satisfy both. A NULL in any read column throws, and the caller's Catch swallows it.
+    ''' Degrees are read with GetInt64 and written bound as BigInt. A NULL in any read column throws,
+    ''' and the caller's Catch swallows it.
     ''' </summary>
     Private Sub CopyFromPointParameters(ByRef d As OdbcDataReader, ByRef m As PlugCAResult)
 
@@ -160,7 +160,7 @@ Public Class DaoPlugCAResult
 
     ''' <summary>
     ''' Inserts one row. Returns -1 if the insert throws. Otherwise it returns the id that obtainId
-    ''' finds for the item's mac, bank and offset, which is also -1 when no row is found.
+    ''' finds for the item's mac, ip, bank, offset and day, which is also -1 when no row is found.
     ''' </summary>
     Public Function persist(ByRef item As PlugCAResult) As Integer
 
@@ -186,7 +186,7 @@ Public Class DaoPlugCAResult
 
         If d > 0 Then
 
-            cx = obtainId(item.getMac, item.getBank, item.getPlugOffset)
+            cx = obtainId(item.getMac, item.getIp, item.getBank, item.getPlugOffset, item.getYear, item.getMonth, item.getDay)
 
         End If
 
@@ -220,6 +220,7 @@ Public Class DaoPlugCAResult
             rs.Close()
 
         Catch ex As Exception
+            If rs IsNot Nothing Then rs.Close()
 
 
         End Try
@@ -256,6 +257,7 @@ Public Class DaoPlugCAResult
             rs.Close()
 
         Catch ex As Exception
+            If rs IsNot Nothing Then rs.Close()
 
 
         End Try
@@ -331,6 +333,7 @@ Public Class DaoPlugCAResult
             rs.Close()
 
         Catch ex As Exception
+            If rs IsNot Nothing Then rs.Close()
 
 
         End Try
@@ -353,16 +356,18 @@ Public Class DaoPlugCAResult
         Try
             rs = cmd.ExecuteReader()
             Dim item As PlugCAResult
-            If rs.Read Then
+            While rs.Read
 
                 item = New PlugCAResult
 
                 CopyFromPointParameters(rs, item)
 
-            End If
+                mylist.Add(item)
+            End While
             rs.Close()
 
         Catch ex As Exception
+            If rs IsNot Nothing Then rs.Close()
 
 
         End Try
@@ -425,6 +430,7 @@ Public Class DaoPlugCAResult
             rs.Close()
 
         Catch ex As Exception
+            If rs IsNot Nothing Then rs.Close()
 
 
         End Try
@@ -560,14 +566,14 @@ Public Class DaoPlugCAResult
 
         cmd.CommandText = "update " + TableName + " " + setPlugs + " " + WHEREBynameBankPlug
 
-        cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = p1
-        cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = p2
-        cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = p3
-        cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = p4
-        cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = p5
-        cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = p6
-        cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = p7
-        cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = p8
+        cmd.Parameters.Add(String.Empty, OdbcType.BigInt).Value = p1
+        cmd.Parameters.Add(String.Empty, OdbcType.BigInt).Value = p2
+        cmd.Parameters.Add(String.Empty, OdbcType.BigInt).Value = p3
+        cmd.Parameters.Add(String.Empty, OdbcType.BigInt).Value = p4
+        cmd.Parameters.Add(String.Empty, OdbcType.BigInt).Value = p5
+        cmd.Parameters.Add(String.Empty, OdbcType.BigInt).Value = p6
+        cmd.Parameters.Add(String.Empty, OdbcType.BigInt).Value = p7
+        cmd.Parameters.Add(String.Empty, OdbcType.BigInt).Value = p8
         cmd.Parameters.Add(String.Empty, MSSQLtype).Value = mac
         cmd.Parameters.Add(String.Empty, MSSQLtype).Value = ip
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = bank
@@ -600,14 +606,14 @@ Public Class DaoPlugCAResult
 
         cmd.CommandText = "update " + TableName + " " + setPlugs + " " + WHEREplugcx
 
-        cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = p1
-        cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = p2
-        cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = p3
-        cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = p4
-        cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = p5
-        cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = p6
-        cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = p7
-        cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = p8
+        cmd.Parameters.Add(String.Empty, OdbcType.BigInt).Value = p1
+        cmd.Parameters.Add(String.Empty, OdbcType.BigInt).Value = p2
+        cmd.Parameters.Add(String.Empty, OdbcType.BigInt).Value = p3
+        cmd.Parameters.Add(String.Empty, OdbcType.BigInt).Value = p4
+        cmd.Parameters.Add(String.Empty, OdbcType.BigInt).Value = p5
+        cmd.Parameters.Add(String.Empty, OdbcType.BigInt).Value = p6
+        cmd.Parameters.Add(String.Empty, OdbcType.BigInt).Value = p7
+        cmd.Parameters.Add(String.Empty, OdbcType.BigInt).Value = p8
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = d
         Try
 
@@ -685,6 +691,7 @@ Public Class DaoPlugCAResult
             End If
             rs.Close()
         Catch ex As Exception
+            If rs IsNot Nothing Then rs.Close()
             cx = -1
 
         End Try
@@ -722,6 +729,7 @@ Public Class DaoPlugCAResult
             End If
             rs.Close()
         Catch ex As Exception
+            If rs IsNot Nothing Then rs.Close()
 
         End Try
         dbp.unlock()
