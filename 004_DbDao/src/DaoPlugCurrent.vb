@@ -231,11 +231,12 @@ Public Class DaoPlugCurrent
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = bank
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = offset
         Try
-            Dim reader As OdbcDataReader = cmd.ExecuteReader()
+            Using reader As OdbcDataReader = cmd.ExecuteReader()
             If reader.Read() Then
                 result = reader.GetInt32(0)
             End If
             reader.Close()
+            End Using
         Catch e As Exception
         End Try
         db.unlock()
@@ -250,8 +251,9 @@ Public Class DaoPlugCurrent
 
         Dim cmd As OdbcCommand = db.CreateCommand()
         cmd.CommandText = "SELECT " + FLDS + " FROM " + TABLE_NAME
+        Dim reader As OdbcDataReader = Nothing
         Try
-            Dim reader As OdbcDataReader = cmd.ExecuteReader()
+            reader = cmd.ExecuteReader()
             ' An exception on any row ends the loop, and the rows already added are still
             ' returned.
             Do While reader.Read() = True
@@ -261,6 +263,7 @@ Public Class DaoPlugCurrent
             Loop
             reader.Close()
         Catch e As Exception
+            If reader IsNot Nothing Then reader.Close()
         End Try
 
         db.unlock()
@@ -330,13 +333,14 @@ Public Class DaoPlugCurrent
         cmd.CommandText = "SELECT " + FLDS + " FROM " + TABLE_NAME + " WHERE Id = ?"
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = id
         Try
-            Dim reader As OdbcDataReader = cmd.ExecuteReader()
+            Using reader As OdbcDataReader = cmd.ExecuteReader()
             If reader.Read() = True Then
                 i = New BaseClasses.PlugCurrent()
                 fillFromReader(reader, i)
                 result = i
             End If
             reader.Close()
+            End Using
         Catch e As Exception
         End Try
 
@@ -355,13 +359,14 @@ Public Class DaoPlugCurrent
         cmd.CommandText = "SELECT " + FLDS + " FROM " + TABLE_NAME + " WHERE Mac = ?"
         cmd.Parameters.Add(String.Empty, strType).Value = mac
         Try
-            Dim reader As OdbcDataReader = cmd.ExecuteReader()
+            Using reader As OdbcDataReader = cmd.ExecuteReader()
             Do While reader.Read() = True
                 i = New BaseClasses.PlugCurrent()
                 fillFromReader(reader, i)
                 result.Add(i)
             Loop
             reader.Close()
+            End Using
         Catch e As Exception
         End Try
 
@@ -385,13 +390,14 @@ Public Class DaoPlugCurrent
         cmd.Parameters.Add(String.Empty, strType).Value = mac
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = bank
         Try
-            Dim reader As OdbcDataReader = cmd.ExecuteReader()
+            Using reader As OdbcDataReader = cmd.ExecuteReader()
             Do While reader.Read() = True
                 i = New BaseClasses.PlugCurrent()
                 fillFromReader(reader, i)
                 result.Add(i)
             Loop
             reader.Close()
+            End Using
         Catch e As Exception
         End Try
 
@@ -416,13 +422,14 @@ Public Class DaoPlugCurrent
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = bank
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = offset
         Try
-            Dim reader As OdbcDataReader = cmd.ExecuteReader()
+            Using reader As OdbcDataReader = cmd.ExecuteReader()
             If reader.Read() = True Then
                 i = New BaseClasses.PlugCurrent()
                 fillFromReader(reader, i)
                 result = i
             End If
             reader.Close()
+            End Using
         Catch e As Exception
         End Try
 
@@ -439,7 +446,9 @@ Public Class DaoPlugCurrent
         ' The column name is built from plug and placed in the SQL text, because ? placeholders
         ' bind values, not column names. A plug of "3" targets Plug3Status; only 1 to 8 name
         ' columns of this table.
-        Dim field As String = String.Format("Plug{0}Status", plug)
+        Dim plugNo As Integer
+        If Not Integer.TryParse(plug, plugNo) Then Return
+        Dim field As String = String.Format("Plug{0}Status", plugNo)
         db.lock(600)
 
         Dim cmd As OdbcCommand = db.CreateCommand()
