@@ -69,11 +69,12 @@ Public Class DaoUser
         cmd.Parameters.Add(String.Empty, _odbctype_text).Value = _
                       username
         Try
-            Dim reader As OdbcDataReader = cmd.ExecuteReader()
+            Using reader As OdbcDataReader = cmd.ExecuteReader()
             If reader.Read() Then
                 id = reader.GetInt32(0)
             End If
             reader.Close()
+            End Using
         Catch ex As Exception
         End Try
         _dbp.unlock()
@@ -88,7 +89,7 @@ Public Class DaoUser
                           _tablename_usrview & My.Resources.DbDao_From & _
                           _tablename_user & My.Resources.DbDao_tpl_order_by_id
         Try
-            Dim reader As OdbcDataReader = cmd.ExecuteReader()
+            Using reader As OdbcDataReader = cmd.ExecuteReader()
             Dim o As User
             While reader.Read
                 o = New User
@@ -96,9 +97,12 @@ Public Class DaoUser
                 lst.Add(o)
             End While
             reader.Close()
+            End Using
         Catch ex As Exception
+            Throw
+        Finally
+            _dbp.unlock()
         End Try
-        _dbp.unlock()
         Return lst
     End Function
 
@@ -111,8 +115,10 @@ Public Class DaoUser
         Try
             cmd.ExecuteNonQuery()
         Catch ex As Exception
+            Throw
+        Finally
+            _dbp.unlock()
         End Try
-        _dbp.unlock()
     End Sub
 
     Public Sub removeItemByUsername(ByVal username As String)
@@ -125,8 +131,10 @@ Public Class DaoUser
         Try
             cmd.ExecuteNonQuery()
         Catch ex As Exception
+            Throw
+        Finally
+            _dbp.unlock()
         End Try
-        _dbp.unlock()
     End Sub
 
     Public Function itemAt(ByVal id As Integer) As User
@@ -138,12 +146,13 @@ Public Class DaoUser
                           _tablename_user & My.Resources.DbDao_Where_id
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = id
         Try
-            Dim reader As OdbcDataReader = cmd.ExecuteReader()
+            Using reader As OdbcDataReader = cmd.ExecuteReader()
             If reader.Read Then
                 item = New User
                 appendResult(reader, item)
             End If
             reader.Close()
+            End Using
         Catch ex As Exception
         End Try
         _dbp.unlock()
@@ -160,12 +169,13 @@ Public Class DaoUser
         cmd.Parameters.Add(String.Empty, _odbctype_text).Value = _
                       username
         Try
-            Dim reader As OdbcDataReader = cmd.ExecuteReader()
+            Using reader As OdbcDataReader = cmd.ExecuteReader()
             If reader.Read Then
                 item = New User
                 appendResult(reader, item)
             End If
             reader.Close()
+            End Using
         Catch ex As Exception
         End Try
         _dbp.unlock()
