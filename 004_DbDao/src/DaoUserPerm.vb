@@ -30,11 +30,11 @@ Public Class DaoUserPerm
     End Sub
 
     Public Function count() As Integer
-        _dbp.lock()
-        Dim cmd As OdbcCommand = _dbp.CreateCommand
-        cmd.CommandText = My.Resources.DbDao_Select_Count & _tablename_userperm
         Dim n As Integer
+        _dbp.lock()
         Try
+            Dim cmd As OdbcCommand = _dbp.CreateCommand
+            cmd.CommandText = My.Resources.DbDao_Select_Count & _tablename_userperm
             n = CInt(cmd.ExecuteScalar())
         Catch ex As Exception
             n = -1
@@ -72,11 +72,12 @@ Public Class DaoUserPerm
         cmd.Parameters.Add(String.Empty, _odbctype_text).Value = _
                       groupname
         Try
-            Dim reader As OdbcDataReader = cmd.ExecuteReader()
+            Using reader As OdbcDataReader = cmd.ExecuteReader()
             If reader.Read() Then
                 id = reader.GetInt32(0)
             End If
             reader.Close()
+            End Using
         Catch ex As Exception
         End Try
         _dbp.unlock()
@@ -91,14 +92,14 @@ Public Class DaoUserPerm
                           _tablename_usrperm_view & My.Resources.DbDao_From & _
                           _tablename_userperm & My.Resources.DbDao_tpl_order_by_id
         Try
-            Dim reader As OdbcDataReader = cmd.ExecuteReader()
-            Dim o As UserPerm
-            While reader.Read
-                o = New UserPerm
-                appendResult(reader, o)
-                lst.Add(o)
-            End While
-            reader.Close()
+            Using reader As OdbcDataReader = cmd.ExecuteReader()
+                Dim o As UserPerm
+                While reader.Read
+                    o = New UserPerm
+                    appendResult(reader, o)
+                    lst.Add(o)
+                End While
+            End Using
         Catch ex As Exception
         End Try
         _dbp.unlock()
@@ -114,6 +115,8 @@ Public Class DaoUserPerm
         Try
             cmd.ExecuteNonQuery()
         Catch ex As Exception
+            _dbp.unlock()
+            Throw
         End Try
         _dbp.unlock()
     End Sub
@@ -155,12 +158,13 @@ Public Class DaoUserPerm
                           _tablename_userperm & My.Resources.DbDao_Where_id
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = id
         Try
-            Dim reader As OdbcDataReader = cmd.ExecuteReader()
+            Using reader As OdbcDataReader = cmd.ExecuteReader()
             If reader.Read Then
                 item = New UserPerm
                 appendResult(reader, item)
             End If
             reader.Close()
+            End Using
         Catch ex As Exception
         End Try
         _dbp.unlock()
@@ -178,7 +182,7 @@ Public Class DaoUserPerm
         cmd.Parameters.Add(String.Empty, _odbctype_text).Value = _
                       user
         Try
-            Dim reader As OdbcDataReader = cmd.ExecuteReader()
+            Using reader As OdbcDataReader = cmd.ExecuteReader()
             Dim o As UserPerm
             While reader.Read
                 o = New UserPerm
@@ -186,6 +190,7 @@ Public Class DaoUserPerm
                 lst.Add(o)
             End While
             reader.Close()
+            End Using
         Catch ex As Exception
         End Try
         _dbp.unlock()
@@ -203,7 +208,7 @@ Public Class DaoUserPerm
         cmd.Parameters.Add(String.Empty, _odbctype_text).Value = _
                       grp
         Try
-            Dim reader As OdbcDataReader = cmd.ExecuteReader()
+            Using reader As OdbcDataReader = cmd.ExecuteReader()
             Dim o As UserPerm
             While reader.Read
                 o = New UserPerm
@@ -211,6 +216,7 @@ Public Class DaoUserPerm
                 lst.Add(o)
             End While
             reader.Close()
+            End Using
         Catch ex As Exception
         End Try
         _dbp.unlock()
@@ -238,7 +244,7 @@ Public Class DaoUserPerm
         For i As Integer = 0 To sz - 1
             Dim up As UserPerm = CType(ups.Item(i), UserPerm)
             If up.getId = 0 Then
-                persist(up)
+                up.setId(persist(up))
             Else
                 update(up)
             End If
