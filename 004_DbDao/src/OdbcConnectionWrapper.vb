@@ -9,7 +9,9 @@ Public Class OdbcConnectionWrapper
 
     Public Sub lock(Optional ByVal timeout_sec As Integer = 600)
         Try
-            _sync.WaitOne(timeout_sec * 1000, False)
+            If Not _sync.WaitOne(timeout_sec * 1000, False) Then
+                Throw New Exception("dbdao lock timeout")
+            End If
         Catch ex As AbandonedMutexException
             Throw New Exception("dbdao internal error")
         End Try
