@@ -227,13 +227,13 @@ Public Class DbSettingDlg
     End Sub
 
     Private Sub rdxDbTypeMySQL_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MySqlRadioButton.CheckedChanged
-        If Me.MySqlRadioButton.Enabled = True Then
+        If Me.MySqlRadioButton.Checked = True Then
             enableMySqlTypeSetting()
         End If
     End Sub
 
     Private Sub rdxDbTypeMSSQL_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MsSqlRadioButton.CheckedChanged
-        If MsSqlRadioButton.Enabled = True Then
+        If MsSqlRadioButton.Checked = True Then
             enableMsSqlTypeSetting()
         End If
     End Sub
