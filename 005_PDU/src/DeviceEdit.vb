@@ -47,12 +47,21 @@ Public Class DeviceEdit
             End If
             Exit Sub
         End If
-        Dim iECER As Integer = CInt(Single.Parse(Me.txtWarningCurrent.Text) * 10)
+        Dim iECER As Integer = 0
+        Try
+            iECER = CInt(Single.Parse(Me.txtWarningCurrent.Text) * 10)
+        Catch ex As Exception
+            If Me.txtWarningCurrent.Enabled Then iECER = -1
+        End Try
         If iECER < 0 Then
             MsgBox("輸入ECER數值錯誤：非數字或數值範圍在0~100")
             Exit Sub
         End If
-        iECER = CInt(Single.Parse(Me.txtCriticalCurrent.Text) * 10)
+        Try
+            iECER = CInt(Single.Parse(Me.txtCriticalCurrent.Text) * 10)
+        Catch ex As Exception
+            If Me.txtCriticalCurrent.Enabled Then iECER = -1
+        End Try
         If iECER < 0 Then
             MsgBox("設定的溫度不得低於0℃")
             Exit Sub
