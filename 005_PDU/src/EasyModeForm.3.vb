@@ -548,7 +548,7 @@ Partial Public Class EasyModeForm
 
             'show para
 
-            If i = (_mainForm.cur_pdu_bank - 1) Then
+            If bnk_curr.getBank = _mainForm.cur_pdu_bank Then
                 curr_ats = _mainForm._atsInfoDao.getItemByMac(dev.getMac)
                 btn.Select()
                 ShowBankDetails(bnk_curr, curr_ats, False)
@@ -823,7 +823,7 @@ Partial Public Class EasyModeForm
         Dim bnk As Button = d
 
         If bnk Is Nothing Then
-            If _mainForm.cur_pdu_bank < 0 Then
+            If _mainForm.cur_pdu_bank < 0 OrElse _device Is Nothing Then
                 Return
             Else
                 bnk = _bankButtons(_mainForm.cur_pdu_bank - 1)
