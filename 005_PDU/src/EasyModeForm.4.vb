@@ -77,16 +77,17 @@ Partial Public Class EasyModeForm
         End If
 
         Dim prevMinute, nextMinute As Integer
-        ' VB evaluates the upper bound once, so the loop does not reach entries pushed past the
+        ' The bound is checked on every pass, so the loop also reaches entries pushed past the
         ' original count by insertions. After the two inserts and i += 2, i points at nextItem,
-        ' and Next moves on to the pair that follows it.
-        For i As Integer = 1 To items.Count - 1
+        ' and the i += 1 at the end moves on to the pair that follows it.
+        Dim i As Integer = 1
+        Do While i < items.Count
             prev = items(i - 1)
-            prevMinute = prev.getTimeStamp().Minute
+            prevMinute = CInt(prev.getTimeStamp().Ticks \ TimeSpan.TicksPerMinute)
             nextItem = items(i)
-            nextMinute = nextItem.getTimeStamp().Minute
-            ' Gaps are measured on the minute-of-hour only, wrapping once past the hour. Example:
-            ' 10:58 then 11:03 gives 63 - 58 = 5 > 3, so zero fillers go in at 10:59 and 11:02 and
+            nextMinute = CInt(nextItem.getTimeStamp().Ticks \ TimeSpan.TicksPerMinute)
+            ' Gaps are measured in whole minutes of the full timestamps. Example:
+            ' 10:58 then 11:03 gives 5 > 3, so zero fillers go in at 10:59 and 11:02 and
             ' the curve drops to zero across the gap.
             If nextMinute < prevMinute Then
                 nextMinute += 60
@@ -114,7 +115,8 @@ Partial Public Class EasyModeForm
                 items.Insert(i + 1, filler)
                 i += 2
             End If
-        Next
+            i += 1
+        Loop
 
         prev = items(0)
         ' Pads the front with a zero at startDate and a zero one minute before the first reading.
@@ -386,6 +388,7 @@ Partial Public Class EasyModeForm
         ' at once. enableTick must be reached on every path out of this method, or all later ticks
         ' are skipped.
         disableTick()
+        Try
 
         ' Static counters persist across ticks. Device counts refresh every tick, gauges every
         ' 2nd, energy totals every 3rd, and the date-range reload every 10th.
@@ -410,8 +413,10 @@ Partial Public Class EasyModeForm
             ReloadForDateRange()
             _counter3 = 0
         End If
-        Me.Cursor = Cursors.Default
-        enableTick()
+        Finally
+            Me.Cursor = Cursors.Default
+            enableTick()
+        End Try
 
     End Sub
 
@@ -601,9 +606,11 @@ Partial Public Class EasyModeForm
         GetLoadGaugeLabel.Visible = False
 
         g.FillRectangle(Brushes.White, 0, 0, GetGaugePictureBox.Width, GetGaugePictureBox.Height)
-        g.DrawString(leftTitle, _
-            New Font("Arial", 11), _
-            New SolidBrush(Color.Black), 20, 20)
+        Using titleFont As New Font("Arial", 11), titleBrush As New SolidBrush(Color.Black)
+            g.DrawString(leftTitle, _
+                titleFont, _
+                titleBrush, 20, 20)
+        End Using
 
         Dim unitStr As String
         If _displayMode = DisplayMode.GT_KWH Then
@@ -616,17 +623,24 @@ Partial Public Class EasyModeForm
         ' A negative value, such as the -1 set for a missing device, draws the placeholder string
         ' in red instead of a number.
         If gaugeCurrentValue >= 0 Then
-            g.DrawString(FormatReading(gaugeCurrentValue) + unitStr, _
-                New Font("Arial", 30), _
-                New SolidBrush(bankColor), _
-                CInt(GetGaugePictureBox.Width / 2 - 70), CInt(GetGaugePictureBox.Height / 2 - 20))
+            Using valueFont As New Font("Arial", 30), valueBrush As New SolidBrush(bankColor)
+                g.DrawString(FormatReading(gaugeCurrentValue) + unitStr, _
+                    valueFont, _
+                    valueBrush, _
+                    CInt(GetGaugePictureBox.Width / 2 - 70), CInt(GetGaugePictureBox.Height / 2 - 20))
+            End Using
         Else
-            g.DrawString(StringResolver.ResolveString(253123368), _
-                New Font("Arial", 30), _
-                New SolidBrush(Color.Red), _
-                CInt(GetGaugePictureBox.Width / 2 - 70), CInt(GetGaugePictureBox.Height / 2 - 20))
+            Using valueFont As New Font("Arial", 30), valueBrush As New SolidBrush(Color.Red)
+                g.DrawString(StringResolver.ResolveString(253123368), _
+                    valueFont, _
+                    valueBrush, _
+                    CInt(GetGaugePictureBox.Width / 2 - 70), CInt(GetGaugePictureBox.Height / 2 - 20))
+            End Using
         End If
+        g.Dispose()
+        Dim oldImage As Image = GetGaugePictureBox.Image
         GetGaugePictureBox.Image = gaugeImageOut
+        If oldImage IsNot Nothing Then oldImage.Dispose()
     End Sub
 
     Private Sub UpdatePowerGauge(ByVal sender As Object, ByVal e As EventArgs) Handles Button9.Click
