@@ -97,6 +97,7 @@ Partial Public Class EasyModeForm
 
         ' A negative index means there is no item to draw.
         If e.Index < 0 Then
+            sf.Dispose()
             Return
         End If
 
@@ -114,12 +115,17 @@ Partial Public Class EasyModeForm
         ' Selected rows, and the closed box, are repainted in the combo's own colour. Only
         ' unselected rows of an open list keep the dark shade.
         If ((e.State And DrawItemState.Selected) <> 0) Or Not ecombo.DroppedDown Then
-            g.FillRectangle(New SolidBrush(ecombo.BackColor), e.Bounds)
+            Using selBrush As New SolidBrush(ecombo.BackColor)
+                g.FillRectangle(selBrush, e.Bounds)
+            End Using
         End If
 
-        g.DrawString(itemText, ecombo.Font, New SolidBrush(ecombo.ForeColor), e.Bounds, sf)
+        Using textBrush As New SolidBrush(ecombo.ForeColor)
+            g.DrawString(itemText, ecombo.Font, textBrush, e.Bounds, sf)
+        End Using
 
         br.Dispose()
+        sf.Dispose()
     End Sub
 
     Private Sub OnPeriodChanged(ByVal sender As Object, ByVal e As EventArgs) Handles LanguageComboBox.SelectedIndexChanged
