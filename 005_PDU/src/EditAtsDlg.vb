@@ -47,13 +47,14 @@ Public Class EditAtsDlg
             Exit Sub
         End If
 
-        Dim CriticalVal As Integer
-        Dim WarningVal As Integer
+        Dim CriticalVal As Single
+        Dim WarningVal As Single
         Try
             ' txtDClimit holds the critical limit and txtDWlimit the warning limit; a failed parse
             ' of either rejects both.
-            CriticalVal = Integer.Parse(Me.txtDClimit.Text)
-            WarningVal = Integer.Parse(Me.txtDWlimit.Text)
+            CriticalVal = Single.Parse(Me.txtDClimit.Text)
+            WarningVal = Single.Parse(Me.txtDWlimit.Text)
+            If (CriticalVal < 0 Or WarningVal < 0) Then Throw New FormatException()
         Catch ex As Exception
             If Not Trans Is Nothing Then
                 MsgBox(Trans.LoadResourceString("STR_ATS_INVALID_CURR"), MsgBoxStyle.OkOnly)
