@@ -94,7 +94,7 @@ Public Class EditPduDlg
             WarningLimit = Single.Parse(txtDWlimit.Text)
         Catch ex As Exception
             If (Not trans Is Nothing) Then
-                MsgBox(trans.LoadResourceString("PDUSETDLG_INVALID_CRITICALVALUE"), MsgBoxStyle.OkOnly)
+                MsgBox(trans.LoadResourceString("PDUSETDLG_INVALID_CRITICALVALUE").Replace("%2", pduCurrentLimt.ToString()), MsgBoxStyle.OkOnly)
             Else
                 MsgBox("Please input number into Critical and Warning Limit.", MsgBoxStyle.OkOnly)
             End If
