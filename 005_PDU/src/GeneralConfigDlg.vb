@@ -334,11 +334,15 @@ Public Class GeneralConfigDlg
             dc.setSmtpAcct(Me.SMTPAcct.Text)
             dc.setSmtpPass(Me.SMTPPass.Text)
             dc.setSmtpSvr(Me.SMTPSvr.Text)
-            dc.setSmtpPort(Integer.Parse(Me.SMTPPort.Text))
+            Dim nSmtpPort As Integer
+            If (Integer.TryParse(Me.SMTPPort.Text, nSmtpPort) = False) Then
+                nSmtpPort = dc.getSmtpPort()
+            End If
+            dc.setSmtpPort(nSmtpPort)
 
             dc.setSmtpTo(Me.SMTPTo_1.Text + "/" + Me.SMTPTo_2.Text + "/" + Me.SMTPTo_3.Text)
             dc.setSmtpSender(Me.SMTPSender.Text)
-            dc.setSmtpPort(Integer.Parse(Me.SMTPPort.Text))
+            dc.setSmtpPort(nSmtpPort)
             dc.setSmtpSsl(Me.chkMailSslEnable.Checked)
             bValueChanged = True
         End If
