@@ -134,6 +134,17 @@ Public Class PduViewTests
             ys.Add(pane.CurveList(0).Points(i).Y)
         Next
         Assert.Equal(New Double() {0, 0, 10, 12, 0, 0}, ys.ToArray())
+
+        ' Every gap of more than three minutes drops to zero, one a whole hour long too.
+        AddHistory(M, New Date(2024, 2, 10, 10, 30, 0), 130)
+        AddHistory(M, New Date(2024, 2, 10, 11, 30, 0), 140)
+        Run("ApplySelectedDateRange")
+        pane = CType(C("GetZedGraphControlSlot26"), ZedGraph.ZedGraphControl).GraphPane
+        ys.Clear()
+        For i As Integer = 0 To pane.CurveList(0).Points.Count - 1
+            ys.Add(pane.CurveList(0).Points(i).Y)
+        Next
+        Assert.Equal(New Double() {0, 0, 10, 12, 0, 0, 13, 0, 0, 14, 0, 0}, ys.ToArray())
     End Sub
 
     <Fact>

@@ -87,6 +87,7 @@ Partial Public Class MainForm
 
         If Len(ip) = 0 Then
             MsgBox(_translation.LoadResourceString("str_Ddoabkgnx"))
+            Exit Sub
         End If
 
 
@@ -417,11 +418,12 @@ Partial Public Class MainForm
 
         'fill the gaps with zeros
         Dim idx As Integer
-        ' Only the minute field is compared, so the gap is measured across one hour wrap. A
-        ' previous record at 10:58 and the next at 11:05 give 65 - 58 = 7, which is a gap. Zero
+        ' The whole timestamps are compared, so the gap is measured across any hour or day. A
+        ' previous record at 10:58 and the next at 11:05 give 7 minutes, which is a gap. Zero
         ' rows then go in at 10:59 and 11:04 so the filled curve drops to zero across it. Gaps of
         ' three minutes or less stay joined.
-        For idx = 1 To lx.Count - 1
+        idx = 1
+        While idx < lx.Count
             pr = lx(idx - 1)
             Dim ps As Integer = pr.getTimeStamp.Minute
             Dim nx As BankCAHistory = lx(idx)
@@ -429,7 +431,7 @@ Partial Public Class MainForm
             If pe < ps Then
                 pe = pe + 60
             End If
-            Dim diff As Integer = pe - ps
+            Dim diff As Double = nx.getTimeStamp.Subtract(pr.getTimeStamp).TotalMinutes
             If diff > 3 Then
                 'there is a gap
                 Dim bc As New BankCAHistory
@@ -447,14 +449,15 @@ Partial Public Class MainForm
                 bc.setTimeStamp(nx.getTimeStamp.AddMinutes(-1))
                 bc.setMac(mac)
                 lx.Insert(idx + 1, bc)
-                ' Together with Next this steps past both inserted rows, so the following
-                ' comparison starts from nx.
+                ' Together with the increment below this steps past both inserted rows, so the
+                ' following comparison starts from nx.
                 idx = idx + 2
 
 
             End If
 
-        Next
+            idx = idx + 1
+        End While
         Dim xr As BankCAHistory = lx(0)
         ' When data starts after ds, zero rows at ds and one minute before the first record hold
         ' the curve at zero until data begins. Without them it would slope up from the start of
