@@ -36,7 +36,9 @@ Partial Public Class MainForm
 
             ' Only a permission value of 2 allows deletion; any other value shows a message and
             ' deletes nothing.
-            If (checkPerm(dev.getGroupname()) <> 2) Then
+            If dev Is Nothing Then
+                MsgBox(Me._translation.LoadResourceString("20588"))
+            ElseIf (checkPerm(dev.getGroupname()) <> 2) Then
                 MsgBox(Me._translation.LoadResourceString("20592"))
             ElseIf rangedlg.AllRadio.Checked Then
                 ' Bank and plug results are always deleted together with the same MAC and range,
@@ -166,7 +168,9 @@ Partial Public Class MainForm
             Dim dev As Device
             dev = Me.daoDev.getItemByIp(Me.NavigationTree.SelectedNode.Text)
 
-            If (checkPerm(dev.getGroupname()) <> 2) Then
+            If dev Is Nothing Then
+                MsgBox(Me._translation.LoadResourceString("20588"))
+            ElseIf (checkPerm(dev.getGroupname()) <> 2) Then
                 MsgBox(Me._translation.LoadResourceString("20592"))
             ElseIf rangedlg.AllRadio.Checked Then
                 daoEventLog.DeleteAllForMac(dev.getMac)
@@ -267,7 +271,9 @@ Partial Public Class MainForm
             Dim dev As Device
             dev = Me.daoDev.getItemByIp(Me.NavigationTree.SelectedNode.Text)
 
-            If (checkPerm(dev.getGroupname()) <> 2) Then
+            If dev Is Nothing Then
+                MsgBox(Me._translation.LoadResourceString("20588"))
+            ElseIf (checkPerm(dev.getGroupname()) <> 2) Then
                 MsgBox(Me._translation.LoadResourceString("20592"))
             ElseIf rangedlg.AllRadio.Checked Then
                 ' The object in daoCaBankHistLog must be a DaoBankCAHistory at run time; otherwise
