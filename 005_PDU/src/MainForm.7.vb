@@ -346,9 +346,9 @@ Partial Public Class MainForm
         Dim cur_min As Integer
         Dim newitem As BaseClasses.GroupCAHistory
         Dim c_date As System.DateTime = e
-        ' The end bound is fixed when the loop starts, so items inserted below do not extend the
-        ' walk.
-        For i As Integer = 1 To res.Count - 1
+        ' The end bound is read on every pass, so items inserted below extend the walk.
+        Dim i As Integer = 1
+        While i <= res.Count - 1
 
 
             prev = res(i - 1)
@@ -357,12 +357,12 @@ Partial Public Class MainForm
             cur = res(i)
             cur_min = cur.getTimeStamp.Minute
 
-            ' Only the minute of the hour is compared, wrapped once across the hour. For 10:58
-            ' then 11:03, 3 becomes 63, the gap is 5 and exceeds 3.
+            ' The full timestamps are compared. For 10:58 then 11:03, the gap is 5 minutes and
+            ' exceeds 3.
             If cur_min < prev_min Then cur_min += 60
             ' A gap drops the curve to zero. With 10:58 and 11:03, zero points go in at 10:59 and
             ' 11:02 so the filled area falls to the axis instead of bridging the gap.
-            If cur_min - prev_min > 3 Then
+            If cur.getTimeStamp.Subtract(prev.getTimeStamp).TotalMinutes > 3 Then
                 newitem = New BaseClasses.GroupCAHistory
                 newitem.setId(0)
                 newitem.setGroupCurrent(0)
@@ -381,7 +381,8 @@ Partial Public Class MainForm
                 ' cur with the item after it.
                 i = i + 2
             End If
-        Next
+            i += 1
+        End While
 
         prev = res(0)
         ' Leading pad: after both inserts the list starts with zero at the range start, then zero
