@@ -205,7 +205,7 @@ Public Class ModifyIpDlg
         Else ' static模式，返回形式：static////////
             ' Success is either an exact echo of what was sent or a reply whose first 5 characters
             ' match the start of "static", ignoring case.
-            If res.CompareTo(tosend) = 0 Or String.Compare(res, 0, tosend, 0, 5, True) = 0 Then
+            If res IsNot Nothing AndAlso (res.CompareTo(tosend) = 0 Or String.Compare(res, 0, tosend, 0, 5, True) = 0) Then
                 ipOK = True
             End If
         End If
@@ -216,9 +216,13 @@ Public Class ModifyIpDlg
             Me.DialogResult = Windows.Forms.DialogResult.Retry
         Else
             Dim split() As String = res.Split("/")
-            ' The second '/'-separated field of the reply is what the message reports as the new
-            ' IP.
-            sendEcho = split(1)
+            ' The address field of the reply is what the message reports as the new IP. In DHCP
+            ' mode the mode name is repeated first, so the address is the third field.
+            If bDhcp = True Then
+                sendEcho = split(2)
+            Else
+                sendEcho = split(1)
+            End If
             If bDhcp = True Then
                 If isDhcpOkButNoDHCPServer = True Then
                     MsgBox("No DHCP server in the subnet, change IP to a default static one." + vbLf + "Mode: Static" + vbLf + "New IP: " + sendEcho)
