@@ -219,7 +219,7 @@ Public Class ScanDomain
                 listNIC.Items.Add(nic.Description)
             End If
         Next
-        listNIC.SelectedIndex = 0
+        If listNIC.Items.Count > 0 Then listNIC.SelectedIndex = 0
     End Sub
 
     Private Sub lstDeviceGroups_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstDeviceGroups.SelectedIndexChanged
@@ -260,6 +260,7 @@ Public Class ScanDomain
             Else
                 MsgBox("No web service running with IP: " & ip)
             End If
+            fr.Dispose()
             Return
         End If
         Me.Cursor = Cursors.Default
@@ -269,6 +270,7 @@ Public Class ScanDomain
             Me.Update()
             btnScan_Click()
         End If
+        fr.Dispose()
     End Sub
 
     ''' <summary>
