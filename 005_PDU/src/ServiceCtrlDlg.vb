@@ -116,9 +116,13 @@ Public Class ServiceCtrlDlg
         ' state.
         disableAllButtons()
 
-        ' If this throws, the lines below are skipped, so buttons stay disabled and ticks stay
-        ' ignored.
-        serviceController.StartService()
+        ' If this throws, the error is shown and the lines below still restore the buttons and
+        ' ticks.
+        Try
+            serviceController.StartService()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
 
         checkServiceStatus()
         enableOKCancel()
@@ -132,7 +136,11 @@ Public Class ServiceCtrlDlg
         Me.Cursor = Cursors.WaitCursor
         disableAllButtons()
 
-        serviceController.StopService()
+        Try
+            serviceController.StopService()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
 
         checkServiceStatus()
         enableOKCancel()
@@ -146,7 +154,11 @@ Public Class ServiceCtrlDlg
         Me.Cursor = Cursors.WaitCursor
         disableAllButtons()
 
-        serviceController.RestartService()
+        Try
+            serviceController.RestartService()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
 
         checkServiceStatus()
         enableOKCancel()
