@@ -74,7 +74,7 @@ Public Class UserAdd
 
         ' Column 0 is the read-only group name and -1 is the row header, so neither toggles
         ' anything.
-        If e.ColumnIndex <= 0 Then
+        If e.ColumnIndex <= 0 OrElse e.RowIndex < 0 Then
             Return
         End If
 
