@@ -110,7 +110,7 @@ Public Class UserEdit
 
     Private Sub dgvGroup_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvGroup.CellContentClick
         ' Skips the group name column and the row header at index -1.
-        If (e.ColumnIndex <= 0) Then
+        If (e.ColumnIndex <= 0 OrElse e.RowIndex < 0) Then
             Return
         End If
         Dim is_read As Boolean = False
