@@ -21,6 +21,7 @@ Public Class UserListDlg
         Dim arg(2) As Object
         If userdao.count >= MAXUSER Then
             MsgBox("more than 8 user")
+            dlg.Dispose()
             Exit Sub
         End If
 
@@ -32,6 +33,7 @@ Public Class UserListDlg
         dlg.setGroups(groups)
 
         If dlg.ShowDialog() <> Windows.Forms.DialogResult.OK Then
+            dlg.Dispose()
             dlg = Nothing
             Exit Sub
         End If
@@ -42,18 +44,21 @@ Public Class UserListDlg
 
         If name.Length = 0 Then
             MsgBox("User name is empty")
+            dlg.Dispose()
             dlg = Nothing
             Exit Sub
         End If
 
         If passwd.Length = 0 Then
             MsgBox("Password is empty")
+            dlg.Dispose()
             dlg = Nothing
             Exit Sub
         End If
 
         If passwd <> passwd_again Then
             MsgBox("Passwords are not matched")
+            dlg.Dispose()
             dlg = Nothing
             Exit Sub
         End If
@@ -61,6 +66,7 @@ Public Class UserListDlg
         Dim tmp As Integer = userdao.getIdForUsername(name)
         If tmp <> -1 Then
             MsgBox("User name " & name & " already used.")
+            dlg.Dispose()
             Exit Sub
         End If
 
@@ -74,6 +80,7 @@ Public Class UserListDlg
 
         'store permission information
         perms = dlg.getPerms()
+        dlg.Dispose()
         For i As Integer = 0 To perms.Count - 1
             perm = perms(i)
             userpermdao.persist(perm)
@@ -127,6 +134,10 @@ Public Class UserListDlg
             Dim urdlg As New UserAdminEdit
             urdlg.setUsername(username)
             Dim adminResult As DialogResult = urdlg.ShowDialog()
+            If adminResult = Windows.Forms.DialogResult.Cancel Then
+                urdlg.Dispose()
+                Exit Sub
+            End If
             Dim passwd As String = urdlg.txtPassword.Text.Trim()
             Dim passwd_again As String = urdlg.txtPasswdAgain.Text.Trim()
 
@@ -143,6 +154,7 @@ Public Class UserListDlg
                     MsgBox("Password not match !")
                 End If
             End If
+            urdlg.Dispose()
             Exit Sub
         End If
 
@@ -175,6 +187,7 @@ Public Class UserListDlg
                 End If
             End If
         End If
+        dlg.Dispose()
     End Sub
 
     Private Sub DeleteUserEntry(ByVal username As String, ByVal row As Integer)
