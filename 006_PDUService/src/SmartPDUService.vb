@@ -170,8 +170,8 @@ Public Class SmartPDUService
                 Return
             Else
                 Dim thdDb As New Thread(New ParameterizedThreadStart(AddressOf openDatabase))
-                thdDb.Start()
                 bDbThread = True
+                thdDb.Start()
             End If
         End If
     End Sub
@@ -460,8 +460,7 @@ Public Class SmartPDUService
             ' A trap whose non-zero timestamp equals the previous trap's is treated as a repeat.
             ' It is not logged or forwarded.
             If timestamp > 0 And last_record_id = timestamp Then
-                'the same trap again, just recreate the thread
-                InitializeSnmpTrapRecvThread()
+                'the same trap again, the Finally block starts the next receiver thread
 
                 Return
             End If
@@ -517,7 +516,7 @@ Public Class SmartPDUService
             If client Is Nothing Then
                 quiet_cnt = 1
             Else
-                Throw New Exception("SnmpTrapRecv()", ex)
+                Debug.WriteLine("SnmpTrapRecv()")
             End If
 
         Finally
@@ -1565,14 +1564,22 @@ Public Class SmartPDUService
 
         bytes = ascii.GetBytes("Info: " & t.ToString("MMM dd HH:mm:ss ", ci) & " IP:" & sip & " hostname: " & hostname & " " & data)
         udp = New UdpClient(dip, 514)
-        udp.Send(bytes, bytes.Length)
+        Try
+            udp.Send(bytes, bytes.Length)
+        Finally
+            udp.Close()
+        End Try
         udp = Nothing
     End Sub
 
     Private Sub sendToSNMPTrap(ByVal ip As String, ByVal bar() As Byte)
         ' The received datagram is sent on unchanged to the standard trap port.
         Dim udp As New UdpClient(ip, 162)
-        udp.Send(bar, bar.Length)
+        Try
+            udp.Send(bar, bar.Length)
+        Finally
+            udp.Close()
+        End Try
         udp = Nothing
     End Sub
 
@@ -2710,6 +2717,10 @@ Public Class SmartPDUService
                     res = False
                     Return res
                 End If
+                bc = New BankCurrent()
+                initBankCurrent(bc)
+                bc.setMac(mac)
+                bc.setBank(bank)
             End If
         Catch ex1 As Exception
             Debug.WriteLine(ex1.Message)
