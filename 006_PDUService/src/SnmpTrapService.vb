@@ -198,6 +198,10 @@ Partial Public Class SnmpTrapService
             Me.Worker_thread()
         Catch ex As Exception
             UtilClass.WriteLog(ex.Message)
+            If Me.Conn IsNot Nothing AndAlso Me.Conn.State = ConnectionState.Open Then
+                RemoveHandler Me.Conn.Connection.StateChange, New System.Data.StateChangeEventHandler(AddressOf Me.OnStateConnectChange)
+                Me.Conn.Connection.Close()
+            End If
             Throw ex
         End Try
     End Sub
