@@ -8,6 +8,7 @@ Imports System.IO
 Imports System.ServiceProcess
 
 Friend Class ServiceController
+    Inherits System.ComponentModel.Component
     Private name As String
 
     Public Sub New(ByVal name As String)

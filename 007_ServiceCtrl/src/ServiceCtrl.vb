@@ -57,7 +57,7 @@ Public Class ServiceCtrl
     End Function
     Public Sub StartService(ByVal servname As String)
         Try
-            Dim servctrl As New ServiceController(servname)
+            Using servctrl As New ServiceController(servname)
             ' One minute thirty seconds is 90 seconds; a timeout in WaitForStatus throws and is
             ' swallowed below.
             Dim time As New TimeSpan(0, 1, 30)
@@ -66,25 +66,27 @@ Public Class ServiceCtrl
                 servctrl.Start()
                 servctrl.WaitForStatus(ServiceControllerStatus.Running, time)
             End If
+            End Using
         Catch ex As Exception
         End Try
     End Sub
 
     Public Sub StopService(ByVal servname As String)
         Try
-            Dim servctrl As New ServiceController(servname)
+            Using servctrl As New ServiceController(servname)
             Dim time As New TimeSpan(0, 1, 30)
             If servctrl.Status = ServiceControllerStatus.Running Then
                 servctrl.Stop()
                 servctrl.WaitForStatus(ServiceControllerStatus.Stopped, time)
             End If
+            End Using
         Catch ex As Exception
         End Try
     End Sub
 
     Public Sub RestartService(ByVal servname As String)
         Try
-            Dim servctrl As New ServiceController(servname)
+            Using servctrl As New ServiceController(servname)
             Dim time As New TimeSpan(0, 1, 30)
             If servctrl.Status = ServiceControllerStatus.Running Then
                 servctrl.Stop()
@@ -93,6 +95,7 @@ Public Class ServiceCtrl
             ' Start runs whether or not the service was running before.
             servctrl.Start()
             servctrl.WaitForStatus(ServiceControllerStatus.Running, time)
+            End Using
         Catch ex As Exception
         End Try
     End Sub
@@ -100,12 +103,13 @@ Public Class ServiceCtrl
     Public Function IsServiceStopped(ByVal servname As String) As Boolean
         'returns true if service is stopped
         Try
-            Dim servctrl As New ServiceController(servname)
+            Using servctrl As New ServiceController(servname)
             If servctrl.Status = ServiceControllerStatus.Stopped Then
                 Return True
             Else
                 Return False
             End If
+            End Using
         Catch ex As Exception
         End Try
         ' Reached only on error, so False also means the state is unknown.
@@ -115,12 +119,13 @@ Public Class ServiceCtrl
     Public Function IsServiceStarted(ByVal servname As String) As Integer
         'returns 1 if service is running, 0 if not, -1 on error
         Try
-            Dim servctrl As New ServiceController(servname)
+            Using servctrl As New ServiceController(servname)
             If servctrl.Status = ServiceControllerStatus.Running Then
                 Return 1
             Else
                 Return 0
             End If
+            End Using
         Catch ex As Exception
         End Try
         Return -1
