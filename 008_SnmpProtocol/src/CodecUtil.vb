@@ -8,7 +8,7 @@ Public Class CodecUtil
         Return bar2EncStr(bar, 0, bar.Length)
     End Function
     Public Shared Function bar2EncStr(ByVal bar As Byte(), ByVal begin As Integer, ByVal len As Integer) As String
-        Dim carr(encoding.GetCharCount(bar, begin, len)) As Char
+        Dim carr(encoding.GetCharCount(bar, begin, len) - 1) As Char
         encoding.GetChars(bar, begin, len, carr, 0)
         Dim ret As String = New String(carr)
         Return ret
@@ -23,7 +23,7 @@ Public Class CodecUtil
     ''' </summary>
     Public Shared Function bar2RawStr(ByVal bar As Byte(), ByVal begin As Integer, ByVal len As Integer) As String
         Dim ret As String
-        Dim carr(len) As Char
+        Dim carr(len - 1) As Char
         For i As Integer = 0 To len - 1
             carr(i) = System.Convert.ToChar(bar(begin + i))
         Next
@@ -61,7 +61,7 @@ Public Class CodecUtil
     Public Shared Function RawStr2bar(ByRef bar As Byte(), ByVal str As String, ByVal len As Integer) As Integer
         Dim ret As Integer
         ret = 0
-        For ret = 0 To len - 2
+        For ret = 0 To len - 1
             ' ToByte throws OverflowException for characters above 255.
             bar(ret) = System.Convert.ToByte(str.Chars(ret))
         Next
