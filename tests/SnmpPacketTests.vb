@@ -81,10 +81,20 @@ Public Class SnmpPacketTests
         Assert.Equal(expected, p)
         n = s.getSetPack(BANK_OID, BANK_OID.Length, "public", 1, 0, "Rack A")
         Assert.Equal(T(4, Encoding.ASCII.GetBytes("Rack A")), s.tmp.Skip(n - 8).Take(8).ToArray())
+        n = s.getSetPack(BANK_OID, BANK_OID.Length, "private", 2, -200, Nothing)
+        Assert.Equal(T(2, B(255, 56)), s.tmp.Skip(n - 4).Take(4).ToArray())
+        ' Past 127 bytes the message and the PDU take the long form of their lengths.
+        n = s.getSetPack(BANK_OID, BANK_OID.Length, "private", 1, 0, New String("x"c, 100))
+        Assert.Equal(149, n)
+        Assert.Equal(B(&H30, &H81, 146), s.tmp.Take(3).ToArray())
+        Assert.Equal(B(&HA3, &H81, 131), s.tmp.Skip(15).Take(3).ToArray())
         ' The device's echo is parsed by the same class.
         Dim r() As Byte = Reply(0, BANK_OID, T(2, B(0, 200)))
         Assert.Equal(2, s.rcv_pack_parse(r, r.Length))
         Assert.Equal(200, s.retInt64)
+        r = Reply(0, BANK_OID, T(2, B(255, 56)))
+        s.rcv_pack_parse(r, r.Length)
+        Assert.Equal(-200, s.retInt64)
     End Sub
 
     <Fact>

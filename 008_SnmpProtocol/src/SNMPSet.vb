@@ -65,10 +65,9 @@ Public Class SNMPSet
                 typ = 2
                 retType = 2
                 retInt64 = 0
-                ' A single 0xFF byte is read as -1. Setting j to 0 skips the loop.
-                If j = 1 And ptr(offset) = 255 Then
+                ' A leading byte with the high bit set starts from -1, so the value is sign-extended.
+                If j > 0 AndAlso ptr(offset) >= 128 Then
                     retInt64 = -1
-                    j = 0
                 End If
                 For k = 0 To j - 1
                     ' Big-endian accumulation, so bytes 01 2C give 300.
@@ -136,15 +135,27 @@ Public Class SNMPSet
         CodecUtil.bar2bar(tmp, offset, qlist(0).value, packlen)
         offset += packlen
         i = offset
-        ' Lengths are patched only now that the total is known. Each is one short-form byte.
+        ' Lengths are patched only now that the total is known. Each is short form below 128 and
+        ' long form (81 and one byte) above, patched inner first since that shifts later bytes.
         ' tmp(1) excludes the outer tag and length byte, so a 40-byte packet stores 38.
-        tmp(1) = i - 2
-        tmp(x) = i - x - 1
-        tmp(y) = i - y - 1
-        ' The varbind sequence sits two bytes inside the list, so its length is the list length
-        ' minus its own tag and length byte.
-        tmp(y + 2) = tmp(y) - 2
+        ' The varbind sequence sits two bytes inside the list, so its length runs from after its
+        ' own length byte to the end.
+        i = putLength(y + 2, i)
+        i = putLength(y, i)
+        i = putLength(x, i)
+        i = putLength(1, i)
         getSetPack = i
+    End Function
+    Private Function putLength(ByVal pos As Integer, ByVal endPos As Integer) As Integer
+        Dim n As Integer = endPos - pos - 1
+        If n < 128 Then
+            tmp(pos) = n
+            Return endPos
+        End If
+        Array.Copy(tmp, pos + 1, tmp, pos + 2, n)
+        tmp(pos) = &H81
+        tmp(pos + 1) = n
+        Return endPos + 1
     End Function
     Private Function buildPackage(ByVal oid() As Byte, ByVal oidlen As Integer, ByVal community As String, ByVal valueType As Integer, ByVal ival As Integer, ByVal sval As String) As Byte
         Dim vlen As Byte
@@ -195,19 +206,19 @@ Public Class SNMPSet
         Dim k As Integer
         n = value
         Do
-            ' An extra leading byte is added when a byte reaches 128, which keeps the INTEGER's
-            ' sign bit clear. For example, 200 becomes 00 C8 and 100 becomes 64.
-            If n >= 128 Then
+            ' An extra leading byte is added when a byte reaches 128 or falls below -128, which keeps
+            ' the INTEGER's sign bit right. For example, 200 becomes 00 C8 and 100 becomes 64.
+            If n >= 128 OrElse n < -128 Then
                 i += 1
             End If
-            n = Math.Truncate(n / 256)
-        Loop While n > 0
+            n = Math.Floor(n / 256)
+        Loop While n > 0 OrElse n < -1
         ' buf is ByRef, so the caller's array is replaced with one sized to the value.
         ReDim buf(i - 1)
         n = value
         For k = i - 1 To 0 Step -1
-            buf(k) = n Mod 256
-            n = Math.Truncate(n / 256)
+            buf(k) = n And &HFF
+            n = n >> 8
         Next k
         int2buf = i
     End Function

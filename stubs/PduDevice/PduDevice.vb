@@ -177,13 +177,16 @@ Public Class PduAgent
         Return True
     End Function
 
-    ''' <summary>One TLV with a short-form length: returns its content and moves pos past it.</summary>
+    ''' <summary>One TLV with a short-form or one-byte long-form (81 nn) length: returns its content
+    ''' and moves pos past it.</summary>
     Private Shared Function readTlv(ByVal buf() As Byte, ByRef pos As Integer, ByRef tag As Byte) As Byte()
         tag = buf(pos)
         Dim len As Integer = buf(pos + 1)
+        Dim head As Integer = 2
+        If len = &H81 Then len = buf(pos + 2) : head = 3
         Dim content(len - 1) As Byte
-        Array.Copy(buf, pos + 2, content, 0, len)
-        pos += 2 + len
+        Array.Copy(buf, pos + head, content, 0, len)
+        pos += head + len
         Return content
     End Function
 
