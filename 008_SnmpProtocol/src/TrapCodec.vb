@@ -96,8 +96,8 @@ Public Class TrapCodec
 
     Public Function getTimeStamp() As Long
         Dim l As Integer = tsLen
-        If l > 4 Then
-            l = 4
+        If l > 5 Then
+            l = 5
         ElseIf l <= 0 Then
             Return 0
         End If
@@ -114,6 +114,7 @@ Public Class TrapCodec
     Public Function verify() As Boolean
 
         check(tag(0) = &H30)
+        Return True
 
     End Function
 
@@ -125,7 +126,8 @@ Public Class TrapCodec
     End Sub
 
     Private Function readByte(ByRef data() As Byte, ByRef pos As Integer) As Byte
-        Dim value As Byte = data(pos)
+        Dim value As Byte = 0
+        If pos < data.Length Then value = data(pos)
         pos += 1
         Return value
     End Function
@@ -134,7 +136,7 @@ Public Class TrapCodec
         Dim i As Integer
         Dim result(len - 1) As Byte
         For i = 0 To len - 1
-            result(i) = data(pos)
+            If pos < data.Length Then result(i) = data(pos)
             pos += 1
         Next
         Return result
