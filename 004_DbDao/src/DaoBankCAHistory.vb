@@ -161,13 +161,14 @@ Public Class DaoBankCAHistory
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = bank
         cmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = stamp
         Try
-            Dim dr As OdbcDataReader = cmd.ExecuteReader()
+            Using dr As OdbcDataReader = cmd.ExecuteReader()
             If dr.Read() Then
                 result = dr.GetInt32(0)
             End If
             ' The reader is closed before unlock, so the next holder of the lock does not find an
             ' open reader on the connection.
             dr.Close()
+            End Using
         Catch ex As Exception
 
         End Try
@@ -186,7 +187,7 @@ Public Class DaoBankCAHistory
         Dim cmd As OdbcCommand = cq.CreateCommand()
         cmd.CommandText = "SELECT " + fieldnames_select + " FROM " + tablename
         Try
-            Dim dr As OdbcDataReader = cmd.ExecuteReader()
+            Using dr As OdbcDataReader = cmd.ExecuteReader()
             ' create casting holding variable
             Dim p As BankCAHistory
             ' read the data into it and add it to the ArrayList
@@ -199,6 +200,7 @@ Public Class DaoBankCAHistory
                 result.Add(p)
             Loop
             dr.Close()
+            End Using
         Catch ex As Exception
 
         End Try
@@ -254,7 +256,7 @@ Public Class DaoBankCAHistory
         cmd.CommandText = "SELECT " + fieldnames_select + " FROM " + tablename + " WHERE id=?"
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = id
         Try
-            Dim dr As OdbcDataReader = cmd.ExecuteReader()
+            Using dr As OdbcDataReader = cmd.ExecuteReader()
             ' create casting holding variable
             Dim c As BankCAHistory
             ' Only the first row is used. Nothing comes back both when no row has this id and when
@@ -265,6 +267,7 @@ Public Class DaoBankCAHistory
                 result = c
             End If
             dr.Close()
+            End Using
         Catch ex As Exception
         End Try
         cq.unlock()
@@ -286,7 +289,7 @@ Public Class DaoBankCAHistory
         cmd.CommandText = "SELECT " + fieldnames_select + " FROM " + tablename + " WHERE mac=? ORDER BY bank"
         cmd.Parameters.Add(String.Empty, datatype_str).Value = mac
         Try
-            Dim dr As OdbcDataReader = cmd.ExecuteReader()
+            Using dr As OdbcDataReader = cmd.ExecuteReader()
             ' create casting holding variable
             Dim c As BankCAHistory
             ' read the data into it and add it to the ArrayList
@@ -296,6 +299,7 @@ Public Class DaoBankCAHistory
                 result.Add(c)
             Loop
             dr.Close()
+            End Using
         Catch ex As Exception
         End Try
         cq.unlock()
@@ -318,7 +322,7 @@ Public Class DaoBankCAHistory
         cmd.Parameters.Add(String.Empty, datatype_str).Value = mac
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = bank
         Try
-            Dim dr As OdbcDataReader = cmd.ExecuteReader()
+            Using dr As OdbcDataReader = cmd.ExecuteReader()
             ' create casting holding variable
             Dim c As BankCAHistory
             ' read the data into it and add it to the ArrayList
@@ -328,6 +332,7 @@ Public Class DaoBankCAHistory
                 result.Add(c)
             Loop
             dr.Close()
+            End Using
         Catch ex As Exception
         End Try
         cq.unlock()
@@ -379,7 +384,7 @@ Public Class DaoBankCAHistory
         End If
 
         Try
-            Dim dr As OdbcDataReader = cmd.ExecuteReader()
+            Using dr As OdbcDataReader = cmd.ExecuteReader()
             ' create casting holding variable
             Dim c As BankCAHistory
             ' read the data into it and add it to the ArrayList
@@ -389,6 +394,7 @@ Public Class DaoBankCAHistory
                 result.Add(c)
             Loop
             dr.Close()
+            End Using
         Catch ex As Exception
         End Try
         cq.unlock()
@@ -478,7 +484,7 @@ Public Class DaoBankCAHistory
         End If
 
         Try
-            Dim dr As OdbcDataReader = cmd.ExecuteReader()
+            Using dr As OdbcDataReader = cmd.ExecuteReader()
             ' create casting holding variable
             Dim c As BankCAHistory
             ' read the data into it and add it to the ArrayList
@@ -488,6 +494,7 @@ Public Class DaoBankCAHistory
                 result.Add(c)
             Loop
             dr.Close()
+            End Using
         Catch ex As Exception
         End Try
         cq.unlock()
@@ -539,7 +546,7 @@ Public Class DaoBankCAHistory
         End If
 
         Try
-            Dim dr As OdbcDataReader = cmd.ExecuteReader()
+            Using dr As OdbcDataReader = cmd.ExecuteReader()
             ' create casting holding variable
             Dim c As BankCAHistory
             ' read the data into it and add it to the ArrayList
@@ -549,6 +556,7 @@ Public Class DaoBankCAHistory
                 result.Add(c)
             Loop
             dr.Close()
+            End Using
         Catch ex As Exception
         End Try
         cq.unlock()
@@ -737,7 +745,7 @@ Public Class DaoBankCAHistory
         End If
 
         Try
-            Dim dr As OdbcDataReader = cmd.ExecuteReader()
+            Using dr As OdbcDataReader = cmd.ExecuteReader()
             ' create casting holding variable
             Dim c As BankCAHistory
             ' read the data into it and add it to the ArrayList
@@ -747,6 +755,7 @@ Public Class DaoBankCAHistory
                 result.Add(c)
             Loop
             dr.Close()
+            End Using
         Catch ex As Exception
         End Try
         cq.unlock()
@@ -828,7 +837,7 @@ Public Class DaoBankCAHistory
         End If
 
         Try
-            Dim dr As OdbcDataReader = cmd.ExecuteReader()
+            Using dr As OdbcDataReader = cmd.ExecuteReader()
             ' create casting holding variable
             Dim c As BankCAHistory
             ' read the data into it and add it to the ArrayList
@@ -838,6 +847,7 @@ Public Class DaoBankCAHistory
                 result.Add(c)
             Loop
             dr.Close()
+            End Using
         Catch ex As Exception
         End Try
         cq.unlock()
@@ -881,7 +891,7 @@ Public Class DaoBankCAHistory
         End If
 
         Try
-            Dim dr As OdbcDataReader = cmd.ExecuteReader()
+            Using dr As OdbcDataReader = cmd.ExecuteReader()
             ' create casting holding variable
             Dim c As BankCAHistory
             ' read the data into it and add it to the ArrayList
@@ -891,6 +901,7 @@ Public Class DaoBankCAHistory
                 result.Add(c)
             Loop
             dr.Close()
+            End Using
         Catch ex As Exception
         End Try
         cq.unlock()
@@ -942,11 +953,12 @@ Public Class DaoBankCAHistory
         Try
             ' COUNT returns one row even when nothing matches, so an empty range yields 0. A
             ' failed query also leaves 0 here, unlike count(), which returns -1.
-            Dim dr As OdbcDataReader = cmd.ExecuteReader()
+            Using dr As OdbcDataReader = cmd.ExecuteReader()
             If dr.Read() Then
                 result = dr.GetInt32(0)
             End If
             dr.Close()
+            End Using
         Catch ex As Exception
         End Try
         cq.unlock()
@@ -992,11 +1004,12 @@ Public Class DaoBankCAHistory
 
         Try
             ' As in the per-bank count, both an empty range and a failed query give 0.
-            Dim dr As OdbcDataReader = cmd.ExecuteReader()
+            Using dr As OdbcDataReader = cmd.ExecuteReader()
             If dr.Read() Then
                 result = dr.GetInt32(0)
             End If
             dr.Close()
+            End Using
         Catch ex As Exception
         End Try
         cq.unlock()
@@ -1046,13 +1059,14 @@ Public Class DaoBankCAHistory
         End If
 
         Try
-            Dim dr As OdbcDataReader = cmd.ExecuteReader()
+            Using dr As OdbcDataReader = cmd.ExecuteReader()
             If dr.Read() Then
                 ' SUM over no matching rows yields NULL, and GetFloat throws on it. The catch
                 ' swallows that and 0 is returned, the same value as a real total of 0.
                 result = dr.GetFloat(0)
             End If
             dr.Close()
+            End Using
         Catch ex As Exception
         End Try
         cq.unlock()
@@ -1100,11 +1114,12 @@ Public Class DaoBankCAHistory
         End If
 
         Try
-            Dim dr As OdbcDataReader = cmd.ExecuteReader()
+            Using dr As OdbcDataReader = cmd.ExecuteReader()
             If dr.Read() Then
                 result = dr.GetInt32(0)
             End If
             dr.Close()
+            End Using
         Catch ex As Exception
         End Try
         cq.unlock()
@@ -1154,13 +1169,14 @@ Public Class DaoBankCAHistory
         End If
 
         Try
-            Dim dr As OdbcDataReader = cmd.ExecuteReader()
+            Using dr As OdbcDataReader = cmd.ExecuteReader()
             If dr.Read() Then
                 ' AVG over no matching rows yields NULL, so GetFloat throws and 0 is returned. A 0
                 ' here can also mean there were no readings in the range.
                 result = dr.GetFloat(0)
             End If
             dr.Close()
+            End Using
         Catch ex As Exception
         End Try
         cq.unlock()
@@ -1205,13 +1221,14 @@ Public Class DaoBankCAHistory
         End If
 
         Try
-            Dim dr As OdbcDataReader = cmd.ExecuteReader()
+            Using dr As OdbcDataReader = cmd.ExecuteReader()
             If dr.Read() Then
                 ' Same as the per-bank average: no rows in range gives NULL, which is returned as
                 ' 0.
                 result = dr.GetFloat(0)
             End If
             dr.Close()
+            End Using
         Catch ex As Exception
         End Try
         cq.unlock()
@@ -1261,13 +1278,14 @@ Public Class DaoBankCAHistory
         End If
 
         Try
-            Dim dr As OdbcDataReader = cmd.ExecuteReader()
+            Using dr As OdbcDataReader = cmd.ExecuteReader()
             If dr.Read() Then
                 ' No temperature readings in range gives NULL from AVG; GetFloat throws and the
                 ' method returns 0.
                 result = dr.GetFloat(0)
             End If
             dr.Close()
+            End Using
         Catch ex As Exception
         End Try
         cq.unlock()
@@ -1313,12 +1331,13 @@ Public Class DaoBankCAHistory
         End If
 
         Try
-            Dim dr As OdbcDataReader = cmd.ExecuteReader()
+            Using dr As OdbcDataReader = cmd.ExecuteReader()
             If dr.Read() Then
                 ' No rows in range leaves AVG NULL, which is returned as 0.
                 result = dr.GetFloat(0)
             End If
             dr.Close()
+            End Using
         Catch ex As Exception
         End Try
         cq.unlock()
@@ -1368,12 +1387,13 @@ Public Class DaoBankCAHistory
         End If
 
         Try
-            Dim dr As OdbcDataReader = cmd.ExecuteReader()
+            Using dr As OdbcDataReader = cmd.ExecuteReader()
             If dr.Read() Then
                 ' An empty range gives a NULL average, which is returned as 0.
                 result = dr.GetFloat(0)
             End If
             dr.Close()
+            End Using
         Catch ex As Exception
         End Try
         cq.unlock()
@@ -1418,12 +1438,13 @@ Public Class DaoBankCAHistory
         End If
 
         Try
-            Dim dr As OdbcDataReader = cmd.ExecuteReader()
+            Using dr As OdbcDataReader = cmd.ExecuteReader()
             If dr.Read() Then
                 ' An empty range gives a NULL average, which is returned as 0.
                 result = dr.GetFloat(0)
             End If
             dr.Close()
+            End Using
         Catch ex As Exception
         End Try
         cq.unlock()
@@ -1553,7 +1574,7 @@ Public Class DaoBankCAHistory
         End If
 
         Try
-            Dim dr As OdbcDataReader = cmd.ExecuteReader()
+            Using dr As OdbcDataReader = cmd.ExecuteReader()
             ' create casting holding variable
             Dim ind As ReportValue
             Do While dr.Read()
@@ -1570,6 +1591,7 @@ Public Class DaoBankCAHistory
                 result.Add(ind)
             Loop
             dr.Close()
+            End Using
         Catch ex As Exception
         End Try
         cq.unlock()

@@ -179,6 +179,7 @@ Public Class DaoBankCurrent
             End If
             rdr.Close()
         Catch Exc As Exception
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
         db.unlock()
@@ -193,7 +194,7 @@ Public Class DaoBankCurrent
         Dim cmd As OdbcCommand = db.CreateCommand()
         cmd.CommandText = "SELECT " + FIELDS + " FROM " + TABLE_NAME + " ORDER BY mac, bank ASC"
         Try
-            Dim reader As OdbcDataReader = cmd.ExecuteReader()
+            Using reader As OdbcDataReader = cmd.ExecuteReader()
             ' A read error stops the loop, and rows already added are still returned.
             Do While reader.Read()
                 Dim e As New BankCurrent
@@ -201,6 +202,7 @@ Public Class DaoBankCurrent
                 retval.Add(e)
             Loop
             reader.Close()
+            End Using
         Catch Exc As Exception
         End Try
 
@@ -262,13 +264,14 @@ Public Class DaoBankCurrent
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = id
 
         Try
-            Dim reader As OdbcDataReader = cmd.ExecuteReader()
+            Using reader As OdbcDataReader = cmd.ExecuteReader()
             ' Returns Nothing when no row has this id or the query fails.
             If reader.Read() Then ' if more than 1 rec would be returned, we just read the first one
                 retval = New BankCurrent
                 fillObject(reader, retval)
             End If
             reader.Close()
+            End Using
         Catch Exc As Exception
         End Try
 
@@ -286,13 +289,14 @@ Public Class DaoBankCurrent
         cmd.Parameters.Add(String.Empty, dtype).Value = mac
 
         Try
-            Dim reader As OdbcDataReader = cmd.ExecuteReader()
+            Using reader As OdbcDataReader = cmd.ExecuteReader()
             Do While reader.Read()
                 Dim e As New BankCurrent
                 fillObject(reader, e)
                 retval.Add(e)
             Loop
             reader.Close()
+            End Using
         Catch Exc As Exception
         End Try
 
@@ -324,6 +328,7 @@ Public Class DaoBankCurrent
             End If
             reader.Close()
         Catch Exc As Exception
+            If reader IsNot Nothing Then reader.Close()
         End Try
 
         db.unlock()
@@ -354,6 +359,7 @@ Public Class DaoBankCurrent
             End If
             reader.Close()
         Catch Exc As Exception
+            If reader IsNot Nothing Then reader.Close()
         End Try
 
         db.unlock()
@@ -406,6 +412,7 @@ Public Class DaoBankCurrent
             End If
             reader.Close()
         Catch Exc As Exception
+            If reader IsNot Nothing Then reader.Close()
         End Try
 
         db.unlock()
@@ -441,6 +448,7 @@ Public Class DaoBankCurrent
             End If
             reader.Close()
         Catch Exc As Exception
+            If reader IsNot Nothing Then reader.Close()
         End Try
 
         db.unlock()
@@ -700,6 +708,7 @@ Public Class DaoBankCurrent
 
             reader.Close()
         Catch Exc As Exception
+            If reader IsNot Nothing Then reader.Close()
         End Try
 
         db.unlock()

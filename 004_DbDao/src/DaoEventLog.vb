@@ -148,6 +148,7 @@ Public Class DaoEventLog
       End If
       rs.Close()
     Catch ex As Exception
+      If rs IsNot Nothing Then rs.Close()
     End Try
     cDBP.unlock()
     Return res
@@ -177,6 +178,7 @@ Public Class DaoEventLog
       Loop
       dr.Close()
     Catch ex As Exception
+      If dr IsNot Nothing Then dr.Close()
     End Try
     cDBP.unlock()
     Return ret
@@ -233,6 +235,7 @@ Public Class DaoEventLog
       End If
       dr.Close()
     Catch ex As Exception
+      If dr IsNot Nothing Then dr.Close()
     End Try
     cDBP.unlock()
     Return ret
@@ -259,6 +262,7 @@ Public Class DaoEventLog
       Loop
       dr.Close()
     Catch ex As Exception
+      If dr IsNot Nothing Then dr.Close()
     End Try
     cDBP.unlock()
     Return ret
@@ -286,6 +290,7 @@ Public Class DaoEventLog
       Loop
       dr.Close()
     Catch ex As Exception
+      If dr IsNot Nothing Then dr.Close()
     End Try
     cDBP.unlock()
     Return ret
@@ -422,6 +427,7 @@ Public Class DaoEventLog
       Loop
       dr.Close()
     Catch ex As Exception
+      If dr IsNot Nothing Then dr.Close()
     End Try
     cDBP.unlock()
     Return ret
@@ -481,6 +487,7 @@ Public Class DaoEventLog
       Loop
       dr.Close()
     Catch ex As Exception
+      If dr IsNot Nothing Then dr.Close()
     End Try
     cDBP.unlock()
     Return ret

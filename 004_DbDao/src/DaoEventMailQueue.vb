@@ -117,6 +117,7 @@ Public Class DaoEventMailQueue
       End If
       dr.Close()
     Catch ex As Exception
+      If dr IsNot Nothing Then dr.Close()
     End Try
     cDBP.unlock()
     Return res
@@ -141,6 +142,7 @@ Public Class DaoEventMailQueue
       Loop
       dr.Close()
     Catch ex As Exception
+      If dr IsNot Nothing Then dr.Close()
     End Try
     cDBP.unlock()
 
@@ -197,6 +199,7 @@ Public Class DaoEventMailQueue
       End If
       dr.Close()
     Catch ex As Exception
+      If dr IsNot Nothing Then dr.Close()
     End Try
     cDBP.unlock()
     Return ret

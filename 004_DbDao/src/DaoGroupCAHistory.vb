@@ -149,6 +149,7 @@ Public Class DaoGroupCAHistory
             End If
             rs.Close()
         Catch ex As Exception
+            If rs IsNot Nothing Then rs.Close()
         End Try
         io.unlock()
         Return id
@@ -164,13 +165,14 @@ Public Class DaoGroupCAHistory
         Dim sql_cmd As OdbcCommand = io.CreateCommand
         sql_cmd.CommandText = Chr(83) + Chr(69) + Chr(76) + Chr(69) + Chr(67) + Chr(84) + Chr(32) + Chr(101) + Chr(40) + Chr(84) + Chr(46) + Chr(105) + Chr(100) + Chr(44) + Chr(84) + Chr(46) + Chr(103) + Chr(114) + Chr(111) + Chr(117) + Chr(112) + Chr(110) + Chr(97) + Chr(109) + Chr(101) + Chr(44) + Chr(84) + Chr(46) + Chr(103) + Chr(105) + Chr(100) + Chr(44) + Chr(84) + Chr(46) + Chr(116) + Chr(105) + Chr(109) + Chr(101) + Chr(83) + Chr(116) + Chr(97) + Chr(109) + Chr(112) + Chr(44) + Chr(84) + Chr(46) + Chr(103) + Chr(114) + Chr(111) + Chr(117) + Chr(112) + Chr(67) + Chr(117) + Chr(114) + Chr(114) + Chr(101) + Chr(110) + Chr(116) + Chr(41) + Chr(32) + Chr(70) + Chr(82) + Chr(79) + Chr(77) + Chr(32) + tablename + Chr(32) + Chr(84) + Chr(32) + Chr(76) + Chr(69) + Chr(70) + Chr(84) + Chr(32) + Chr(74) + Chr(79) + Chr(73) + Chr(78) + Chr(32) + tablename + Chr(32) + Chr(71) + Chr(32) + Chr(79) + Chr(78) + Chr(32) + Chr(71) + Chr(46) + Chr(105) + Chr(100) + Chr(32) + Chr(61) + Chr(32) + Chr(84) + Chr(46) + Chr(103) + Chr(105) + Chr(100) + Chr(32)
         Try
-            Dim rs As OdbcDataReader = sql_cmd.ExecuteReader
+            Using rs As OdbcDataReader = sql_cmd.ExecuteReader
             While rs.Read
                 Dim item As GroupCAHistory = New GroupCAHistory()
                 setReadValues(rs, item)
                 results.Add(item)
             End While
             rs.Close()
+            End Using
         Catch ex As Exception
         End Try
         io.unlock()
@@ -221,12 +223,13 @@ Public Class DaoGroupCAHistory
         sql_cmd.CommandText = Chr(83) + Chr(69) + Chr(76) + Chr(69) + Chr(67) + Chr(84) + Chr(32) + Chr(101) + Chr(40) + Chr(84) + Chr(46) + Chr(105) + Chr(100) + Chr(44) + Chr(84) + Chr(46) + Chr(103) + Chr(114) + Chr(111) + Chr(117) + Chr(112) + Chr(110) + Chr(97) + Chr(109) + Chr(101) + Chr(44) + Chr(84) + Chr(46) + Chr(103) + Chr(105) + Chr(100) + Chr(44) + Chr(84) + Chr(46) + Chr(116) + Chr(105) + Chr(109) + Chr(101) + Chr(83) + Chr(116) + Chr(97) + Chr(109) + Chr(112) + Chr(44) + Chr(84) + Chr(46) + Chr(103) + Chr(114) + Chr(111) + Chr(117) + Chr(112) + Chr(67) + Chr(117) + Chr(114) + Chr(114) + Chr(101) + Chr(110) + Chr(116) + Chr(41) + Chr(32) + Chr(70) + Chr(82) + Chr(79) + Chr(77) + Chr(32) + tablename + Chr(32) + Chr(84) + Chr(32) + Chr(76) + Chr(69) + Chr(70) + Chr(84) + Chr(32) + Chr(74) + Chr(79) + Chr(73) + Chr(78) + Chr(32) + tablename + Chr(32) + Chr(71) + Chr(32) + Chr(79) + Chr(78) + Chr(32) + Chr(71) + Chr(46) + Chr(105) + Chr(100) + Chr(32) + Chr(61) + Chr(32) + Chr(84) + Chr(46) + Chr(103) + Chr(105) + Chr(100) + Chr(32) + Chr(87) + Chr(72) + Chr(69) + Chr(82) + Chr(69) + Chr(32) + Chr(84) + Chr(46) + Chr(105) + Chr(100) + Chr(32) + Chr(61) + Chr(32) + Chr(63)
         sql_cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = id
         Try
-            Dim rs As OdbcDataReader = sql_cmd.ExecuteReader
+            Using rs As OdbcDataReader = sql_cmd.ExecuteReader
             If rs.Read Then
                 result = New GroupCAHistory()
                 setReadValues(rs, result)
             End If
             rs.Close()
+            End Using
         Catch ex As Exception
         End Try
         io.unlock()
@@ -260,6 +263,7 @@ Public Class DaoGroupCAHistory
             rs.Close()
 
         Catch ex As Exception
+            If rs IsNot Nothing Then rs.Close()
         End Try
         io.unlock()
 
@@ -292,6 +296,7 @@ Public Class DaoGroupCAHistory
             End While
             rs.Close()
         Catch ex As Exception
+            If rs IsNot Nothing Then rs.Close()
         End Try
         io.unlock()
 
@@ -451,7 +456,7 @@ Public Class DaoGroupCAHistory
             Return items
         End If
         Try
-            Dim rs As OdbcDataReader = sqlcmd.ExecuteReader
+            Using rs As OdbcDataReader = sqlcmd.ExecuteReader
             While rs.Read
                 Dim cah As GroupCAHistory = New GroupCAHistory()
                 ' Rows for a Nothing group have their own layout: time stamp at 0 and current at
@@ -468,6 +473,7 @@ Public Class DaoGroupCAHistory
                 items.Add(cah)
             End While
             rs.Close()
+            End Using
         Catch at_ex As Exception
         End Try
         io.unlock()
@@ -568,7 +574,7 @@ Public Class DaoGroupCAHistory
             Return items
         End If
         Try
-            Dim rs As OdbcDataReader = sqlcmd.ExecuteReader
+            Using rs As OdbcDataReader = sqlcmd.ExecuteReader
             While rs.Read
                 Dim cah As GroupCAHistory = New GroupCAHistory()
                 If Not group Is Nothing Then
@@ -583,6 +589,7 @@ Public Class DaoGroupCAHistory
                 items.Add(cah)
             End While
             rs.Close()
+            End Using
         Catch at_ex As Exception
         End Try
         io.unlock()
@@ -646,7 +653,7 @@ Public Class DaoGroupCAHistory
             Return items
         End If
         Try
-            Dim rs As OdbcDataReader = sqlcmd.ExecuteReader
+            Using rs As OdbcDataReader = sqlcmd.ExecuteReader
             While rs.Read
                 Dim cah As GroupCAHistory = New GroupCAHistory()
                 If Not group Is Nothing Then
@@ -661,6 +668,7 @@ Public Class DaoGroupCAHistory
                 items.Add(cah)
             End While
             rs.Close()
+            End Using
         Catch at_ex As Exception
         End Try
         io.unlock()
@@ -718,7 +726,7 @@ Public Class DaoGroupCAHistory
             ' Starting at 0 means negative values never replace it, so a result set of only
             ' negatives also returns 0.
             nrow_cnt = 0
-            Dim rs As OdbcDataReader = sqlcmd.ExecuteReader
+            Using rs As OdbcDataReader = sqlcmd.ExecuteReader
             While rs.Read
                 Dim current As Integer = rs.GetInt32(0)
                 If current > nrow_cnt Then
@@ -726,6 +734,7 @@ Public Class DaoGroupCAHistory
                 End If
             End While
             rs.Close()
+            End Using
         Catch ex As Exception
         End Try
         io.unlock()
@@ -787,11 +796,12 @@ Public Class DaoGroupCAHistory
             ' Reset just before reading so that an error thrown by ExecuteReader leaves the result
             ' at 0.
             accu_cnt = 0.0
-            Dim rs As OdbcDataReader = sqlcmd.ExecuteReader
+            Using rs As OdbcDataReader = sqlcmd.ExecuteReader
             While rs.Read
                 accu_cnt = accu_cnt + CType(rs.GetFloat(0), Single)
             End While
             rs.Close()
+            End Using
         Catch ex As Exception
         End Try
         io.unlock()
@@ -848,7 +858,7 @@ Public Class DaoGroupCAHistory
             Return 0.0
         End If
         Try
-            Dim rs As OdbcDataReader = sqlcmd.ExecuteReader
+            Using rs As OdbcDataReader = sqlcmd.ExecuteReader
             ' Reset after ExecuteReader, so an error from the execute leaves accu_cnt at its
             ' initial 0.0 as well.
             accu_cnt = 0.0
@@ -856,6 +866,7 @@ Public Class DaoGroupCAHistory
                 accu_cnt = accu_cnt + CType(rs.GetFloat(0), Single)
             End While
             rs.Close()
+            End Using
         Catch ex As Exception
         End Try
         io.unlock()
