@@ -179,7 +179,9 @@ Partial Public Class EasyModeForm
         Dim canvas As Bitmap
         canvas = CType(g.DrawGauge, Bitmap)
         ' The copy belongs to the panel and outlives the disposal of canvas below.
+        Dim oldImage As Image = PictureBox1.Image
         PictureBox1.Image = New System.Drawing.Bitmap(CType(canvas, System.Drawing.Image))
+        If oldImage IsNot Nothing Then oldImage.Dispose()
         ' Dispose
         canvas.Dispose()
         canvas = Nothing
@@ -396,7 +398,9 @@ Partial Public Class EasyModeForm
         ' Draw the gauge and copy the Bitmap to the Picture control.
         Dim canvas As Bitmap
         canvas = CType(g.DrawGauge, Bitmap)
+        Dim oldImage As Image = PictureBox1.Image
         PictureBox1.Image = New System.Drawing.Bitmap(CType(canvas, System.Drawing.Image))
+        If oldImage IsNot Nothing Then oldImage.Dispose()
         ' Dispose
         canvas.Dispose()
         canvas = Nothing
