@@ -5,52 +5,52 @@ Imports System.Data.Odbc
 
 Public Class DaoGroup
 
-    Private ic As OdbcConnectionWrapper
-    Private ie As String = "Groups"
-    Private ig As String = "e1648bcb00584469bbd9c8d02846d372"
-    Private ih As String = "75c80fcd55b047c5ace119d82b0d33d6"
+    Private db As OdbcConnectionWrapper
+    Private tablename As String = "Groups"
+    Private select_values As String = "e1648bcb00584469bbd9c8d02846d372"
+    Private replace_suffix As String = "75c80fcd55b047c5ace119d82b0d33d6"
     ''' <summary>
     ''' Column ordinals used when reading a row: 0 is mapped to the id, 1 to the group name.
     ''' </summary>
-    Private ii As Integer = 0
-    Private ij As Integer = 1
-    Private ik As Boolean = False
+    Private col_id As Integer = 0
+    Private col_groupname As Integer = 1
+    Private use_MSSQL As Boolean = False
     ''' <summary>
     ''' Parameter type for group-name values. It changes to NVarChar only when setDB is given True,
     ''' and a later call with False does not set it back.
     ''' </summary>
-    Private il As OdbcType = OdbcType.Text
+    Private text_type As OdbcType = OdbcType.Text
 
     ''' <summary>
     ''' Binds the Base64 form of the name as the next positional parameter, so it must be added in
     ''' the same order as its "?" in the SQL.
     ''' </summary>
-    Private Sub im(ByRef d As Group, ByRef m As OdbcParameterCollection)
-        m.Add(String.Empty, il).Value = StringToBase64(d.getGroupname)
+    Private Sub setWriteValues(ByRef d As Group, ByRef m As OdbcParameterCollection)
+        m.Add(String.Empty, text_type).Value = StringToBase64(d.getGroupname)
     End Sub
 
-    Private Sub im(ByRef d As OdbcDataReader, ByRef m As Group)
-        m.setId(d.GetInt32(ii))
-        m.setGroupname(StringFromBase64(d.GetString(ij)))
+    Private Sub setReadValues(ByRef d As OdbcDataReader, ByRef m As Group)
+        m.setId(d.GetInt32(col_id))
+        m.setGroupname(StringFromBase64(d.GetString(col_groupname)))
     End Sub
 
     ''' <summary>
     ''' Must be called before any other member, because every query uses the connection stored here.
     ''' </summary>
     Public Sub setDB(ByRef dbp As OdbcConnectionWrapper, ByVal UseMSSQL As Boolean)
-        ic = dbp
+        db = dbp
         If UseMSSQL = True Then
-            ik = UseMSSQL
-            il = OdbcType.NVarChar
+            use_MSSQL = UseMSSQL
+            text_type = OdbcType.NVarChar
         End If
     End Sub
 
     Public Function count() As Integer
         ' Errors inside the Try are caught, so the unlock after it still runs. Every method here
         ' follows this lock, Try, unlock pattern.
-        ic.lock(600)
-        Dim cmd As OdbcCommand = ic.CreateCommand()
-        cmd.CommandText = "SELECT COUNT(*) FROM " & ie
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
+        cmd.CommandText = "SELECT COUNT(*) FROM " & tablename
         Dim icnt As Integer
         Try
             icnt = CInt(cmd.ExecuteScalar())
@@ -59,18 +59,18 @@ Public Class DaoGroup
             ' 0.
             icnt = -1
         End Try
-        ic.unlock()
+        db.unlock()
         Return icnt
     End Function
 
     Public Function persist(ByRef item As Group) As Integer
         Dim id As Integer = -1
 
-        ic.lock(600)
-        Dim cmd As OdbcCommand = ic.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
 
-        cmd.CommandText = "REPLACE INTO " & ie & " VALUES (NULL, ? )" & ih
-        im(item, cmd.Parameters)
+        cmd.CommandText = "REPLACE INTO " & tablename & " VALUES (NULL, ? )" & replace_suffix
+        setWriteValues(item, cmd.Parameters)
 
         Try
             cmd.ExecuteNonQuery()
@@ -80,7 +80,7 @@ Public Class DaoGroup
         Catch ex As Exception
 
         End Try
-        ic.unlock()
+        db.unlock()
 
         Return id
     End Function
@@ -89,12 +89,12 @@ Public Class DaoGroup
         Dim ret As New ArrayList
         Dim t As Integer = -1
 
-        ic.lock(600)
-        Dim cmd As OdbcCommand = ic.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         ' Names are compared in their stored Base64 form, so the argument is encoded the same way
         ' before matching.
-        cmd.CommandText = "SELECT id FROM " & ie & " WHERE groupname = ?"
-        cmd.Parameters.Add(String.Empty, il).Value = StringToBase64(grp)
+        cmd.CommandText = "SELECT id FROM " & tablename & " WHERE groupname = ?"
+        cmd.Parameters.Add(String.Empty, text_type).Value = StringToBase64(grp)
         Try
             Using rdr As OdbcDataReader = cmd.ExecuteReader()
             If rdr.Read = True Then
@@ -107,7 +107,7 @@ Public Class DaoGroup
         Catch ex As Exception
 
         End Try
-        ic.unlock()
+        db.unlock()
         Return t
     End Function
 
@@ -115,9 +115,9 @@ Public Class DaoGroup
         Dim ret As New ArrayList
         Dim t As String = Nothing
 
-        ic.lock(600)
-        Dim cmd As OdbcCommand = ic.CreateCommand()
-        cmd.CommandText = "SELECT groupname FROM " & ie & " WHERE id = ?"
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
+        cmd.CommandText = "SELECT groupname FROM " & tablename & " WHERE id = ?"
         cmd.Parameters.Add(String.Empty, OdbcType.Text).Value = gid
         Try
             Using rdr As OdbcDataReader = cmd.ExecuteReader()
@@ -129,7 +129,7 @@ Public Class DaoGroup
         Catch ex As Exception
 
         End Try
-        ic.unlock()
+        db.unlock()
         Return t
     End Function
 
@@ -137,9 +137,9 @@ Public Class DaoGroup
     Public Function items() As ArrayList
         Dim ret As New ArrayList
 
-        ic.lock(600)
-        Dim cmd As OdbcCommand = ic.CreateCommand()
-        cmd.CommandText = "SELECT " & ig & " FROM " & ie & " ORDER BY id ASC"
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
+        cmd.CommandText = "SELECT " & select_values & " FROM " & tablename & " ORDER BY id ASC"
         Try
             Using rdr As OdbcDataReader = cmd.ExecuteReader()
             Dim grp As Group
@@ -147,7 +147,7 @@ Public Class DaoGroup
             ' empty list.
             While rdr.Read = True
                 grp = New Group
-                im(rdr, grp)
+                setReadValues(rdr, grp)
                 ret.Add(grp)
             End While
             rdr.Close()
@@ -155,57 +155,57 @@ Public Class DaoGroup
         Catch ex As Exception
 
         End Try
-        ic.unlock()
+        db.unlock()
         Return ret
     End Function
 
     Public Sub removeAt(ByVal id As Integer)
-        ic.lock(600)
-        Dim cmd As OdbcCommand = ic.CreateCommand()
-        cmd.CommandText = "DELETE FROM " & ie & " WHERE id = ?"
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
+        cmd.CommandText = "DELETE FROM " & tablename & " WHERE id = ?"
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = id
         Try
             cmd.ExecuteNonQuery()
         Catch ex As Exception
-            ic.unlock()
+            db.unlock()
             Throw
 
         End Try
-        ic.unlock()
+        db.unlock()
     End Sub
 
     Public Sub removeItemByGroupname(ByVal grp As String)
-        ic.lock(600)
-        Dim cmd As OdbcCommand = ic.CreateCommand()
-        cmd.CommandText = "DELETE FROM " & ie & " WHERE groupname = ?"
-        cmd.Parameters.Add(String.Empty, il).Value = StringToBase64(grp)
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
+        cmd.CommandText = "DELETE FROM " & tablename & " WHERE groupname = ?"
+        cmd.Parameters.Add(String.Empty, text_type).Value = StringToBase64(grp)
         Try
             cmd.ExecuteNonQuery()
         Catch ex As Exception
 
         End Try
-        ic.unlock()
+        db.unlock()
     End Sub
 
     Public Function itemAt(ByVal id As Integer) As Group
         Dim ret As Group = Nothing
 
-        ic.lock(600)
-        Dim cmd As OdbcCommand = ic.CreateCommand()
-        cmd.CommandText = "SELECT " & ig & " FROM " & ie & " WHERE id = ?"
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
+        cmd.CommandText = "SELECT " & select_values & " FROM " & tablename & " WHERE id = ?"
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = id
         Try
             Using rdr As OdbcDataReader = cmd.ExecuteReader()
             If rdr.Read = True Then
                 ret = New Group
-                im(rdr, ret)
+                setReadValues(rdr, ret)
             End If
             rdr.Close()
             End Using
         Catch ex As Exception
 
         End Try
-        ic.unlock()
+        db.unlock()
 
         Return ret
     End Function
@@ -213,37 +213,37 @@ Public Class DaoGroup
     Public Function getItemByGroupname(ByVal grp As String) As Group
         Dim ret As Group = Nothing
 
-        ic.lock(600)
-        Dim cmd As OdbcCommand = ic.CreateCommand()
-        cmd.CommandText = "SELECT " & ig & " FROM " & ie & " WHERE groupname = ?"
-        cmd.Parameters.Add(String.Empty, il).Value = StringToBase64(grp)
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
+        cmd.CommandText = "SELECT " & select_values & " FROM " & tablename & " WHERE groupname = ?"
+        cmd.Parameters.Add(String.Empty, text_type).Value = StringToBase64(grp)
         Try
             Using rdr As OdbcDataReader = cmd.ExecuteReader()
             If rdr.Read = True Then
                 ret = New Group
-                im(rdr, ret)
+                setReadValues(rdr, ret)
             End If
             rdr.Close()
             End Using
         Catch ex As Exception
 
         End Try
-        ic.unlock()
+        db.unlock()
 
         Return ret
     End Function
 
     Public Sub deleteAt(ByVal id As Integer)
-        ic.lock(600)
-        Dim cmd As OdbcCommand = ic.CreateCommand()
-        cmd.CommandText = "DELETE FROM " & ie & " WHERE id = ?"
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
+        cmd.CommandText = "DELETE FROM " & tablename & " WHERE id = ?"
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = id
         Try
             cmd.ExecuteNonQuery()
         Catch ex As Exception
 
         End Try
-        ic.unlock()
+        db.unlock()
     End Sub
 
     Public Sub deleteByGroupname(ByVal groupname As String)
@@ -252,20 +252,20 @@ Public Class DaoGroup
     End Sub
 
     Public Sub updateGroupForId(ByVal group As String, ByVal id As Integer)
-        ic.lock(600)
-        Dim cmd As OdbcCommand = ic.CreateCommand()
-        cmd.CommandText = "UPDATE " & ie & " SET groupname = ? WHERE id = ?"
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
+        cmd.CommandText = "UPDATE " & tablename & " SET groupname = ? WHERE id = ?"
         ' Parameters are positional: the name first, then the id.
-        cmd.Parameters.Add(String.Empty, il).Value = StringToBase64(group)
+        cmd.Parameters.Add(String.Empty, text_type).Value = StringToBase64(group)
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = id
         Try
             cmd.ExecuteNonQuery()
         Catch ex As Exception
-            ic.unlock()
+            db.unlock()
             Throw
 
         End Try
-        ic.unlock()
+        db.unlock()
 
     End Sub
 
