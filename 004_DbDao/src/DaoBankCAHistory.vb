@@ -13,7 +13,7 @@ Imports BaseClasses
 ''' </summary>
 Public Class DaoBankCAHistory
 
-    Dim cq As OdbcConnectionWrapper
+    Dim db As OdbcConnectionWrapper
     Protected tablename As String = "bank_ca_history"
     ''' <summary>
     ''' The order of fieldnames_select fixes the reader indices used in setObjectFields. fieldnames
@@ -29,11 +29,11 @@ Public Class DaoBankCAHistory
     ' /// </summary>
     ' /// <param name="dbp">An OdbcConnectionWrapper object for DB connection</param>
     Public Sub setDB(ByRef dbp As OdbcConnectionWrapper, ByVal UseMSSQL As Boolean)
-        ' setDB must run before any other member, because every method starts with cq.lock and a
+        ' setDB must run before any other member, because every method starts with db.lock and a
         ' DAO without a connection throws on first use. UseMSSQL = True switches every mac
         ' parameter from Text to NVarChar. Calling again with False does not switch it back,
         ' because nothing here resets the two fields.
-        cq = dbp
+        db = dbp
         If UseMSSQL = True Then
             shAsNVarChar = True
             datatype_str = OdbcType.NVarChar
@@ -106,8 +106,8 @@ Public Class DaoBankCAHistory
         ' lock(600) and unlock() bracket every command on the shared connection. Every exit after
         ' the lock calls unlock first, including the early returns for missing dates, and any new
         ' early return must do the same.
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         cmd.CommandText = "SELECT COUNT(id) FROM " + tablename
         Try
             ' CInt accepts whatever numeric type the driver returns for COUNT. A count beyond
@@ -117,7 +117,7 @@ Public Class DaoBankCAHistory
             ' -1 separates a failed query from an empty table, which returns 0.
             ret = -1
         End Try
-        cq.unlock()
+        db.unlock()
         Return ret
     End Function
 
@@ -130,8 +130,8 @@ Public Class DaoBankCAHistory
         ' Stays -1 if the insert throws. The new row's id is not read back, so item keeps whatever
         ' id it already had.
         Dim result As Integer = -1
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         ' Nine placeholders, one per name in fieldnames. id is not listed, so the database assigns
         ' it.
         cmd.CommandText = "INSERT INTO " + tablename + " (" + fieldnames + ") VALUES (?,?,?,?,?,?,?,?,?)"
@@ -141,7 +141,7 @@ Public Class DaoBankCAHistory
             result = 1
         Catch ex As Exception
         End Try
-        cq.unlock()
+        db.unlock()
         Return result
     End Function
     ''' <summary>
@@ -154,8 +154,8 @@ Public Class DaoBankCAHistory
         Dim foundresults As New ArrayList
         ' first we assume that we aren't connected to the database
         ' we will try to get a connection
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         cmd.CommandText = "SELECT id FROM " + tablename + " WHERE mac=? AND bank=? AND timestamp=?"
         cmd.Parameters.Add(String.Empty, datatype_str).Value = mac
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = bank
@@ -172,7 +172,7 @@ Public Class DaoBankCAHistory
         Catch ex As Exception
 
         End Try
-        cq.unlock()
+        db.unlock()
         Return result
     End Function
     ' /// <summary>
@@ -183,8 +183,8 @@ Public Class DaoBankCAHistory
         Dim result As New ArrayList
         ' first we assume that we aren't connected to the database
         ' we will try to get a connection
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         cmd.CommandText = "SELECT " + fieldnames_select + " FROM " + tablename
         Try
             Using dr As OdbcDataReader = cmd.ExecuteReader()
@@ -204,7 +204,7 @@ Public Class DaoBankCAHistory
         Catch ex As Exception
 
         End Try
-        cq.unlock()
+        db.unlock()
         Return result
     End Function
 
@@ -213,15 +213,15 @@ Public Class DaoBankCAHistory
     ' /// </summary>
     ' /// <param name="id">The id of the <see cref="BankCAHistory"/> object to be deleted</param>
     Public Sub removeAt(ByVal id As Integer)
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         cmd.CommandText = "DELETE FROM " + tablename + " WHERE id=?"
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = id
         Try
             cmd.ExecuteNonQuery()
         Catch ex As Exception
         End Try
-        cq.unlock()
+        db.unlock()
     End Sub
 
     ''' <summary>
@@ -230,15 +230,15 @@ Public Class DaoBankCAHistory
     ''' nothing.
     ''' </summary>
     Public Sub removeItemByMac(ByVal mac As String)
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         cmd.CommandText = "DELETE FROM " + tablename + " WHERE mac=?"
         cmd.Parameters.Add(String.Empty, datatype_str).Value = mac
         Try
             cmd.ExecuteNonQuery()
         Catch ex As Exception
         End Try
-        cq.unlock()
+        db.unlock()
     End Sub
 
 
@@ -251,8 +251,8 @@ Public Class DaoBankCAHistory
         Dim result As BankCAHistory = Nothing
         ' first we assume that we aren't connected to the database
         ' we will try to get a connection
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         cmd.CommandText = "SELECT " + fieldnames_select + " FROM " + tablename + " WHERE id=?"
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = id
         Try
@@ -270,7 +270,7 @@ Public Class DaoBankCAHistory
             End Using
         Catch ex As Exception
         End Try
-        cq.unlock()
+        db.unlock()
         Return result
     End Function
 
@@ -283,8 +283,8 @@ Public Class DaoBankCAHistory
         Dim result As New ArrayList
         ' first we assume that we aren't connected to the database
         ' we will try to get a connection
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         ' Sorted by bank only, so rows within one bank come back in no set order.
         cmd.CommandText = "SELECT " + fieldnames_select + " FROM " + tablename + " WHERE mac=? ORDER BY bank"
         cmd.Parameters.Add(String.Empty, datatype_str).Value = mac
@@ -302,7 +302,7 @@ Public Class DaoBankCAHistory
             End Using
         Catch ex As Exception
         End Try
-        cq.unlock()
+        db.unlock()
         Return result
     End Function
     ' /// <summary>
@@ -315,8 +315,8 @@ Public Class DaoBankCAHistory
         Dim result As New ArrayList
         ' first we assume that we aren't connected to the database
         ' we will try to get a connection
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         ' Sorted by timestamp, ascending, within the one bank.
         cmd.CommandText = "SELECT " + fieldnames_select + " FROM " + tablename + " WHERE mac=? AND bank=? ORDER BY timestamp"
         cmd.Parameters.Add(String.Empty, datatype_str).Value = mac
@@ -335,7 +335,7 @@ Public Class DaoBankCAHistory
             End Using
         Catch ex As Exception
         End Try
-        cq.unlock()
+        db.unlock()
         Return result
     End Function
     ' /// <summary>
@@ -351,8 +351,8 @@ Public Class DaoBankCAHistory
         Dim defaultDate As DateTime = Nothing
         ' first we assume that we aren't connected to the database
         ' we will try to get a connection
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         ' if before date and after date are given
         If System.DateTime.Compare(before, defaultDate) > 0 And System.DateTime.Compare(after, defaultDate) > 0 Then
             ' There is no ORDER BY, so rows come back in whatever order the database returns them.
@@ -379,7 +379,7 @@ Public Class DaoBankCAHistory
             cmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = after
         Else
             ' invalid before date and after date
-            cq.unlock()
+            db.unlock()
             Return result
         End If
 
@@ -397,7 +397,7 @@ Public Class DaoBankCAHistory
             End Using
         Catch ex As Exception
         End Try
-        cq.unlock()
+        db.unlock()
         Return result
     End Function
     ' /// <summary>
@@ -411,7 +411,7 @@ Public Class DaoBankCAHistory
     ' /// <param name="limit">The maximum number of records to be retrieved per query</param>    
     ' /// <returns>An ArrayList contains all <see cref="BankCAHistory"/> objects in database by given Mac address of MP, bank number, and date range.</returns>
     Public Function getItemsBetweenDatesForMacBank(ByVal mac As String, ByVal bank As Integer, ByVal before As DateTime, ByVal after As DateTime, ByVal start As Integer, ByVal limit As Integer, ByVal descend As Boolean) As ArrayList
-        Select Case UtilLib.UtilClass.getDbType(cq.Connection)
+        Select Case UtilLib.UtilClass.getDbType(db.Connection)
             ' MSSQL and Access share the TOP query, which receives only limit; start is not
             ' passed. On these databases a call therefore returns the first limit matching rows
             ' whatever start is. Any other database type gets an empty list without a query.
@@ -434,8 +434,8 @@ Public Class DaoBankCAHistory
 
         ' first we assume that we aren't connected to the database
         ' we will try to get a connection
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         ' if before date and after date are given
         If System.DateTime.Compare(before, defaultDate) > 0 And System.DateTime.Compare(after, defaultDate) > 0 Then
             cmd.CommandText = "SELECT " + fieldnames_select + " FROM " + tablename + " WHERE mac=? AND bank=? AND timestamp BETWEEN ? AND ?"
@@ -479,7 +479,7 @@ Public Class DaoBankCAHistory
             cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = limit
         Else
             ' invalid before date and after date
-            cq.unlock()
+            db.unlock()
             Return result
         End If
 
@@ -497,7 +497,7 @@ Public Class DaoBankCAHistory
             End Using
         Catch ex As Exception
         End Try
-        cq.unlock()
+        db.unlock()
         Return result
     End Function
     ''' <summary>
@@ -512,8 +512,8 @@ Public Class DaoBankCAHistory
         Dim descend_str As String = String.Empty
         ' first we assume that we aren't connected to the database
         ' we will try to get a connection
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         If descend = True Then
             descend_str = " ORDER BY timestamp DESC"
         End If
@@ -541,7 +541,7 @@ Public Class DaoBankCAHistory
             cmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = after
         Else
             ' invalid before date and after date
-            cq.unlock()
+            db.unlock()
             Return result
         End If
 
@@ -559,7 +559,7 @@ Public Class DaoBankCAHistory
             End Using
         Catch ex As Exception
         End Try
-        cq.unlock()
+        db.unlock()
         Return result
     End Function
     ' /// <summary>
@@ -567,15 +567,15 @@ Public Class DaoBankCAHistory
     ' /// </summary>
     ' /// <param name="mac">Mac address of MP</param>
     Public Sub DeleteAllForMac(ByVal mac As String)
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         cmd.CommandText = "DELETE FROM " + tablename + " WHERE mac=?"
         cmd.Parameters.Add(String.Empty, datatype_str).Value = mac
         Try
             cmd.ExecuteNonQuery()
         Catch ex As Exception
         End Try
-        cq.unlock()
+        db.unlock()
     End Sub
     ' /// <summary>
     ' /// DeleteAllForMacBank : Delete all <see cref="BankCAHistory"/> by given MP Mac address and bank
@@ -583,8 +583,8 @@ Public Class DaoBankCAHistory
     ' /// <param name="mac">Mac address of MP</param>
     ' /// <param name="bank">Bank number</param>
     Public Sub DeleteAllForMacBank(ByVal mac As String, ByVal bank As Integer)
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         ' Removes only one bank's rows; other banks of the same mac are kept.
         cmd.CommandText = "DELETE FROM " + tablename + " WHERE mac=? AND bank=?"
         cmd.Parameters.Add(String.Empty, datatype_str).Value = mac
@@ -593,15 +593,15 @@ Public Class DaoBankCAHistory
             cmd.ExecuteNonQuery()
         Catch ex As Exception
         End Try
-        cq.unlock()
+        db.unlock()
     End Sub
     ''' <summary>
     ''' The bound is inclusive, so a row stamped exactly at before is also deleted. The delete
     ''' covers every bank of the mac.
     ''' </summary>
     Public Sub DeleteBeforeDateForMac(ByVal mac As String, ByVal before As DateTime)
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         cmd.CommandText = "DELETE FROM " + tablename + " WHERE mac=? AND timestamp <= ?"
         cmd.Parameters.Add(String.Empty, datatype_str).Value = mac
         cmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = before
@@ -609,15 +609,15 @@ Public Class DaoBankCAHistory
             cmd.ExecuteNonQuery()
         Catch ex As Exception
         End Try
-        cq.unlock()
+        db.unlock()
     End Sub
     ''' <summary>
     ''' The bound is inclusive, so a row stamped exactly at after is also deleted. The delete covers
     ''' every bank of the mac.
     ''' </summary>
     Public Sub DeleteAfterDateForMac(ByVal mac As String, ByVal after As DateTime)
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         cmd.CommandText = "DELETE FROM " + tablename + " WHERE mac=? AND timestamp >= ?"
         cmd.Parameters.Add(String.Empty, datatype_str).Value = mac
         cmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = after
@@ -625,15 +625,15 @@ Public Class DaoBankCAHistory
             cmd.ExecuteNonQuery()
         Catch ex As Exception
         End Try
-        cq.unlock()
+        db.unlock()
     End Sub
     ''' <summary>
     ''' d_from is bound as the first BETWEEN bound and d_to as the second, and both ends are
     ''' inclusive. The delete covers every bank of the mac.
     ''' </summary>
     Public Sub DeleteFromToDateForMac(ByVal mac As String, ByVal d_from As DateTime, ByVal d_to As DateTime)
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         cmd.CommandText = "DELETE FROM " + tablename + " WHERE mac=? AND (timestamp BETWEEN ? AND ?)"
         cmd.Parameters.Add(String.Empty, datatype_str).Value = mac
         cmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = d_from
@@ -642,7 +642,7 @@ Public Class DaoBankCAHistory
             cmd.ExecuteNonQuery()
         Catch ex As Exception
         End Try
-        cq.unlock()
+        db.unlock()
     End Sub
 
     ' /// <summary>
@@ -650,8 +650,8 @@ Public Class DaoBankCAHistory
     ' /// </summary>
     ' /// <param name="cah">The <see cref="BankCAHistory"/> object to update</param>
     Public Sub update(ByRef cah As BankCAHistory)
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         ' fieldnames_update has nine placeholders, filled by setObjectParametersVars. The id for
         ' the WHERE clause must be added after them, as the tenth parameter.
         cmd.CommandText = "UPDATE " + tablename + " SET " + fieldnames_update + " WHERE id=?"
@@ -665,15 +665,15 @@ Public Class DaoBankCAHistory
             ' does not throw and leaves the id unchanged.
             cah.setId(-1)
         End Try
-        cq.unlock()
+        db.unlock()
     End Sub
     ''' <summary>
     ''' Changes only the current, timestamp, temperature and humidity columns; mac, bank and the kWh
     ''' columns keep their stored values. A missing id and a failed statement both return silently.
     ''' </summary>
     Public Sub updateBankCurrentById(ByVal id As Integer, ByVal current As Integer, ByVal stamp As DateTime, ByVal temperature As Integer, ByVal humidity As Integer)
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         cmd.CommandText = "UPDATE " + tablename + " SET bank_current=?, timestamp=?, temperature=?, humidity=? WHERE id=?"
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = current
         cmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = stamp
@@ -684,15 +684,15 @@ Public Class DaoBankCAHistory
             cmd.ExecuteNonQuery()
         Catch ex As Exception
         End Try
-        cq.unlock()
+        db.unlock()
     End Sub
     ''' <summary>
     ''' Changes only timestamp and the three kWh columns. A missing id and a failed statement both
     ''' return silently.
     ''' </summary>
     Public Sub updateBankKwhById(ByVal id As Integer, ByVal stamp As DateTime, ByVal kwh_energy As Integer, ByVal kwh_ece As Integer, ByVal kwh_voltage As Integer)
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         cmd.CommandText = "UPDATE " + tablename + " SET timestamp=?, kwh_energy=?, kwh_ece=?, kwh_voltage=? WHERE id=?"
         cmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = stamp
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = kwh_energy
@@ -704,7 +704,7 @@ Public Class DaoBankCAHistory
             End If
         Catch ex As Exception
         End Try
-        cq.unlock()
+        db.unlock()
     End Sub
     ' /// <summary>
     ' /// getItemsBetweenDatesForMac : Gets an arraylist of all <see cref="BankCAHistory"/> by given Mac address of MP and date range
@@ -718,8 +718,8 @@ Public Class DaoBankCAHistory
         Dim defaultDate As DateTime = Nothing
         ' first we assume that we aren't connected to the database
         ' we will try to get a connection
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         ' if before date and after date are given
         If System.DateTime.Compare(before, defaultDate) > 0 And System.DateTime.Compare(after, defaultDate) > 0 Then
             ' Returns rows for every bank of the mac, sorted by bank and then time, so each bank's
@@ -740,7 +740,7 @@ Public Class DaoBankCAHistory
             cmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = after
         Else
             ' invalid before date and after date
-            cq.unlock()
+            db.unlock()
             Return result
         End If
 
@@ -758,7 +758,7 @@ Public Class DaoBankCAHistory
             End Using
         Catch ex As Exception
         End Try
-        cq.unlock()
+        db.unlock()
         Return result
     End Function
     ' /// <summary>
@@ -773,7 +773,7 @@ Public Class DaoBankCAHistory
     Public Function getItemsBetweenDatesForMac(ByVal mac As String, ByVal before As DateTime, ByVal after As DateTime, ByVal start As Integer, ByVal limit As Integer, ByVal descend As Boolean) As ArrayList
         ' Same dispatch as the per-bank overload: start reaches only the MySQL query, and unknown
         ' database types get an empty list.
-        Select Case UtilLib.UtilClass.getDbType(cq.Connection)
+        Select Case UtilLib.UtilClass.getDbType(db.Connection)
             Case UtilLib.UtilClass.DB_TYPE.MSSQL, UtilLib.UtilClass.DB_TYPE.ACCESS
                 Return getItemsBetweenDatesForMac_Access(mac, before, after, limit, descend)
             Case UtilLib.UtilClass.DB_TYPE.MYSQL
@@ -792,8 +792,8 @@ Public Class DaoBankCAHistory
         Dim defaultDate As DateTime = Nothing
         ' first we assume that we aren't connected to the database
         ' we will try to get a connection
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         ' if before date and after date are given
         If System.DateTime.Compare(before, defaultDate) > 0 And System.DateTime.Compare(after, defaultDate) > 0 Then
             cmd.CommandText = "SELECT " + fieldnames_select + " FROM " + tablename + " WHERE mac=? AND timestamp BETWEEN ? AND ?"
@@ -832,7 +832,7 @@ Public Class DaoBankCAHistory
             cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = limit
         Else
             ' invalid before date and after date
-            cq.unlock()
+            db.unlock()
             Return result
         End If
 
@@ -850,7 +850,7 @@ Public Class DaoBankCAHistory
             End Using
         Catch ex As Exception
         End Try
-        cq.unlock()
+        db.unlock()
         Return result
     End Function
     ''' <summary>
@@ -863,8 +863,8 @@ Public Class DaoBankCAHistory
         Dim descend_str As String = String.Empty
         ' first we assume that we aren't connected to the database
         ' we will try to get a connection
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         If descend = True Then
             descend_str = " ORDER BY timestamp DESC"
         End If
@@ -886,7 +886,7 @@ Public Class DaoBankCAHistory
             cmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = after
         Else
             ' invalid before date and after date
-            cq.unlock()
+            db.unlock()
             Return result
         End If
 
@@ -904,7 +904,7 @@ Public Class DaoBankCAHistory
             End Using
         Catch ex As Exception
         End Try
-        cq.unlock()
+        db.unlock()
         Return result
     End Function
     ' /// <summary>
@@ -920,8 +920,8 @@ Public Class DaoBankCAHistory
         Dim defaultDate As DateTime = Nothing
         ' first we assume that we aren't connected to the database
         ' we will try to get a connection
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         ' if before date and after date are given
         If System.DateTime.Compare(before, defaultDate) > 0 And System.DateTime.Compare(after, defaultDate) > 0 Then
             cmd.CommandText = "SELECT COUNT(id) FROM " + tablename + " WHERE mac=? AND bank=? AND timestamp BETWEEN ? AND ?"
@@ -945,7 +945,7 @@ Public Class DaoBankCAHistory
             cmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = after
         Else
             ' invalid before date and after date
-            cq.unlock()
+            db.unlock()
             ' Neither bound is set, so 0 is returned without a query.
             Return 0
         End If
@@ -961,7 +961,7 @@ Public Class DaoBankCAHistory
             End Using
         Catch ex As Exception
         End Try
-        cq.unlock()
+        db.unlock()
         Return result
     End Function
     ' /// <summary>
@@ -976,8 +976,8 @@ Public Class DaoBankCAHistory
         Dim defaultDate As DateTime = Nothing
         ' first we assume that we aren't connected to the database
         ' we will try to get a connection
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         ' if before date and after date are given
         If System.DateTime.Compare(before, defaultDate) > 0 And System.DateTime.Compare(after, defaultDate) > 0 Then
             cmd.CommandText = "SELECT COUNT(id) FROM " + tablename + " WHERE mac=? AND timestamp BETWEEN ? AND ?"
@@ -998,7 +998,7 @@ Public Class DaoBankCAHistory
             cmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = after
         Else
             ' invalid before date and after date
-            cq.unlock()
+            db.unlock()
             Return 0
         End If
 
@@ -1012,7 +1012,7 @@ Public Class DaoBankCAHistory
             End Using
         Catch ex As Exception
         End Try
-        cq.unlock()
+        db.unlock()
         Return result
     End Function
 
@@ -1029,8 +1029,8 @@ Public Class DaoBankCAHistory
         Dim defaultDate As DateTime = Nothing
         ' first we assume that we aren't connected to the database
         ' we will try to get a connection
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         ' if before date and after date are given
         If System.DateTime.Compare(before, defaultDate) > 0 And System.DateTime.Compare(after, defaultDate) > 0 Then
             cmd.CommandText = "SELECT SUM(bank_current) FROM " + tablename + " WHERE mac=? AND bank=? AND timestamp BETWEEN ? AND ?"
@@ -1054,7 +1054,7 @@ Public Class DaoBankCAHistory
             cmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = after
         Else
             ' invalid before date and after date
-            cq.unlock()
+            db.unlock()
             Return 0.0
         End If
 
@@ -1069,7 +1069,7 @@ Public Class DaoBankCAHistory
             End Using
         Catch ex As Exception
         End Try
-        cq.unlock()
+        db.unlock()
         Return result
     End Function
     ' /// <summary>
@@ -1087,8 +1087,8 @@ Public Class DaoBankCAHistory
         Dim defaultDate As DateTime = Nothing
         ' first we assume that we aren't connected to the database
         ' we will try to get a connection
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         ' if before date and after date are given
         If System.DateTime.Compare(before, defaultDate) > 0 And System.DateTime.Compare(after, defaultDate) > 0 Then
             cmd.CommandText = "SELECT SUM(bank_current) FROM " + tablename + " WHERE mac=? AND timestamp BETWEEN ? AND ?"
@@ -1109,7 +1109,7 @@ Public Class DaoBankCAHistory
             cmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = after
         Else
             ' invalid before date and after date
-            cq.unlock()
+            db.unlock()
             Return 0.0
         End If
 
@@ -1122,7 +1122,7 @@ Public Class DaoBankCAHistory
             End Using
         Catch ex As Exception
         End Try
-        cq.unlock()
+        db.unlock()
         Return result
     End Function
 
@@ -1139,8 +1139,8 @@ Public Class DaoBankCAHistory
         Dim defaultDate As DateTime = Nothing
         ' first we assume that we aren't connected to the database
         ' we will try to get a connection
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         ' if before date and after date are given
         If System.DateTime.Compare(before, defaultDate) > 0 And System.DateTime.Compare(after, defaultDate) > 0 Then
             cmd.CommandText = "SELECT AVG(bank_current) FROM " + tablename + " WHERE mac=? AND bank=? AND timestamp BETWEEN ? AND ?"
@@ -1164,7 +1164,7 @@ Public Class DaoBankCAHistory
             cmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = after
         Else
             ' invalid before date and after date
-            cq.unlock()
+            db.unlock()
             Return 0.0
         End If
 
@@ -1179,7 +1179,7 @@ Public Class DaoBankCAHistory
             End Using
         Catch ex As Exception
         End Try
-        cq.unlock()
+        db.unlock()
         Return result
     End Function
     ' /// <summary>
@@ -1194,8 +1194,8 @@ Public Class DaoBankCAHistory
         Dim defaultDate As DateTime = Nothing
         ' first we assume that we aren't connected to the database
         ' we will try to get a connection
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         ' if before date and after date are given
         If System.DateTime.Compare(before, defaultDate) > 0 And System.DateTime.Compare(after, defaultDate) > 0 Then
             cmd.CommandText = "SELECT AVG(bank_current) FROM " + tablename + " WHERE mac=? AND timestamp BETWEEN ? AND ?"
@@ -1216,7 +1216,7 @@ Public Class DaoBankCAHistory
             cmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = after
         Else
             ' invalid before date and after date
-            cq.unlock()
+            db.unlock()
             Return 0.0
         End If
 
@@ -1231,7 +1231,7 @@ Public Class DaoBankCAHistory
             End Using
         Catch ex As Exception
         End Try
-        cq.unlock()
+        db.unlock()
         Return result
     End Function
 
@@ -1248,8 +1248,8 @@ Public Class DaoBankCAHistory
         Dim defaultDate As DateTime = Nothing
         ' first we assume that we aren't connected to the database
         ' we will try to get a connection
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         ' if before date and after date are given
         If System.DateTime.Compare(before, defaultDate) > 0 And System.DateTime.Compare(after, defaultDate) > 0 Then
             cmd.CommandText = "SELECT AVG(temperature) FROM " + tablename + " WHERE mac=? AND bank=? AND timestamp BETWEEN ? AND ?"
@@ -1273,7 +1273,7 @@ Public Class DaoBankCAHistory
             cmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = after
         Else
             ' invalid before date and after date
-            cq.unlock()
+            db.unlock()
             Return 0.0
         End If
 
@@ -1288,7 +1288,7 @@ Public Class DaoBankCAHistory
             End Using
         Catch ex As Exception
         End Try
-        cq.unlock()
+        db.unlock()
         Return result
     End Function
 
@@ -1304,8 +1304,8 @@ Public Class DaoBankCAHistory
         Dim defaultDate As DateTime = Nothing
         ' first we assume that we aren't connected to the database
         ' we will try to get a connection
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         ' if before date and after date are given
         If System.DateTime.Compare(before, defaultDate) > 0 And System.DateTime.Compare(after, defaultDate) > 0 Then
             cmd.CommandText = "SELECT AVG(temperature) FROM " + tablename + " WHERE mac=? AND timestamp BETWEEN ? AND ?"
@@ -1326,7 +1326,7 @@ Public Class DaoBankCAHistory
             cmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = after
         Else
             ' invalid before date and after date
-            cq.unlock()
+            db.unlock()
             Return 0.0
         End If
 
@@ -1340,7 +1340,7 @@ Public Class DaoBankCAHistory
             End Using
         Catch ex As Exception
         End Try
-        cq.unlock()
+        db.unlock()
         Return result
     End Function
 
@@ -1357,8 +1357,8 @@ Public Class DaoBankCAHistory
         Dim defaultDate As DateTime = Nothing
         ' first we assume that we aren't connected to the database
         ' we will try to get a connection
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         ' if before date and after date are given
         If System.DateTime.Compare(before, defaultDate) > 0 And System.DateTime.Compare(after, defaultDate) > 0 Then
             cmd.CommandText = "SELECT AVG(humidity) FROM " + tablename + " WHERE mac=? AND bank=? AND timestamp BETWEEN ? AND ?"
@@ -1382,7 +1382,7 @@ Public Class DaoBankCAHistory
             cmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = after
         Else
             ' invalid before date and after date
-            cq.unlock()
+            db.unlock()
             Return 0.0
         End If
 
@@ -1396,7 +1396,7 @@ Public Class DaoBankCAHistory
             End Using
         Catch ex As Exception
         End Try
-        cq.unlock()
+        db.unlock()
         Return result
     End Function
     ' /// <summary>
@@ -1411,8 +1411,8 @@ Public Class DaoBankCAHistory
         Dim defaultDate As DateTime = Nothing
         ' first we assume that we aren't connected to the database
         ' we will try to get a connection
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         ' if before date and after date are given
         If System.DateTime.Compare(before, defaultDate) > 0 And System.DateTime.Compare(after, defaultDate) > 0 Then
             cmd.CommandText = "SELECT AVG(humidity) FROM " + tablename + " WHERE mac=? AND timestamp BETWEEN ? AND ?"
@@ -1433,7 +1433,7 @@ Public Class DaoBankCAHistory
             cmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = after
         Else
             ' invalid before date and after date
-            cq.unlock()
+            db.unlock()
             Return 0.0
         End If
 
@@ -1447,7 +1447,7 @@ Public Class DaoBankCAHistory
             End Using
         Catch ex As Exception
         End Try
-        cq.unlock()
+        db.unlock()
         Return result
     End Function
 
@@ -1499,8 +1499,8 @@ Public Class DaoBankCAHistory
         Dim descend As Boolean = False
         Dim statSel As String = String.Empty
         Dim statField As String = String.Empty
-        cq.lock(600)
-        Dim cmd As OdbcCommand = cq.CreateCommand()
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand()
         ' Each report picks an aggregate and the column it reads. High variants set descend; Low
         ' variants keep ascending order so the smallest values come first. Both power reports sum
         ' bank_current.
@@ -1539,7 +1539,7 @@ Public Class DaoBankCAHistory
         ' A report value outside the enum leaves statSel empty, so the method returns an empty
         ' list without a query.
         If String.IsNullOrEmpty(statSel) Then
-            cq.unlock()
+            db.unlock()
             Return New ArrayList
         End If
         ' if before date and after date are given
@@ -1569,7 +1569,7 @@ Public Class DaoBankCAHistory
             cmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = after
         Else
             ' invalid before date and after date
-            cq.unlock()
+            db.unlock()
             Return result
         End If
 
@@ -1594,7 +1594,7 @@ Public Class DaoBankCAHistory
             End Using
         Catch ex As Exception
         End Try
-        cq.unlock()
+        db.unlock()
         Return result
     End Function
 #End Region

@@ -4,13 +4,13 @@ Imports UtilLib
 
 ''' <summary>
 ''' Data access for the group current history table over a shared OdbcConnectionWrapper. Every
-''' public method takes io's lock, builds one command and swallows any database exception. Failure
+''' public method takes db's lock, builds one command and swallows any database exception. Failure
 ''' shows up as the return value (-1, 0, Nothing or an empty list) rather than as a thrown
-''' exception. setDB must be called before any other member, because io stays Nothing until then.
+''' exception. setDB must be called before any other member, because db stays Nothing until then.
 ''' </summary>
 Public Class DaoGroupCAHistory
     'Data Access Object for GroupCAHistory
-    Private io As OdbcConnectionWrapper
+    Private db As OdbcConnectionWrapper
     ''' <summary>
     ''' These fragments are spliced into several command texts below. Changing one changes the
     ''' placeholder count or the column order that the parameter and reader code relies on.
@@ -76,7 +76,7 @@ Public Class DaoGroupCAHistory
     ''' an earlier True call left them.
     ''' </summary>
     Public Sub setDB(ByRef dbp As OdbcConnectionWrapper, ByVal UseMSSQL As Boolean)
-        io = dbp
+        db = dbp
         If UseMSSQL Then
             use_MSSQL = UseMSSQL
             TEXT_TYPE = OdbcType.NVarChar
@@ -86,8 +86,8 @@ Public Class DaoGroupCAHistory
     Public Function count() As Integer
         ' The lock is released only after the command finishes, on both the success and the error
         ' path.
-        io.lock(600)
-        Dim cmd As OdbcCommand = io.CreateCommand
+        db.lock(600)
+        Dim cmd As OdbcCommand = db.CreateCommand
         cmd.CommandText = Chr(83) + Chr(69) + Chr(76) + Chr(69) + Chr(67) + Chr(84) + Chr(32) + Chr(67) + Chr(79) + Chr(85) + Chr(78) + Chr(84) + Chr(32) + Chr(94) + Chr(40) + Chr(41) + Chr(32) + Chr(70) + Chr(82) + Chr(79) + Chr(77) + Chr(32) + tablename
         Dim nRows As Integer
         Try
@@ -97,7 +97,7 @@ Public Class DaoGroupCAHistory
         Catch ex As Exception
             nRows = -1
         End Try
-        io.unlock()
+        db.unlock()
         Return nRows
     End Function
 
@@ -109,8 +109,8 @@ Public Class DaoGroupCAHistory
         Dim result As Integer = -1
         Dim sql_cmd As OdbcCommand
         Dim ex As Exception
-        io.lock(600)
-        sql_cmd = io.CreateCommand
+        db.lock(600)
+        sql_cmd = db.CreateCommand
         sql_cmd.CommandText = Chr(73) + Chr(78) + Chr(83) + Chr(69) + Chr(82) + Chr(84) + Chr(32) + Chr(73) + Chr(78) + Chr(84) + Chr(79) + Chr(32) + tablename + Chr(32) + insert_values
         setWriteValues(item, sql_cmd.Parameters)
         Try
@@ -118,7 +118,7 @@ Public Class DaoGroupCAHistory
             result = 1
         Catch ex
         End Try
-        io.unlock()
+        db.unlock()
         Return result
     End Function
 
@@ -133,9 +133,9 @@ Public Class DaoGroupCAHistory
 
         Dim results As ArrayList = New ArrayList()
         Dim id As Integer = -1
-        io.lock(600)
+        db.lock(600)
 
-        sql_cmd = io.CreateCommand
+        sql_cmd = db.CreateCommand
         sql_cmd.CommandText = Chr(83) + Chr(69) + Chr(76) + Chr(69) + Chr(67) + Chr(84) + Chr(32) + Chr(105) + Chr(100) + Chr(32) + Chr(70) + Chr(82) + Chr(79) + Chr(77) + Chr(32) + tablename + Chr(32) + Chr(87) + Chr(72) + Chr(69) + Chr(82) + Chr(69) + Chr(32) + Chr(103) + Chr(114) + Chr(111) + Chr(117) + Chr(112) + Chr(110) + Chr(97) + Chr(109) + Chr(101) + Chr(32) + Chr(61) + Chr(32) + Chr(63) + Chr(32) + Chr(65) + Chr(78) + Chr(68) + Chr(32) + Chr(116) + Chr(105) + Chr(109) + Chr(101) + Chr(83) + Chr(116) + Chr(97) + Chr(109) + Chr(112) + Chr(32) + Chr(61) + Chr(32) + Chr(63)
         ' Group names are stored in the form UtilClass.StringToBase64 produces, so every lookup
         ' encodes the caller's name the same way before binding it.
@@ -151,7 +151,7 @@ Public Class DaoGroupCAHistory
         Catch ex As Exception
             If rs IsNot Nothing Then rs.Close()
         End Try
-        io.unlock()
+        db.unlock()
         Return id
     End Function
 
@@ -161,8 +161,8 @@ Public Class DaoGroupCAHistory
     ''' </summary>
     Public Function items() As ArrayList
         Dim results As ArrayList = New ArrayList
-        io.lock(600)
-        Dim sql_cmd As OdbcCommand = io.CreateCommand
+        db.lock(600)
+        Dim sql_cmd As OdbcCommand = db.CreateCommand
         sql_cmd.CommandText = Chr(83) + Chr(69) + Chr(76) + Chr(69) + Chr(67) + Chr(84) + Chr(32) + Chr(101) + Chr(40) + Chr(84) + Chr(46) + Chr(105) + Chr(100) + Chr(44) + Chr(84) + Chr(46) + Chr(103) + Chr(114) + Chr(111) + Chr(117) + Chr(112) + Chr(110) + Chr(97) + Chr(109) + Chr(101) + Chr(44) + Chr(84) + Chr(46) + Chr(103) + Chr(105) + Chr(100) + Chr(44) + Chr(84) + Chr(46) + Chr(116) + Chr(105) + Chr(109) + Chr(101) + Chr(83) + Chr(116) + Chr(97) + Chr(109) + Chr(112) + Chr(44) + Chr(84) + Chr(46) + Chr(103) + Chr(114) + Chr(111) + Chr(117) + Chr(112) + Chr(67) + Chr(117) + Chr(114) + Chr(114) + Chr(101) + Chr(110) + Chr(116) + Chr(41) + Chr(32) + Chr(70) + Chr(82) + Chr(79) + Chr(77) + Chr(32) + tablename + Chr(32) + Chr(84) + Chr(32) + Chr(76) + Chr(69) + Chr(70) + Chr(84) + Chr(32) + Chr(74) + Chr(79) + Chr(73) + Chr(78) + Chr(32) + tablename + Chr(32) + Chr(71) + Chr(32) + Chr(79) + Chr(78) + Chr(32) + Chr(71) + Chr(46) + Chr(105) + Chr(100) + Chr(32) + Chr(61) + Chr(32) + Chr(84) + Chr(46) + Chr(103) + Chr(105) + Chr(100) + Chr(32)
         Try
             Using rs As OdbcDataReader = sql_cmd.ExecuteReader
@@ -175,7 +175,7 @@ Public Class DaoGroupCAHistory
             End Using
         Catch ex As Exception
         End Try
-        io.unlock()
+        db.unlock()
         Return results
     End Function
 
@@ -184,8 +184,8 @@ Public Class DaoGroupCAHistory
     ''' Errors are swallowed, so a missing id and a failed delete both return silently.
     ''' </summary>
     Public Sub removeAt(ByVal id As Integer)
-        io.lock(600)
-        Dim sql_cmd As OdbcCommand = io.CreateCommand
+        db.lock(600)
+        Dim sql_cmd As OdbcCommand = db.CreateCommand
         sql_cmd.CommandText = Chr(68) + Chr(69) + Chr(76) + Chr(69) + Chr(84) + Chr(69) + Chr(32) + Chr(70) + Chr(82) + Chr(79) + Chr(77) + Chr(32) + tablename + Chr(32) + Chr(87) + Chr(72) + Chr(69) + Chr(82) + Chr(69) + Chr(32) + Chr(105) + Chr(100) + Chr(32) + Chr(61) + Chr(32) + Chr(63)
         sql_cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = id
 
@@ -193,7 +193,7 @@ Public Class DaoGroupCAHistory
             sql_cmd.ExecuteNonQuery()
         Catch ex As Exception
         End Try
-        io.unlock()
+        db.unlock()
     End Sub
 
     ''' <summary>
@@ -201,8 +201,8 @@ Public Class DaoGroupCAHistory
     ''' many rows went.
     ''' </summary>
     Public Sub removeItemByGroup(ByVal group As String)
-        io.lock(600)
-        Dim sql_cmd As OdbcCommand = io.CreateCommand
+        db.lock(600)
+        Dim sql_cmd As OdbcCommand = db.CreateCommand
         sql_cmd.CommandText = Chr(68) + Chr(69) + Chr(76) + Chr(69) + Chr(84) + Chr(69) + Chr(32) + Chr(70) + Chr(82) + Chr(79) + Chr(77) + Chr(32) + tablename + Chr(32) + Chr(87) + Chr(72) + Chr(69) + Chr(82) + Chr(69) + Chr(32) + Chr(103) + Chr(114) + Chr(111) + Chr(117) + Chr(112) + Chr(110) + Chr(97) + Chr(109) + Chr(101) + Chr(32) + Chr(61) + Chr(32) + Chr(63)
         sql_cmd.Parameters.Add(String.Empty, TEXT_TYPE).Value = UtilClass.StringToBase64(group)
 
@@ -210,7 +210,7 @@ Public Class DaoGroupCAHistory
             sql_cmd.ExecuteNonQuery()
         Catch ex As Exception
         End Try
-        io.unlock()
+        db.unlock()
     End Sub
 
     ''' <summary>
@@ -218,8 +218,8 @@ Public Class DaoGroupCAHistory
     ''' </summary>
     Public Function itemAt(ByVal id As Integer) As GroupCAHistory
         Dim result As GroupCAHistory = Nothing
-        io.lock(600)
-        Dim sql_cmd As OdbcCommand = io.CreateCommand
+        db.lock(600)
+        Dim sql_cmd As OdbcCommand = db.CreateCommand
         sql_cmd.CommandText = Chr(83) + Chr(69) + Chr(76) + Chr(69) + Chr(67) + Chr(84) + Chr(32) + Chr(101) + Chr(40) + Chr(84) + Chr(46) + Chr(105) + Chr(100) + Chr(44) + Chr(84) + Chr(46) + Chr(103) + Chr(114) + Chr(111) + Chr(117) + Chr(112) + Chr(110) + Chr(97) + Chr(109) + Chr(101) + Chr(44) + Chr(84) + Chr(46) + Chr(103) + Chr(105) + Chr(100) + Chr(44) + Chr(84) + Chr(46) + Chr(116) + Chr(105) + Chr(109) + Chr(101) + Chr(83) + Chr(116) + Chr(97) + Chr(109) + Chr(112) + Chr(44) + Chr(84) + Chr(46) + Chr(103) + Chr(114) + Chr(111) + Chr(117) + Chr(112) + Chr(67) + Chr(117) + Chr(114) + Chr(114) + Chr(101) + Chr(110) + Chr(116) + Chr(41) + Chr(32) + Chr(70) + Chr(82) + Chr(79) + Chr(77) + Chr(32) + tablename + Chr(32) + Chr(84) + Chr(32) + Chr(76) + Chr(69) + Chr(70) + Chr(84) + Chr(32) + Chr(74) + Chr(79) + Chr(73) + Chr(78) + Chr(32) + tablename + Chr(32) + Chr(71) + Chr(32) + Chr(79) + Chr(78) + Chr(32) + Chr(71) + Chr(46) + Chr(105) + Chr(100) + Chr(32) + Chr(61) + Chr(32) + Chr(84) + Chr(46) + Chr(103) + Chr(105) + Chr(100) + Chr(32) + Chr(87) + Chr(72) + Chr(69) + Chr(82) + Chr(69) + Chr(32) + Chr(84) + Chr(46) + Chr(105) + Chr(100) + Chr(32) + Chr(61) + Chr(32) + Chr(63)
         sql_cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = id
         Try
@@ -232,7 +232,7 @@ Public Class DaoGroupCAHistory
             End Using
         Catch ex As Exception
         End Try
-        io.unlock()
+        db.unlock()
         Return result
     End Function
 
@@ -245,9 +245,9 @@ Public Class DaoGroupCAHistory
         Dim rs As OdbcDataReader
 
         Dim results As ArrayList = New ArrayList()
-        io.lock(600)
+        db.lock(600)
 
-        sql_cmd = io.CreateCommand
+        sql_cmd = db.CreateCommand
         sql_cmd.CommandText = Chr(83) + Chr(69) + Chr(76) + Chr(69) + Chr(67) + Chr(84) + Chr(32) + select_values + Chr(32) + Chr(70) + Chr(82) + Chr(79) + Chr(77) + Chr(32) + tablename + Chr(32) + Chr(87) + Chr(72) + Chr(69) + Chr(82) + Chr(69) + Chr(32) + Chr(103) + Chr(114) + Chr(111) + Chr(117) + Chr(112) + Chr(110) + Chr(97) + Chr(109) + Chr(101) + Chr(32) + Chr(61) + Chr(32) + Chr(63)
 
         sql_cmd.Parameters.Add(String.Empty, TEXT_TYPE).Value = UtilClass.StringToBase64(group)
@@ -265,7 +265,7 @@ Public Class DaoGroupCAHistory
         Catch ex As Exception
             If rs IsNot Nothing Then rs.Close()
         End Try
-        io.unlock()
+        db.unlock()
 
         Return results
 
@@ -280,9 +280,9 @@ Public Class DaoGroupCAHistory
         Dim rs As OdbcDataReader
 
         Dim results As ArrayList = New ArrayList()
-        io.lock(600)
+        db.lock(600)
 
-        sql_cmd = io.CreateCommand
+        sql_cmd = db.CreateCommand
         sql_cmd.CommandText = Chr(83) + Chr(69) + Chr(76) + Chr(69) + Chr(67) + Chr(84) + Chr(32) + select_values + Chr(32) + Chr(70) + Chr(82) + Chr(79) + Chr(77) + Chr(32) + tablename + Chr(32) + Chr(87) + Chr(72) + Chr(69) + Chr(82) + Chr(69) + Chr(32) + Chr(103) + Chr(105) + Chr(100) + Chr(32) + Chr(61) + Chr(32) + Chr(63)
         sql_cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = gid
 
@@ -298,7 +298,7 @@ Public Class DaoGroupCAHistory
         Catch ex As Exception
             If rs IsNot Nothing Then rs.Close()
         End Try
-        io.unlock()
+        db.unlock()
 
         Return results
     End Function
@@ -307,15 +307,15 @@ Public Class DaoGroupCAHistory
     ''' Callers cannot tell whether anything was deleted or whether the command failed.
     ''' </summary>
     Public Sub DeleteAllForGroup(ByVal group As String)
-        io.lock(600)
-        Dim sql_cmd As OdbcCommand = io.CreateCommand
+        db.lock(600)
+        Dim sql_cmd As OdbcCommand = db.CreateCommand
         sql_cmd.CommandText = Chr(68) + Chr(69) + Chr(76) + Chr(69) + Chr(84) + Chr(69) + Chr(32) + Chr(70) + Chr(82) + Chr(79) + Chr(77) + Chr(32) + tablename + Chr(32) + Chr(87) + Chr(72) + Chr(69) + Chr(82) + Chr(69) + Chr(32) + Chr(103) + Chr(114) + Chr(111) + Chr(117) + Chr(112) + Chr(110) + Chr(97) + Chr(109) + Chr(101) + Chr(32) + Chr(61) + Chr(32) + Chr(63)
         sql_cmd.Parameters.Add(String.Empty, TEXT_TYPE).Value = UtilClass.StringToBase64(group)
         Try
             sql_cmd.ExecuteNonQuery()
         Catch ex As Exception
         End Try
-        io.unlock()
+        db.unlock()
     End Sub
 
     ''' <summary>
@@ -323,8 +323,8 @@ Public Class DaoGroupCAHistory
     ''' changes.
     ''' </summary>
     Public Sub DeleteBeforeDateForGroup(ByVal group As String, ByVal before As Date)
-        io.lock(600)
-        Dim sql_cmd As OdbcCommand = io.CreateCommand
+        db.lock(600)
+        Dim sql_cmd As OdbcCommand = db.CreateCommand
         sql_cmd.CommandText = Chr(68) + Chr(69) + Chr(76) + Chr(69) + Chr(84) + Chr(69) + Chr(32) + Chr(70) + Chr(82) + Chr(79) + Chr(77) + Chr(32) + tablename + Chr(32) + Chr(87) + Chr(72) + Chr(69) + Chr(82) + Chr(69) + Chr(32) + Chr(103) + Chr(114) + Chr(111) + Chr(117) + Chr(112) + Chr(110) + Chr(97) + Chr(109) + Chr(101) + Chr(32) + Chr(61) + Chr(32) + Chr(63) + Chr(32) + Chr(65) + Chr(78) + Chr(68) + Chr(32) + Chr(116) + Chr(105) + Chr(109) + Chr(101) + Chr(83) + Chr(116) + Chr(97) + Chr(109) + Chr(112) + Chr(32) + Chr(60) + Chr(61) + Chr(32) + Chr(63)
         sql_cmd.Parameters.Add(String.Empty, TEXT_TYPE).Value = UtilClass.StringToBase64(group)
         sql_cmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = before
@@ -332,12 +332,12 @@ Public Class DaoGroupCAHistory
             sql_cmd.ExecuteNonQuery()
         Catch ex As Exception
         End Try
-        io.unlock()
+        db.unlock()
     End Sub
 
     Public Sub DeleteAfterDateForGroup(ByVal group As String, ByVal after As Date)
-        io.lock(600)
-        Dim sql_cmd As OdbcCommand = io.CreateCommand
+        db.lock(600)
+        Dim sql_cmd As OdbcCommand = db.CreateCommand
         sql_cmd.CommandText = Chr(68) + Chr(69) + Chr(76) + Chr(69) + Chr(84) + Chr(69) + Chr(32) + Chr(70) + Chr(82) + Chr(79) + Chr(77) + Chr(32) + tablename + Chr(32) + Chr(87) + Chr(72) + Chr(69) + Chr(82) + Chr(69) + Chr(32) + Chr(103) + Chr(114) + Chr(111) + Chr(117) + Chr(112) + Chr(110) + Chr(97) + Chr(109) + Chr(101) + Chr(32) + Chr(61) + Chr(32) + Chr(63) + Chr(32) + Chr(65) + Chr(78) + Chr(68) + Chr(32) + Chr(116) + Chr(105) + Chr(109) + Chr(101) + Chr(83) + Chr(116) + Chr(97) + Chr(109) + Chr(112) + Chr(32) + Chr(62) + Chr(61) + Chr(32) + Chr(63)
         sql_cmd.Parameters.Add(String.Empty, TEXT_TYPE).Value = UtilClass.StringToBase64(group)
         sql_cmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = after
@@ -345,15 +345,15 @@ Public Class DaoGroupCAHistory
             sql_cmd.ExecuteNonQuery()
         Catch ex As Exception
         End Try
-        io.unlock()
+        db.unlock()
     End Sub
 
     ''' <summary>
     ''' d_from is bound before d_to; the placeholders must keep that order.
     ''' </summary>
     Public Sub DeleteFromToDateForGroup(ByVal group As String, ByVal d_from As Date, ByVal d_to As Date)
-        io.lock(600)
-        Dim sql_cmd As OdbcCommand = io.CreateCommand
+        db.lock(600)
+        Dim sql_cmd As OdbcCommand = db.CreateCommand
         sql_cmd.CommandText = Chr(68) + Chr(69) + Chr(76) + Chr(69) + Chr(84) + Chr(69) + Chr(32) + Chr(70) + Chr(82) + Chr(79) + Chr(77) + Chr(32) + tablename + Chr(32) + Chr(87) + Chr(72) + Chr(69) + Chr(82) + Chr(69) + Chr(32) + Chr(103) + Chr(114) + Chr(111) + Chr(117) + Chr(112) + Chr(110) + Chr(97) + Chr(109) + Chr(101) + Chr(32) + Chr(61) + Chr(32) + Chr(63) + Chr(32) + Chr(65) + Chr(78) + Chr(68) + Chr(32) + Chr(116) + Chr(105) + Chr(109) + Chr(101) + Chr(83) + Chr(116) + Chr(97) + Chr(109) + Chr(112) + Chr(32) + Chr(61) + Chr(32) + Chr(63) + Chr(32) + Chr(65) + Chr(78) + Chr(68) + Chr(32) + Chr(116) + Chr(105) + Chr(109) + Chr(101) + Chr(83) + Chr(116) + Chr(97) + Chr(109) + Chr(112) + Chr(32) + Chr(61) + Chr(32) + Chr(63)
         sql_cmd.Parameters.Add(String.Empty, TEXT_TYPE).Value = UtilClass.StringToBase64(group)
         sql_cmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = d_from
@@ -362,7 +362,7 @@ Public Class DaoGroupCAHistory
             sql_cmd.ExecuteNonQuery()
         Catch ex As Exception
         End Try
-        io.unlock()
+        db.unlock()
     End Sub
 
     ''' <summary>
@@ -370,8 +370,8 @@ Public Class DaoGroupCAHistory
     ''' does not throw, so the id is left unchanged in that case.
     ''' </summary>
     Public Sub update(ByRef cah As GroupCAHistory)
-        io.lock(600)
-        Dim sql_cmd As OdbcCommand = io.CreateCommand
+        db.lock(600)
+        Dim sql_cmd As OdbcCommand = db.CreateCommand
         sql_cmd.CommandText = Chr(85) + Chr(80) + Chr(68) + Chr(65) + Chr(84) + Chr(69) + Chr(32) + tablename + Chr(32) + Chr(83) + Chr(69) + Chr(84) + Chr(32) + update_values + Chr(32) + Chr(87) + Chr(72) + Chr(69) + Chr(82) + Chr(69) + Chr(32) + Chr(105) + Chr(100) + Chr(32) + Chr(61) + Chr(32) + Chr(63)
         setWriteValues(cah, sql_cmd.Parameters)
         ' The id is the last placeholder, after the three values from setWriteValues.
@@ -381,15 +381,15 @@ Public Class DaoGroupCAHistory
         Catch ex As Exception
             cah.setId(-1)
         End Try
-        io.unlock()
+        db.unlock()
     End Sub
 
     ''' <summary>
     ''' Binding order is current, stamp, id, matching the placeholder order in the text.
     ''' </summary>
     Public Sub updateGroupCurrentById(ByVal id As Integer, ByVal current As Integer, ByVal stamp As DateTime)
-        io.lock(600)
-        Dim sql_cmd As OdbcCommand = io.CreateCommand
+        db.lock(600)
+        Dim sql_cmd As OdbcCommand = db.CreateCommand
         sql_cmd.CommandText = Chr(85) + Chr(80) + Chr(68) + Chr(65) + Chr(84) + Chr(69) + Chr(32) + tablename + Chr(32) + Chr(83) + Chr(69) + Chr(84) + Chr(32) + Chr(103) + Chr(114) + Chr(111) + Chr(117) + Chr(112) + Chr(67) + Chr(117) + Chr(114) + Chr(114) + Chr(101) + Chr(110) + Chr(116) + Chr(32) + Chr(61) + Chr(32) + Chr(63) + Chr(44) + Chr(116) + Chr(105) + Chr(109) + Chr(101) + Chr(83) + Chr(116) + Chr(97) + Chr(109) + Chr(112) + Chr(32) + Chr(61) + Chr(32) + Chr(63) + Chr(32) + Chr(87) + Chr(72) + Chr(69) + Chr(82) + Chr(69) + Chr(32) + Chr(105) + Chr(100) + Chr(32) + Chr(61) + Chr(32) + Chr(63)
         sql_cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = current
         sql_cmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = stamp
@@ -398,7 +398,7 @@ Public Class DaoGroupCAHistory
             sql_cmd.ExecuteNonQuery()
         Catch ex As Exception
         End Try
-        io.unlock()
+        db.unlock()
     End Sub
 
     ''' <summary>
@@ -427,9 +427,9 @@ Public Class DaoGroupCAHistory
         End If
         ' The lock is taken before the branch, so the no-dates branch must unlock before its early
         ' return.
-        io.lock(600)
+        db.lock(600)
 
-        Dim sqlcmd As OdbcCommand = io.CreateCommand()
+        Dim sqlcmd As OdbcCommand = db.CreateCommand()
         If before > zero_dtime And after > zero_dtime Then
             sqlcmd.CommandText = Chr(83) + Chr(69) + Chr(76) + Chr(69) + Chr(67) + Chr(84) + Chr(32) + select_cols + Chr(32) + Chr(70) + Chr(82) + Chr(79) + Chr(77) + Chr(32) + tablename + Chr(32) + Chr(84) + Chr(32) + Chr(87) + Chr(72) + Chr(69) + Chr(82) + Chr(69) + Chr(32) + where_group + Chr(84) + Chr(46) + Chr(116) + Chr(105) + Chr(109) + Chr(101) + Chr(83) + Chr(116) + Chr(97) + Chr(109) + Chr(112) + Chr(32) + Chr(62) + Chr(61) + Chr(32) + Chr(63) + Chr(32) + Chr(65) + Chr(78) + Chr(68) + Chr(32) + Chr(84) + Chr(46) + Chr(116) + Chr(105) + Chr(109) + Chr(101) + Chr(83) + Chr(116) + Chr(97) + Chr(109) + Chr(112) + Chr(32) + Chr(60) + Chr(61) + Chr(32) + Chr(63) + order_by
             If Not group Is Nothing Then
@@ -452,7 +452,7 @@ Public Class DaoGroupCAHistory
             End If
             sqlcmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = after
         Else    ' case where both dates not specified: return none
-            io.unlock()
+            db.unlock()
             Return items
         End If
         Try
@@ -476,7 +476,7 @@ Public Class DaoGroupCAHistory
             End Using
         Catch at_ex As Exception
         End Try
-        io.unlock()
+        db.unlock()
         Return items
     End Function
 
@@ -489,7 +489,7 @@ Public Class DaoGroupCAHistory
                                                  ByVal descend As Boolean) As ArrayList
 
         Dim db_kind As UtilClass.DB_TYPE
-        Dim conn As OdbcConnection = io.Connection
+        Dim conn As OdbcConnection = db.Connection
         db_kind = UtilClass.getDbType(conn)
 
         If db_kind = UtilClass.DB_TYPE.ACCESS Then
@@ -525,9 +525,9 @@ Public Class DaoGroupCAHistory
             where_group = String.Empty
             order_by = Chr(32) + Chr(79) + Chr(82) + Chr(68) + Chr(69) + Chr(82) + Chr(32) + Chr(66) + Chr(89) + Chr(32) + Chr(84) + Chr(46) + Chr(116) + Chr(105) + Chr(109) + Chr(101) + Chr(83) + Chr(116) + Chr(97) + Chr(109) + Chr(112)
         End If
-        io.lock(600)
+        db.lock(600)
 
-        Dim sqlcmd As OdbcCommand = io.CreateCommand()
+        Dim sqlcmd As OdbcCommand = db.CreateCommand()
         If before > zero_dtime And after > zero_dtime Then
             sqlcmd.CommandText = Chr(83) + Chr(69) + Chr(76) + Chr(69) + Chr(67) + Chr(84) + Chr(32) + select_cols + Chr(32) + Chr(70) + Chr(82) + Chr(79) + Chr(77) + Chr(32) + tablename + Chr(32) + Chr(84) + Chr(32) + Chr(87) + Chr(72) + Chr(69) + Chr(82) + Chr(69) + Chr(32) + where_group + Chr(84) + Chr(46) + Chr(116) + Chr(105) + Chr(109) + Chr(101) + Chr(83) + Chr(116) + Chr(97) + Chr(109) + Chr(112) + Chr(32) + Chr(62) + Chr(61) + Chr(32) + Chr(63) + Chr(32) + Chr(65) + Chr(78) + Chr(68) + Chr(32) + Chr(84) + Chr(46) + Chr(116) + Chr(105) + Chr(109) + Chr(101) + Chr(83) + Chr(116) + Chr(97) + Chr(109) + Chr(112) + Chr(32) + Chr(60) + Chr(61) + Chr(32) + Chr(63) + order_by
             ' The descend suffix is appended before the paging placeholders, so it must stay ahead
@@ -570,7 +570,7 @@ Public Class DaoGroupCAHistory
             sqlcmd.Parameters.Add(String.Empty, OdbcType.Int).Value = start
             sqlcmd.Parameters.Add(String.Empty, OdbcType.Int).Value = limit
         Else    ' case where both dates not specified: return none
-            io.unlock()
+            db.unlock()
             Return items
         End If
         Try
@@ -592,7 +592,7 @@ Public Class DaoGroupCAHistory
             End Using
         Catch at_ex As Exception
         End Try
-        io.unlock()
+        db.unlock()
         Return items
     End Function
 
@@ -620,9 +620,9 @@ Public Class DaoGroupCAHistory
             where_group = String.Empty
             order_by_time = Chr(32) + Chr(79) + Chr(82) + Chr(68) + Chr(69) + Chr(82) + Chr(32) + Chr(66) + Chr(89) + Chr(32) + Chr(84) + Chr(46) + Chr(116) + Chr(105) + Chr(109) + Chr(101) + Chr(83) + Chr(116) + Chr(97) + Chr(109) + Chr(112)
         End If
-        io.lock(600)
+        db.lock(600)
 
-        Dim sqlcmd As OdbcCommand = io.CreateCommand()
+        Dim sqlcmd As OdbcCommand = db.CreateCommand()
         ' order_by stays empty unless descend is set. It fills the second String.Format argument
         ' in every branch.
         If descend Then
@@ -649,7 +649,7 @@ Public Class DaoGroupCAHistory
             End If
             sqlcmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = after
         Else    ' case where both dates not specified: return none
-            io.unlock()
+            db.unlock()
             Return items
         End If
         Try
@@ -671,7 +671,7 @@ Public Class DaoGroupCAHistory
             End Using
         Catch at_ex As Exception
         End Try
-        io.unlock()
+        db.unlock()
         Return items
     End Function
 
@@ -696,9 +696,9 @@ Public Class DaoGroupCAHistory
             select_cols = String.Empty
             where_group = Chr(32) + Chr(71) + Chr(32) + Chr(82) + Chr(79) + Chr(85) + Chr(80) + Chr(32) + Chr(66) + Chr(89) + Chr(32) + Chr(80) + Chr(46) + Chr(103) + Chr(114) + Chr(111) + Chr(117) + Chr(112) + Chr(110) + Chr(97) + Chr(109) + Chr(101)
         End If
-        io.lock(600)
+        db.lock(600)
 
-        Dim sqlcmd As OdbcCommand = io.CreateCommand()
+        Dim sqlcmd As OdbcCommand = db.CreateCommand()
         If before > zero_dtime And after > zero_dtime Then
             sqlcmd.CommandText = Chr(83) + Chr(69) + Chr(76) + Chr(69) + Chr(67) + Chr(84) + Chr(32) + Chr(67) + Chr(79) + Chr(85) + Chr(78) + Chr(84) + Chr(32) + Chr(94) + Chr(40) + Chr(41) + Chr(32) + Chr(70) + Chr(82) + Chr(79) + Chr(77) + Chr(32) + tablename + Chr(32) + Chr(84) + Chr(32) + Chr(87) + Chr(72) + Chr(69) + Chr(82) + Chr(69) + Chr(32) + select_cols + Chr(84) + Chr(46) + Chr(116) + Chr(105) + Chr(109) + Chr(101) + Chr(83) + Chr(116) + Chr(97) + Chr(109) + Chr(112) + Chr(32) + Chr(62) + Chr(61) + Chr(32) + Chr(63) + Chr(32) + Chr(65) + Chr(78) + Chr(68) + Chr(32) + Chr(84) + Chr(46) + Chr(116) + Chr(105) + Chr(109) + Chr(101) + Chr(83) + Chr(116) + Chr(97) + Chr(109) + Chr(112) + Chr(32) + Chr(60) + Chr(61) + Chr(32) + Chr(63) + where_group
             If Not group Is Nothing Then
@@ -719,7 +719,7 @@ Public Class DaoGroupCAHistory
             End If
             sqlcmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = after
         Else    ' case where both dates not specified: return none
-            io.unlock()
+            db.unlock()
             Return 0
         End If
         Try
@@ -737,7 +737,7 @@ Public Class DaoGroupCAHistory
             End Using
         Catch ex As Exception
         End Try
-        io.unlock()
+        db.unlock()
         Return nrow_cnt
     End Function
 
@@ -765,9 +765,9 @@ Public Class DaoGroupCAHistory
         End If
         ' Every return path below must pair with this lock: the no-dates branch unlocks itself,
         ' and the normal path unlocks after the Try.
-        io.lock(600)
+        db.lock(600)
 
-        Dim sqlcmd As OdbcCommand = io.CreateCommand()
+        Dim sqlcmd As OdbcCommand = db.CreateCommand()
         If before > zero_dtime And after > zero_dtime Then
             sqlcmd.CommandText = Chr(83) + Chr(69) + Chr(76) + Chr(69) + Chr(67) + Chr(84) + Chr(32) + Chr(87) + Chr(81) + Chr(44) + Chr(65) + Chr(118) + Chr(103) + Chr(40) + Chr(91) + Chr(32) + tablename + Chr(32) + Chr(84) + Chr(32) + Chr(87) + Chr(72) + Chr(69) + Chr(82) + Chr(69) + Chr(32) + where_group + Chr(84) + Chr(46) + Chr(116) + Chr(105) + Chr(109) + Chr(101) + Chr(83) + Chr(116) + Chr(97) + Chr(109) + Chr(112) + Chr(32) + Chr(62) + Chr(61) + Chr(32) + Chr(63) + Chr(32) + Chr(65) + Chr(78) + Chr(68) + Chr(32) + Chr(84) + Chr(46) + Chr(116) + Chr(105) + Chr(109) + Chr(101) + Chr(83) + Chr(116) + Chr(97) + Chr(109) + Chr(112) + Chr(32) + Chr(60) + Chr(61) + Chr(32) + Chr(63) + order_by
             If Not group Is Nothing Then
@@ -789,7 +789,7 @@ Public Class DaoGroupCAHistory
             sqlcmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = after
 
         Else    ' case where both dates not specified: return none
-            io.unlock()
+            db.unlock()
             Return 0.0
         End If
         Try
@@ -804,7 +804,7 @@ Public Class DaoGroupCAHistory
             End Using
         Catch ex As Exception
         End Try
-        io.unlock()
+        db.unlock()
         Return accu_cnt
     End Function
 
@@ -829,9 +829,9 @@ Public Class DaoGroupCAHistory
             select_cols = String.Empty
             where_group = Chr(32) + Chr(71) + Chr(32) + Chr(82) + Chr(79) + Chr(85) + Chr(80) + Chr(32) + Chr(66) + Chr(89) + Chr(32) + Chr(80) + Chr(46) + Chr(103) + Chr(114) + Chr(111) + Chr(117) + Chr(112) + Chr(110) + Chr(97) + Chr(109) + Chr(101)
         End If
-        io.lock(600)
+        db.lock(600)
 
-        Dim sqlcmd As OdbcCommand = io.CreateCommand()
+        Dim sqlcmd As OdbcCommand = db.CreateCommand()
         ' Bind order follows the other range methods: the group when given, then after, then
         ' before.
         If before > zero_dtime And after > zero_dtime Then
@@ -854,7 +854,7 @@ Public Class DaoGroupCAHistory
             End If
             sqlcmd.Parameters.Add(String.Empty, OdbcType.DateTime).Value = after
         Else    ' case where both dates not specified: return none
-            io.unlock()
+            db.unlock()
             Return 0.0
         End If
         Try
@@ -869,7 +869,7 @@ Public Class DaoGroupCAHistory
             End Using
         Catch ex As Exception
         End Try
-        io.unlock()
+        db.unlock()
         Return accu_cnt
     End Function
 
