@@ -24,8 +24,9 @@ Enum AccessType As Integer
     READWRITE = 2
 End Enum
 
-' EasyModeForm.3.vb and EasyModeForm.4/.5.vb name the same display modes differently; each
-' alias is one mode: both dispatches (EasyModeForm.3.vb, updateGauges) call the same handler.
+' EasyModeForm.DeviceView.vb and EasyModeForm.ChartsAndTick/.PowerAndCombos.vb name the same
+' display modes differently; each alias is one mode: both dispatches (EasyModeForm.DeviceView.vb,
+' updateGauges) call the same handler.
 Enum DisplayMode As Integer
     NORMAL
     CHARTS
@@ -48,7 +49,7 @@ Enum ChartMode As Integer
     Energy
 End Enum
 
-' In the order of the graph combo's items (MainForm.5.vb).
+' In the order of the graph combo's items (MainForm.DevicesAndLogs.vb).
 Enum GraphType As Integer
     BankCurrent
     Temperature
