@@ -117,10 +117,10 @@ Public Class DaoBankCAResult
     ''' </summary>
     Public Function persist(ByRef item As BankCAResult) As Integer
 
-        Dim be As Integer
-        Dim bf As Integer = -1
+        Dim inserted As Integer
+        Dim id As Integer = -1
         Dim c As OdbcCommand
-        be = 0
+        inserted = 0
 
         ' CU Measures
         m_db.lock(600)
@@ -129,16 +129,16 @@ Public Class DaoBankCAResult
         fillParameters(item, c.Parameters)
         Try
             c.ExecuteNonQuery()
-            be = 1
+            inserted = 1
         Catch ex As Exception
         End Try
 
         ' The lock is released here because getIdByMacBankDate takes it again.
         m_db.unlock()
-        If be > 0 Then
-            bf = getIdByMacBankDate(item.getMac(), item.getIp(), item.getBank(), item.getYear(), item.getMonth(), item.getDay())
+        If inserted > 0 Then
+            id = getIdByMacBankDate(item.getMac(), item.getIp(), item.getBank(), item.getYear(), item.getMonth(), item.getDay())
         End If
-        Return bf
+        Return id
     End Function
 
     ''' <summary>
@@ -180,8 +180,8 @@ Public Class DaoBankCAResult
         m_db.lock(600)
 
         ' CU McroCARef
-        Dim lcm As OdbcCommand = m_db.CreateCommand
-        With lcm
+        Dim cmd As OdbcCommand = m_db.CreateCommand
+        With cmd
             .CommandText = at(-994615167) _
                 + m_columns _
                 + at(-994615137) + m_table + at(-994615126)
@@ -189,7 +189,7 @@ Public Class DaoBankCAResult
 
         Dim r As OdbcDataReader = Nothing
         Try
-            r = lcm.ExecuteReader()
+            r = cmd.ExecuteReader()
 
             Do While r.Read()
                 Dim c As New BankCAResult

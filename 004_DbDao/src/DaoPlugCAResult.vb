@@ -144,17 +144,17 @@ Public Class DaoPlugCAResult
 
         cmd.CommandText = "select count(*)  from " + TableName
 
-        Dim cc As Integer
+        Dim n As Integer
         ' ExecuteScalar returns an Object, which is converted implicitly to Integer here.
         Try
-            cc = cmd.ExecuteScalar()
+            n = cmd.ExecuteScalar()
         Catch ex As Exception
-            cc = -1
+            n = -1
         End Try
 
         dbp.unlock()
 
-        count = cc
+        count = n
 
     End Function
 
@@ -164,8 +164,8 @@ Public Class DaoPlugCAResult
     ''' </summary>
     Public Function persist(ByRef item As PlugCAResult) As Integer
 
-        Dim cx As Integer = -1
-        Dim d As Integer = 0
+        Dim id As Integer = -1
+        Dim inserted As Integer = 0
 
         dbp.lock(600)
 
@@ -176,7 +176,7 @@ Public Class DaoPlugCAResult
 
         Try
             cmd.ExecuteNonQuery()
-            d = 1
+            inserted = 1
         Catch ex As Exception
 
         End Try
@@ -184,13 +184,13 @@ Public Class DaoPlugCAResult
         ' The lock is released before the id lookup, because obtainId takes the lock on its own.
         dbp.unlock()
 
-        If d > 0 Then
+        If inserted > 0 Then
 
-            cx = obtainId(item.getMac, item.getIp, item.getBank, item.getPlugOffset, item.getYear, item.getMonth, item.getDay)
+            id = obtainId(item.getMac, item.getIp, item.getBank, item.getPlugOffset, item.getYear, item.getMonth, item.getDay)
 
         End If
 
-        persist = cx
+        persist = id
 
     End Function
 
@@ -681,23 +681,23 @@ Public Class DaoPlugCAResult
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = ymd
 
         Dim rs As OdbcDataReader
-        Dim cx As Integer
+        Dim id As Integer
         Try
             rs = cmd.ExecuteReader()
             If rs.Read() Then
-                cx = rs.GetInt32(0)
+                id = rs.GetInt32(0)
             Else
-                cx = -1
+                id = -1
             End If
             rs.Close()
         Catch ex As Exception
             If rs IsNot Nothing Then rs.Close()
-            cx = -1
+            id = -1
 
         End Try
         dbp.unlock()
 
-        obtainId = cx
+        obtainId = id
 
     End Function
 
@@ -708,7 +708,7 @@ Public Class DaoPlugCAResult
     Private Function obtainId(ByVal mac As String, ByVal ip As String, ByVal bank As Integer, ByVal plug_offset As Integer, ByVal y As Integer, ByVal m As Integer, ByVal d As Integer) As Integer
 
         Dim mylist As System.Collections.ArrayList = New ArrayList
-        Dim cx As Integer = -1
+        Dim id As Integer = -1
         dbp.lock(600)
         Dim cmd As System.Data.Odbc.OdbcCommand
         cmd = dbp.CreateCommand()
@@ -725,7 +725,7 @@ Public Class DaoPlugCAResult
         Try
             rs = cmd.ExecuteReader()
             If rs.Read() Then
-                cx = rs.GetInt32(0)
+                id = rs.GetInt32(0)
             End If
             rs.Close()
         Catch ex As Exception
@@ -734,7 +734,7 @@ Public Class DaoPlugCAResult
         End Try
         dbp.unlock()
 
-        obtainId = cx
+        obtainId = id
 
     End Function
 
