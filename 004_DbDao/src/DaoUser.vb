@@ -98,8 +98,6 @@ Public Class DaoUser
             End While
             reader.Close()
             End Using
-        Catch ex As Exception
-            Throw
         Finally
             _dbp.unlock()
         End Try
@@ -114,8 +112,6 @@ Public Class DaoUser
         cmd.Parameters.Add(String.Empty, OdbcType.Int).Value = id
         Try
             cmd.ExecuteNonQuery()
-        Catch ex As Exception
-            Throw
         Finally
             _dbp.unlock()
         End Try
@@ -130,8 +126,6 @@ Public Class DaoUser
                       username
         Try
             cmd.ExecuteNonQuery()
-        Catch ex As Exception
-            Throw
         Finally
             _dbp.unlock()
         End Try

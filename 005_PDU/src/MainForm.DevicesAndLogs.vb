@@ -425,12 +425,7 @@ Partial Public Class MainForm
         idx = 1
         While idx < lx.Count
             pr = lx(idx - 1)
-            Dim ps As Integer = pr.getTimeStamp.Minute
             Dim nx As BankCAHistory = lx(idx)
-            Dim pe As Integer = nx.getTimeStamp.Minute
-            If pe < ps Then
-                pe = pe + 60
-            End If
             Dim diff As Double = nx.getTimeStamp.Subtract(pr.getTimeStamp).TotalMinutes
             If diff > 3 Then
                 'there is a gap

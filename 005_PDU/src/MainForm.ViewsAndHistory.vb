@@ -342,8 +342,6 @@ Partial Public Class MainForm
         If res.Count <= 0 Then Return res
         Dim prev As BaseClasses.GroupCAHistory
         Dim cur As BaseClasses.GroupCAHistory
-        Dim prev_min As Integer
-        Dim cur_min As Integer
         Dim newitem As BaseClasses.GroupCAHistory
         Dim c_date As System.DateTime = e
         ' The end bound is read on every pass, so items inserted below extend the walk.
@@ -352,14 +350,11 @@ Partial Public Class MainForm
 
 
             prev = res(i - 1)
-            prev_min = prev.getTimeStamp.Minute
 
             cur = res(i)
-            cur_min = cur.getTimeStamp.Minute
 
             ' The full timestamps are compared. For 10:58 then 11:03, the gap is 5 minutes and
             ' exceeds 3.
-            If cur_min < prev_min Then cur_min += 60
             ' A gap drops the curve to zero. With 10:58 and 11:03, zero points go in at 10:59 and
             ' 11:02 so the filled area falls to the axis instead of bridging the gap.
             If cur.getTimeStamp.Subtract(prev.getTimeStamp).TotalMinutes > 3 Then

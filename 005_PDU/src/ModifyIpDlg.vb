@@ -218,11 +218,7 @@ Public Class ModifyIpDlg
             Dim split() As String = res.Split("/")
             ' The address field of the reply is what the message reports as the new IP. In DHCP
             ' mode the mode name is repeated first, so the address is the third field.
-            If bDhcp = True Then
-                sendEcho = split(2)
-            Else
-                sendEcho = split(1)
-            End If
+            sendEcho = split(If(bDhcp, 2, 1))
             If bDhcp = True Then
                 If isDhcpOkButNoDHCPServer = True Then
                     MsgBox("No DHCP server in the subnet, change IP to a default static one." + vbLf + "Mode: Static" + vbLf + "New IP: " + sendEcho)
