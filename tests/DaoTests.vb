@@ -125,6 +125,11 @@ Public Class DaoTests
         Dim got As BankCurrent = dao.getItemByMacBank("00:11:22:33:44:02", 1)
         Assert.Equal(7, got.getBankCurrent())
         Assert.Equal("W", got.getBankStatus())
+        ' The unit's current is its banks' rounded average, 0 when they all read 0.
+        Assert.Equal(7L, dao.getTotalCurrentByMac("00:11:22:33:44:02"))
+        b.setBankCurrent(0)
+        dao.persist(b)
+        Assert.Equal(0L, dao.getTotalCurrentByMac("00:11:22:33:44:02"))
     End Sub
 
     <Fact>

@@ -169,6 +169,7 @@ Public Class PduEasyModeJobTests
         Run(f, "UpdateEnvironmentGauge", Ctl(Of Button)("Button12"), EventArgs.Empty)
         Assert.Equal(25.0F, CSng(Field("_baseValue")))
         Assert.Equal(30.0F, CSng(Field("_fontSizeSmall")))
+        Assert.Equal(25.0F.ToString("n1") & "°C", Ctl(Of Label)("LoadGaugeLabel").Text)
         Run(f, "UpdateEnvironmentGauge", Ctl(Of Button)("Button11"), EventArgs.Empty)
         Assert.Equal(40.0F, CSng(Field("_baseValue")))
         ' No power reading: bank 1's 220 V times the device's 8.2 A.

@@ -403,11 +403,11 @@ Public Class DaoBankCurrent
                 DataTypeName = reader.Item(0).GetType.ToString()
                 If DataTypeName = "System.Double" Then
                     avgbc = reader.GetDouble(0)
-                    ' The custom format "####" rounds the average to a whole number before
-                    ' parsing, so an average of 12.6 becomes "13" and the method returns 13.
-                    ret = Int64.Parse(avgbc.ToString("####"))
+                    ' The custom format "0" rounds the average to a whole number before
+                    ' parsing, so an average of 12.6 becomes "13" and 0.3 becomes "0".
+                    ret = Int64.Parse(avgbc.ToString("0"))
                 ElseIf DataTypeName = "System.Decimal" Then
-                    ret = Int64.Parse(reader.GetDecimal(0).ToString("####"))
+                    ret = Int64.Parse(reader.GetDecimal(0).ToString("0"))
                 End If
             End If
             reader.Close()

@@ -60,12 +60,12 @@ Public Class DaoGroupCAHistory
 
     ''' <summary>
     ''' Reader layout for items() and itemAt(): id, group name, gid, time stamp and current at
-    ''' ordinals 0 to 4. Unlike the other overload, the name comes from the row and is passed
-    ''' through UtilClass.StringToBase64 before it is stored.
+    ''' ordinals 0 to 4. Unlike the other overload, the name comes from the row, stored encoded, and
+    ''' is decoded with UtilClass.StringFromBase64 before it is stored.
     ''' </summary>
     Private Sub setReadValues(ByRef d As OdbcDataReader, ByRef m As GroupCAHistory)
         m.setId(d.GetInt32(0))
-        m.setGroupname(UtilClass.StringToBase64(d.GetString(1)))
+        m.setGroupname(UtilClass.StringFromBase64(d.GetString(1)))
         m.setGid(d.GetInt32(2))
         m.setTimeStamp(d.GetDateTime(3))
         m.setGroupCurrent(d.GetInt32(4))

@@ -260,7 +260,7 @@ Partial Public Class EasyModeForm
         If dtype = 0 Then
             LoadGaugeLabel.Text = curval.ToString("n1") + "ÅF"
         Else
-            LoadGaugeLabel.Text = UtilClass.getUserTemperature(curval, TemperatureTransform).ToString("n1") + "MSG03161" + UtilClass.getUserTemperatureUnit(TemperatureTransform)
+            LoadGaugeLabel.Text = UtilClass.getUserTemperature(curval, TemperatureTransform).ToString("n1") + "°" + UtilClass.getUserTemperatureUnit(TemperatureTransform)
         End If
 
 

@@ -402,6 +402,7 @@ Partial Public Class MainForm
         End If
 
         Dim thr As Thread = New Thread(New ParameterizedThreadStart(AddressOf Me.RetryOpenConnection))
+        thr.IsBackground = True
         thr.Start()
 
         Me._isReconnecting = True

@@ -171,6 +171,7 @@ Public Class SmartPDUService
             Else
                 Dim thdDb As New Thread(New ParameterizedThreadStart(AddressOf openDatabase))
                 bDbThread = True
+                thdDb.IsBackground = True
                 thdDb.Start()
             End If
         End If
